@@ -1,0 +1,55 @@
+Partial Class Main
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripAME As System.Windows.Forms.ToolStrip
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents SplitContainerMain As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainerTools As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainerVol As System.Windows.Forms.SplitContainer
+    Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
+    Friend WithEvents ToolStrip3 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripLabel1 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStrip4 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripLabel2 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripButtonCerrarProps As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip5 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripLabelVol As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripButtonCerrarVolcanes As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonAbreTopo As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabelTipoAnalisis As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents DeterministaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProbabilistaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripLabelVentosas As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents UnicaVentosaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MultiplesVentosasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GrillaDeSusceptibilidadToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripTextBoxVents As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonTasaVEI As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripLabelTipoProducto As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents FlujosDeLavaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FlujosPiroclasticosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CaidaDeCenizasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripTextBoxProd As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonEjecutar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonAcercar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonAlejar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonZDinamico As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonZventana As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonZExtents As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonPan As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonMedirDist As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonRedibujar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonModoNormal As System.Windows.Forms.ToolStripButton
+End Class
