@@ -59,7 +59,7 @@ Public Class LavaFlowHazard
         End Get
     End Property
 
-    Private ReadOnly Property item(ByVal FieldID As Integer) As Double Implements IProducto.Item
+    Private ReadOnly Property item(ByVal FieldID As Integer) As Double Implements IProducto.FieldFrequency
         Get
             Return 1
         End Get

@@ -187,7 +187,7 @@ Partial Public Class Main
 
             ' Writes five per-level values, matching the five Height nodes filled below.
             For j As Integer = 0 To 4
-                newRow.LastChild.ChildNodes.Item(j).InnerText = w.Item(j)
+                newRow.LastChild.ChildNodes.Item(j).InnerText = w.Velocidad(j)
             Next
             Vent.InsertAfter(newRow, Vent.LastChild)
         Next

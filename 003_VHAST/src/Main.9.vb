@@ -40,7 +40,7 @@ Partial Public Class Main
         Dim cargartopografia As Boolean
         ' A topography that fails to load does not stop the reading, so the rest of the lines are
         ' still consumed in order.
-        cargartopografia = weltezo.cargarTopografia(pathrel(entradatopografia, archivo))
+        cargartopografia = weltezo.cargarTopografia(pathrel(entradatopografia, archivo), False)
         If cargartopografia Then
             panelTopografia.cargarArchivo(weltezo.darTopografia)
             PanelActual.Controls.Clear()

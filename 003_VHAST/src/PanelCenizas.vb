@@ -137,7 +137,7 @@ Public Class PanelCenizas
         For i = 0 To DataGridViewIntensidad.Rows.Count - 1
             ' Column 0 becomes X (VEI), column 1 becomes Y (column height) and column 2 becomes Z.
             ' Non-numeric cells throw on conversion.
-            pointslistvei.Add(New PointPair(DataGridViewIntensidad.Rows.Item(i).Cells(0).Value, DataGridViewIntensidad.Rows.Item(i).Cells(1).Value, DataGridViewIntensidad.Rows.Item(i).Cells(2).Value))
+            pointslistvei.Add(New PointPair(CDbl(DataGridViewIntensidad.Rows.Item(i).Cells(0).Value), CDbl(DataGridViewIntensidad.Rows.Item(i).Cells(1).Value), CDbl(DataGridViewIntensidad.Rows.Item(i).Cells(2).Value)))
 
         Next
 

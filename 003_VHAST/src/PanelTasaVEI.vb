@@ -248,22 +248,22 @@ Public Class PanelTasaVEI
     Public Sub actualizarGrafica(ByVal prod As String)
         Dim s As PointPairList = New PointPairList
 
-        If prod = FLUJOS_LAVA Then
+        If prod = Evaluador.FLUJOS_LAVA Then
             ' With fewer than two rows, the chart and the rates held by Main stay as they were.
             If DataGridViewTasaLava.Rows.Count <= 1 Then
                 Exit Sub
             End If
-        ElseIf prod = FLUJOS_PIROCLASTICOS Then
+        ElseIf prod = Evaluador.FLUJOS_PIROCLASTICOS Then
             If DataGridViewTasaPiro.Rows.Count <= 1 Then
                 Exit Sub
             End If
-        ElseIf prod = CAIDA_CENIZAS Then
+        ElseIf prod = Evaluador.CAIDA_CENIZAS Then
             If DataGridViewTasaTefra.Rows.Count <= 1 Then
                 Exit Sub
             End If
         End If
 
-        If prod = FLUJOS_LAVA Then
+        If prod = Evaluador.FLUJOS_LAVA Then
 
             Dim TASAx(), TASAy() As Double
             For i As Integer = 0 To DataGridViewTasaLava.Rows.Count - 1
@@ -294,7 +294,7 @@ Public Class PanelTasaVEI
             Me.GraphVei.AxisChange()
             Me.GraphVei.Refresh()
 
-        ElseIf prod = FLUJOS_PIROCLASTICOS Then
+        ElseIf prod = Evaluador.FLUJOS_PIROCLASTICOS Then
 
             Dim TASAx(), TASAy() As Double
             For i As Integer = 0 To DataGridViewTasaPiro.Rows.Count - 1
@@ -320,7 +320,7 @@ Public Class PanelTasaVEI
 
             '*******************************************************************************************************
 
-        ElseIf prod = CAIDA_CENIZAS Then
+        ElseIf prod = Evaluador.CAIDA_CENIZAS Then
 
 
             Dim TASAx(), TASAy() As Double
@@ -483,7 +483,7 @@ Public Class PanelTasaVEI
                 ' numArchivo.
                 FileClose()
 
-                actualizarGrafica(FLUJOS_LAVA)
+                actualizarGrafica(Evaluador.FLUJOS_LAVA)
                 ' The range table is emptied after drawing, since it did not produce the rates
                 ' just loaded.
                 DataGridViewRangosLava.Rows.Clear()
@@ -539,7 +539,7 @@ Public Class PanelTasaVEI
 
                 ' The range path overwrites the rate grid and Main's rates through
                 ' SetVEIRateFromRange.
-                actualizarGraficaRangos(FLUJOS_LAVA)
+                actualizarGraficaRangos(Evaluador.FLUJOS_LAVA)
 
             End If
 
@@ -587,7 +587,7 @@ Public Class PanelTasaVEI
             If Me.DataGridViewRangosLava.Rows.Count > 0 Then
                 ' This call is outside any Try, so an error from a short or non-numeric range
                 ' table is not caught here.
-                actualizarGraficaRangos(FLUJOS_LAVA)
+                actualizarGraficaRangos(Evaluador.FLUJOS_LAVA)
             End If
 
         End If
@@ -681,7 +681,7 @@ Public Class PanelTasaVEI
                 End While
                 FileClose()
 
-                actualizarGrafica(FLUJOS_PIROCLASTICOS)
+                actualizarGrafica(Evaluador.FLUJOS_PIROCLASTICOS)
                 DataGridViewRangosPiro.Rows.Clear()
 
             End If
@@ -714,7 +714,7 @@ Public Class PanelTasaVEI
                 End While
                 FileClose()
 
-                actualizarGrafica(CAIDA_CENIZAS)
+                actualizarGrafica(Evaluador.CAIDA_CENIZAS)
                 DataGridViewRangosTefra.Rows.Clear()
 
             End If
@@ -751,7 +751,7 @@ Public Class PanelTasaVEI
         Else
             ToolStripButtonRangosPiro.Enabled = True
             If Me.DataGridViewRangosPiro.Rows.Count > 0 Then
-                actualizarGraficaRangos(FLUJOS_PIROCLASTICOS)
+                actualizarGraficaRangos(Evaluador.FLUJOS_PIROCLASTICOS)
             End If
 
         End If
@@ -779,7 +779,7 @@ Public Class PanelTasaVEI
                 End While
                 FileClose()
 
-                actualizarGraficaRangos(FLUJOS_PIROCLASTICOS)
+                actualizarGraficaRangos(Evaluador.FLUJOS_PIROCLASTICOS)
 
             End If
 
@@ -812,7 +812,7 @@ Public Class PanelTasaVEI
                 End While
                 FileClose()
 
-                actualizarGraficaRangos(CAIDA_CENIZAS)
+                actualizarGraficaRangos(Evaluador.CAIDA_CENIZAS)
 
             End If
 

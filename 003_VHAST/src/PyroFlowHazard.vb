@@ -36,7 +36,7 @@ Public Class PyroFlowHazard
         End Get
     End Property
 
-    Private ReadOnly Property Field(ByVal FieldID As Integer) As Double Implements IProducto.Item
+    Private ReadOnly Property Field(ByVal FieldID As Integer) As Double Implements IProducto.FieldFrequency
         Get
             Return 1
         End Get

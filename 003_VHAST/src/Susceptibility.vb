@@ -90,7 +90,7 @@ Public Class Susceptibility
                     ' The distance is in the grid's coordinate units. Each vent's z goes to the
                     ' PDF as its second argument.
                     lamb = Math.Sqrt((x - vent(others).x) ^ 2 + (y - vent(others).y) ^ 2)
-                    r = r + PDF.get_PDF(lamb, vent(others).z, 0.0, tipo)
+                    r = r + PDF.PDF(lamb, vent(others).z, 0.0, tipo)
                 Next
 
                 If r <> 0.0 Then

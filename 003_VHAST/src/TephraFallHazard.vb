@@ -101,7 +101,7 @@ Public Class TephraFallHazard
         End Get
     End Property
 
-    Private ReadOnly Property Item(ByVal FieldID As Integer) As Double Implements IProducto.Item
+    Private ReadOnly Property Item(ByVal FieldID As Integer) As Double Implements IProducto.FieldFrequency
         Get
             ' Returns the frequency of the field selected by SetFieldID or correrAnalisis.
             Return WindField(CurrentFieldID).Frequency

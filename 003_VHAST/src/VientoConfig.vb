@@ -120,7 +120,7 @@ Public Class VientoConfig
         End If
 
         For Each wf As WindField In Me.WindFields
-            Dim row() As Object = {wf.Name, wf.Item(Me.CurrentHeightIndex)}
+            Dim row() As Object = {wf.Name, wf.Velocidad(Me.CurrentHeightIndex)}
             Me.DataGridViewVel.Rows.Add(row)
         Next
 
@@ -136,8 +136,8 @@ Public Class VientoConfig
             For i As Integer = 0 To UBound(Velx)
                 ' Sin goes on x and Cos on y, so 0 rad plots along the north (Y) axis and PI/2
                 ' along east (X). For example, speed 10 at 90 degrees plots at (10, 0).
-                Velx(i) = Me.WindFields(i).Item(Me.CurrentHeightIndex) * Math.Sin(Me.WindFields(i).Direction)
-                Vely(i) = Me.WindFields(i).Item(Me.CurrentHeightIndex) * Math.Cos(Me.WindFields(i).Direction)
+                Velx(i) = Me.WindFields(i).Velocidad(Me.CurrentHeightIndex) * Math.Sin(Me.WindFields(i).Direction)
+                Vely(i) = Me.WindFields(i).Velocidad(Me.CurrentHeightIndex) * Math.Cos(Me.WindFields(i).Direction)
             Next
             Me.ZedGraphControlRosa.GraphPane.CurveList.Clear()
             Me.ZedGraphControlRosa.GraphPane.AddCurve("1", Velx, Vely, Drawing.Color.Blue, ZedGraph.SymbolType.Square)
@@ -153,7 +153,7 @@ Public Class VientoConfig
             Dim yval(Me.NH) As Double
 
             For i As Integer = 0 To UBound(xval)
-                xval(i) = Me.WindFields(Me.CurrentDirectionIndex).Item(i)
+                xval(i) = Me.WindFields(Me.CurrentDirectionIndex).Velocidad(i)
                 yval(i) = Me.Altura(i)
             Next
 
@@ -250,7 +250,7 @@ Public Class VientoConfig
         Select Case e.ColumnIndex
             Case 1
                 ' Only column 1 holds a speed. It is stored for the height currently selected.
-                Me.WindFields(e.RowIndex).Item(Me.CurrentHeightIndex) = Me.DataGridViewVel.Item(e.ColumnIndex, e.RowIndex).Value
+                Me.WindFields(e.RowIndex).Velocidad(Me.CurrentHeightIndex) = Me.DataGridViewVel.Item(e.ColumnIndex, e.RowIndex).Value
             Case Else
                 Exit Sub
         End Select
