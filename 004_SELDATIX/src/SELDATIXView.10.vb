@@ -142,66 +142,66 @@ Partial Public Class SELDATIXView
                         Content(NumRan / 2) = True
                         Exp = ColDist.Libre
 
-                    Case ColDist.Amarillo_Al_Rojo
+                    Case ColDist.Amarillo_Blanco
                         Brochas(NumRan).Color = Color.FromArgb(255, 255, 0)
 
                         Brochas(0).Color = Color.FromArgb(255, 255, 255)
                         Content(NumRan) = True
                         Content(0) = True
 
-                    Case ColDist.Azul_Al_Blanco
+                    Case ColDist.Azul_Blanco
                         Brochas(NumRan).Color = Color.FromArgb(0, 0, 255)
                         Brochas(0).Color = Color.FromArgb(255, 255, 255)
                         Content(NumRan) = True
                         Content(0) = True
 
-                    Case ColDist.Gris_Al_Blanco
+                    Case ColDist.Gris_Blanco
                         Brochas(NumRan).Color = Color.FromArgb(127, 127, 127)
                         Brochas(0).Color = Color.FromArgb(255, 255, 255)
                         Content(NumRan) = True
                         Content(0) = True
 
-                    Case ColDist.Rojo_Al_Blanco
+                    Case ColDist.Rojo_Blanco
                         Brochas(NumRan).Color = Color.FromArgb(255, 0, 0)
                         Brochas(0).Color = Color.FromArgb(255, 255, 255)
                         Content(NumRan) = True
                         Content(0) = True
 
-                    Case ColDist.Verde_Al_Blanco
+                    Case ColDist.Verde_Blanco
                         Brochas(NumRan).Color = Color.FromArgb(0, 255, 0)
                         Brochas(0).Color = Color.FromArgb(255, 255, 255)
                         Content(NumRan) = True
                         Content(0) = True
 
-                    Case ColDist.Rojo_A_Azul
+                    Case ColDist.Rojo_Azul
                         Brochas(NumRan).Color = Color.FromArgb(255, 0, 0)
                         Brochas(0).Color = Color.FromArgb(0, 0, 255)
                         Content(NumRan) = True
                         Content(0) = True
 
-                    Case ColDist.Amarillo_A_Rojo
+                    Case ColDist.Amarillo_Rojo
                         Brochas(NumRan).Color = Color.FromArgb(255, 255, 0)
                         Brochas(0).Color = Color.FromArgb(255, 0, 0)
                         Content(NumRan) = True
                         Content(0) = True
-                    Case ColDist.Verde_A_Rojo
+                    Case ColDist.Verde_Rojo
                         Brochas(NumRan).Color = Color.FromArgb(0, 255, 0)
                         Brochas(0).Color = Color.FromArgb(255, 0, 0)
                         Content(NumRan) = True
                         Content(0) = True
 
-                    Case ColDist.Amarillo_A_Verde
+                    Case ColDist.Verde_Amarillo
                         Brochas(NumRan).Color = Color.FromArgb(255, 255, 0)
                         Brochas(0).Color = Color.FromArgb(0, 255, 0)
                         Content(NumRan) = True
                         Content(0) = True
-                    Case ColDist.Azul_A_Amarillo
+                    Case ColDist.Amarillo_Azul
                         Brochas(NumRan).Color = Color.FromArgb(0, 0, 255)
                         Brochas(0).Color = Color.FromArgb(255, 255, 0)
                         Content(NumRan) = True
                         Content(0) = True
 
-                    Case ColDist.Azul_A_Verde
+                    Case ColDist.Verde_Azul
                         Brochas(NumRan).Color = Color.FromArgb(0, 0, 255)
                         Brochas(0).Color = Color.FromArgb(0, 255, 0)
                         Content(NumRan) = True

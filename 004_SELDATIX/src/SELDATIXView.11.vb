@@ -466,7 +466,7 @@ Partial Public Class SELDATIXView
                 ' what is drawn.
                 Call Me.AplicarDatos(True)
                 BoolSaveUndo = True
-                If Me.EsVis = True Then Call Redibujar(True, True, True)
+                If Me.EsVis = True Then Call SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
 
@@ -671,7 +671,7 @@ Partial Public Class SELDATIXView
                     AZ = Nothing
                     ' Only this branch records undo and redraws.
                     BoolSaveUndo = True
-                    If Me.EsVis = True Then Redibujar(True, True, True)
+                    If Me.EsVis = True Then SELDATIXView.Redibujar(True, True, True)
                 End If
             End Set
         End Property
@@ -695,7 +695,7 @@ Partial Public Class SELDATIXView
                 Me.VerID = Value
                 CamCONF = True
                 BoolSaveUndo = True
-                If EsVis = True Then Call Redibujar(True, True, True)
+                If EsVis = True Then Call SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
         ''' <summary>
@@ -717,7 +717,7 @@ Partial Public Class SELDATIXView
                 ' Data is reapplied before the redraw so tag text reflects the new setting.
                 Call Me.AplicarDatos(True)
                 BoolSaveUndo = True
-                If EsVis = True Then Call Redibujar(True, True, True)
+                If EsVis = True Then Call SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
         ''' <summary>
@@ -784,7 +784,7 @@ Partial Public Class SELDATIXView
                 ' The data is reapplied so centres come from the new field before redrawing.
                 Call Me.AplicarDatos(True)
                 BoolSaveUndo = True
-                If EsVis = True Then Call Redibujar(True, True, True)
+                If EsVis = True Then Call SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
         'Esta propiedad se parece a la propiedad Dibujar_ID,
@@ -833,7 +833,7 @@ Partial Public Class SELDATIXView
                 Next
                 Call Me.AplicarDatos(True)
                 BoolSaveUndo = True
-                If EsVis = True Then Call Redibujar(True, True, True)
+                If EsVis = True Then Call SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
     End Class

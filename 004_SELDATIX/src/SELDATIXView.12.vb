@@ -69,7 +69,7 @@ Partial Public Class SELDATIXView
                 ' is visible.
                 AplicarDatos(True)
                 SELDATIXView.BoolSaveUndo = True
-                If EsVis Then Redibujar(True, True, True)
+                If EsVis Then SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
         ''' <summary>
@@ -114,7 +114,7 @@ Partial Public Class SELDATIXView
                 End If
                 AplicarDatos(True)
                 SELDATIXView.BoolSaveUndo = True
-                If EsVis Then Redibujar(True, True, True)
+                If EsVis Then SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
         ''' <summary>
@@ -153,7 +153,7 @@ Partial Public Class SELDATIXView
                 If IDCampoBorde >= 0 Then IDCampoColor = -1
                 AplicarDatos(True)
                 SELDATIXView.BoolSaveUndo = True
-                If EsVis Then Redibujar(True, True, True)
+                If EsVis Then SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
         ''' <summary>
@@ -196,7 +196,7 @@ Partial Public Class SELDATIXView
                 If IDCampoColor >= 0 Then IDCampoBorde = -1
                 AplicarDatos(True)
                 SELDATIXView.BoolSaveUndo = True
-                If EsVis Then Redibujar(True, True, True)
+                If EsVis Then SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
         ''' <summary>
@@ -332,7 +332,7 @@ Partial Public Class SELDATIXView
                 SELDATIXView.BoolSaveUndo = True
                 ' Any integer is accepted without range checks, and the map is redrawn only while
                 ' the layer is visible.
-                If EsVis Then Redibujar(True, True, True)
+                If EsVis Then SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
         ''' <summary>
@@ -362,7 +362,7 @@ Partial Public Class SELDATIXView
                 PalESC.CapaAsociada = Me
                 PalESC.ExpRan()
                 SELDATIXView.BoolSaveUndo = True
-                If EsVis Then Redibujar(True, True, True)
+                If EsVis Then SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
         ''' <summary>
@@ -391,7 +391,7 @@ Partial Public Class SELDATIXView
 
                 CamCONF = True
                 SELDATIXView.BoolSaveUndo = True
-                If EsVis Then Redibujar(True, True, True)
+                If EsVis Then SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
         ''' <summary>
@@ -416,7 +416,7 @@ Partial Public Class SELDATIXView
                 SELDATIXView.BoolSaveUndo = True
                 ' This redraw happens whether or not the layer is visible, unlike most setters
                 ' here.
-                Redibujar(True, True, True)
+                SELDATIXView.Redibujar(True, True, True)
                 ' The aerial view receives the current drawing area converted to map coordinates:
                 ' 0 to AnchoGraf across and AltoGraf to 0 down.
                 If Not IsNothing(SELDATIXView.VistaAerea) Then SELDATIXView.VistaAerea.DibAreaVis(Dib2GeoX(0), Dib2GeoY(SELDATIXView.AltoGraf), Dib2GeoX(SELDATIXView.AnchoGraf), Dib2GeoY(0), False)
@@ -502,7 +502,7 @@ Partial Public Class SELDATIXView
                 End If
                 SELDATIXView.BoolSaveUndo = True
                 If EsVis Then
-                    Redibujar(True, True, True)
+                    SELDATIXView.Redibujar(True, True, True)
                     ' DoEvents processes pending window messages, including paints, before the
                     ' aerial view is updated.
                     Application.DoEvents()
@@ -528,7 +528,7 @@ Partial Public Class SELDATIXView
                 CapLap.Color = Valor
                 SELDATIXView.BoolSaveUndo = True
                 ' The redraw here does not depend on visibility.
-                Redibujar(True, True, True)
+                SELDATIXView.Redibujar(True, True, True)
                 Application.DoEvents()
                 If Not IsNothing(SELDATIXView.VistaAerea) Then SELDATIXView.VistaAerea.DibAreaVis(Dib2GeoX(0), Dib2GeoY(SELDATIXView.AltoGraf), Dib2GeoX(SELDATIXView.AnchoGraf), Dib2GeoY(0), False)
             End Set
@@ -562,7 +562,7 @@ Partial Public Class SELDATIXView
                 Fotos = ArcFot
                 SELDATIXView.BoolSaveUndo = True
                 If EsVis Then
-                    Redibujar(True, True, True)
+                    SELDATIXView.Redibujar(True, True, True)
                     Application.DoEvents()
                 End If
                 If Not IsNothing(SELDATIXView.VistaAerea) Then _
@@ -587,7 +587,7 @@ Partial Public Class SELDATIXView
                 ColTexto = Valor
                 SELDATIXView.BoolSaveUndo = True
                 If EsVis Then
-                    Redibujar(True, True, True)
+                    SELDATIXView.Redibujar(True, True, True)
                     Application.DoEvents()
                 End If
             End Set
@@ -614,7 +614,7 @@ Partial Public Class SELDATIXView
                 Sol.Color = Valor
                 SELDATIXView.BoolSaveUndo = True
                 If EsVis Then
-                    Redibujar(True, True, True)
+                    SELDATIXView.Redibujar(True, True, True)
                     Application.DoEvents()
                 End If
             End Set
@@ -644,7 +644,7 @@ Partial Public Class SELDATIXView
                 Next
                 CamCONF = True
                 SELDATIXView.BoolSaveUndo = True
-                If EsVis Then Redibujar(True, True, True)
+                If EsVis Then SELDATIXView.Redibujar(True, True, True)
             End Set
         End Property
         ''' <summary>

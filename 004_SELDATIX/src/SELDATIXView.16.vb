@@ -611,13 +611,13 @@ Partial Public Class SELDATIXView
                     ' leaves Cerrada False.
                     TipSha = ShapAso.MaxMinSHAPE(IdPOL, PMax, PMin, ContPun)
                     Select Case TipSha
-                        Case clsShapeFile.TipoShape.TPOLY_LINEA : Cerrada = False
-                        Case clsShapeFile.TipoShape.TPOLY_POLY : Cerrada = True
-                        Case clsShapeFile.TipoShape.TPOLY_LINEA_M : Cerrada = False
-                        Case clsShapeFile.TipoShape.TPOLY_POLY_M : Cerrada = True
-                        Case clsShapeFile.TipoShape.TPOLY_LINEA_MZ : Cerrada = False
-                        Case clsShapeFile.TipoShape.TPOLY_POLY_MZ : Cerrada = True
-                        Case clsShapeFile.TipoShape.TMULTIPOINT : Cerrada = True
+                        Case clsShapeFile.TipoShape.PolyLine : Cerrada = False
+                        Case clsShapeFile.TipoShape.Polygon : Cerrada = True
+                        Case clsShapeFile.TipoShape.PolyLineM : Cerrada = False
+                        Case clsShapeFile.TipoShape.PolygonM : Cerrada = True
+                        Case clsShapeFile.TipoShape.PolyLineZ : Cerrada = False
+                        Case clsShapeFile.TipoShape.PolygonZ : Cerrada = True
+                        Case clsShapeFile.TipoShape.MultiPoint : Cerrada = True
                     End Select
                     LMaxY = PMax.Y : LMaxX = PMax.X : LMinY = PMin.Y : LMinX = PMin.X
                 End If
@@ -641,13 +641,13 @@ Partial Public Class SELDATIXView
                 ShapAso = Cap.ShapeAsoc
                 TipSha = Tipo
                 Select Case TipSha
-                    Case clsShapeFile.TipoShape.TPOLY_LINEA : Cerrada = False
-                    Case clsShapeFile.TipoShape.TPOLY_POLY : Cerrada = True
-                    Case clsShapeFile.TipoShape.TPOLY_LINEA_M : Cerrada = False
-                    Case clsShapeFile.TipoShape.TPOLY_POLY_M : Cerrada = True
-                    Case clsShapeFile.TipoShape.TPOLY_LINEA_MZ : Cerrada = False
-                    Case clsShapeFile.TipoShape.TPOLY_POLY_MZ : Cerrada = True
-                    Case clsShapeFile.TipoShape.TMULTIPOINT : Cerrada = True
+                    Case clsShapeFile.TipoShape.PolyLine : Cerrada = False
+                    Case clsShapeFile.TipoShape.Polygon : Cerrada = True
+                    Case clsShapeFile.TipoShape.PolyLineM : Cerrada = False
+                    Case clsShapeFile.TipoShape.PolygonM : Cerrada = True
+                    Case clsShapeFile.TipoShape.PolyLineZ : Cerrada = False
+                    Case clsShapeFile.TipoShape.PolygonZ : Cerrada = True
+                    Case clsShapeFile.TipoShape.MultiPoint : Cerrada = True
                 End Select
                 LMaxY = MaxY : LMaxX = MaxX : LMinY = MinY : LMinX = MinX
             End Sub

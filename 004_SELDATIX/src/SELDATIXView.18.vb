@@ -232,17 +232,17 @@ NOTAS:
                     If Alturas(Indice) < 2 Then Continue For
                     Select Case TipRan
                         Case TipoEscala.Circulos : PolRegular(Poligono, 360, Alturas(Indice) / 2)
-                        Case TipoEscala.Cruz : PolCruz(Poligono, Alturas(Indice))
-                        Case TipoEscala.Cuadrado : PolRegular(Poligono, 4, Alturas(Indice) / 2)
-                        Case TipoEscala.Flecha
+                        Case TipoEscala.Cruces : PolCruz(Poligono, Alturas(Indice))
+                        Case TipoEscala.Cuadrados : PolRegular(Poligono, 4, Alturas(Indice) / 2)
+                        Case TipoEscala.Flechas
                             PolFlecha(Poligono, Alturas(Indice))
                             ' Rotation is about (0,0) and must stay before MoverPOL places the
                             ' shape at (D1, Y).
                             RotarPOL(Poligono, New PointF(0, 0), Math.PI / 3)
-                        Case TipoEscala.Triángulo
+                        Case TipoEscala.Triangulos
                             PolRegular(Poligono, 3, Alturas(Indice) / 2)
                             RotarPOL(Poligono, New PointF(0, 0), Math.PI)
-                        Case TipoEscala.Estrella
+                        Case TipoEscala.Pentagono
                             PolRegular(Poligono, 5, Alturas(Indice) / 2)
                             RotarPOL(Poligono, New PointF(0, 0), Math.PI)
                     End Select

@@ -34,15 +34,15 @@ Partial Public Class SELDATIXView
             Select Case ComAct
                 Case Comandos.Seleccion
                     mnuModSel.Checked = True
-                Case Comandos.MoverVentana
+                Case Comandos.MoverVenta
                     mnuMovVent.Checked = True
-                Case Comandos.CrearNuevoGrafico
+                Case Comandos.Ninguno
                     mnuModGraf.Checked = True
                 Case Comandos.ZoomVentana
                     mnuVen.Checked = True
                 Case Comandos.ZoomDinamico
                     mnuDin.Checked = True
-                Case Comandos.MedirDistancias
+                Case Comandos.MedirDistancia
                     mnuMedirDis.Checked = True
             End Select
             cmsMenuComandos.Show(Me, New Point(LastMousePosX + 24, LastMousePosY + 24))
@@ -102,7 +102,7 @@ Partial Public Class SELDATIXView
         If ComAct = Comandos.Ninguno Then RefrescarVentana(PosX, PosY)
         RaiseEvent ChangeMouse(CSng(Dib2GeoX(LastMousePosX)), CSng(Dib2GeoY(LastMousePosY)), teclas)
         Select Case ComAct
-            Case Comandos.MedirDistancias
+            Case Comandos.MedirDistancia
                 If XBase <> -1 And YBase <> -1 And Mouse.Button = MouseButtons.Left Then
                     DibujarDistancia()
                 End If
@@ -110,7 +110,7 @@ Partial Public Class SELDATIXView
                 If XBase <> -1 And YBase <> -1 And Mouse.Button = MouseButtons.Left Then
                     DibujarVentana()
                 End If
-            Case Comandos.MoverVentana
+            Case Comandos.MoverVenta
                 If XBase <> -1 And YBase <> -1 And Mouse.Button = MouseButtons.Left Then
                     Graficos.Clear(pbAreaGraf.BackColor)
                     If Not ImaResp Is Nothing Then
@@ -167,7 +167,7 @@ Partial Public Class SELDATIXView
         If EnVisDinamica Then Exit Sub
         ApagarMensaje()
         Select Case ComAct
-            Case Comandos.MedirDistancias
+            Case Comandos.MedirDistancia
                 If Mouse.Button = MouseButtons.Left Then
                     XBase = Mouse.X
                     YBase = Mouse.Y
@@ -184,7 +184,7 @@ Partial Public Class SELDATIXView
                     pbAreaGraf.Cursor = CurZoom2
                     EnVisDinamica = False
                 End If
-            Case Comandos.MoverVentana
+            Case Comandos.MoverVenta
                 If Mouse.Button = MouseButtons.Left Then
                     XBase = Mouse.X
                     YBase = Mouse.Y
@@ -224,7 +224,7 @@ Partial Public Class SELDATIXView
         End If
         Dim NuevaVent As Boolean
         Select Case ComAct
-            Case Comandos.MedirDistancias
+            Case Comandos.MedirDistancia
             Case Comandos.ZoomVentana
                 If Mouse.Button = MouseButtons.Left Then
                     Dim Val3, Val4 As PointF
@@ -263,7 +263,7 @@ Partial Public Class SELDATIXView
                     tmEvenRed.Enabled = True
                     tmEvenRed.Start()
                 End If
-            Case Comandos.MoverVentana
+            Case Comandos.MoverVenta
                 If Mouse.Button = MouseButtons.Left Then
                     pbAreaGraf.Cursor = MovVen
                     If YBase <> -1 And XBase <> -1 Then

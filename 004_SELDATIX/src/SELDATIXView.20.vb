@@ -15,7 +15,6 @@ Partial Public Class SELDATIXView
 
 
 #Region "Declaraciones"
-        Public Const Tipo As TipoDato = SELDATIXView.TipoDato.Grilla
 
 
 #End Region
@@ -305,7 +304,7 @@ Partial Public Class SELDATIXView
                     GrillPal.Paleta(Ite) = ColorAc
                 Next
                 BoolSaveUndo = True
-                Redibujar(True, True, True)
+                SELDATIXView.Redibujar(True, True, True)
                 ' Processes pending window messages so the redraw shows before the setter returns.
                 Application.DoEvents()
 
@@ -518,7 +517,7 @@ Partial Public Class SELDATIXView
                 VistaRef = NuevaVistaRef
                 BoolSaveUndo = True
                 ' The reference-view setting is stored before the redraw so the redraw uses it.
-                Redibujar(True, True, True)
+                SELDATIXView.Redibujar(True, True, True)
                 CamCONF = True
 
             End Set
@@ -668,10 +667,10 @@ Partial Public Class SELDATIXView
                     CapIso.CapPoliLineas.Clear()
                     ' Clearing the polylines alone does not update the map, so a full redraw
                     ' follows.
-                    Redibujar(True, True, True)
+                    SELDATIXView.Redibujar(True, True, True)
                 Else
                     RecalISOlineas()
-                    Redibujar(True, True, True)
+                    SELDATIXView.Redibujar(True, True, True)
                 End If
 
                 CamCONF = True
@@ -697,7 +696,7 @@ Partial Public Class SELDATIXView
                 BoolSaveUndo = True
                 ' The contours are recomputed so their labels use the new format, then redrawn.
                 RecalISOlineas()
-                Redibujar(True, True, True)
+                SELDATIXView.Redibujar(True, True, True)
                 CamCONF = True
             End Set
         End Property
@@ -721,7 +720,7 @@ Partial Public Class SELDATIXView
                 BoolSaveUndo = True
                 ' Restores the saved state rather than True.
                 ActivarREDIB = ActRed
-                Redibujar(True, True, True)
+                SELDATIXView.Redibujar(True, True, True)
                 CamCONF = True
 
             End Set

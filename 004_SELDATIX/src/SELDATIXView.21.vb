@@ -184,7 +184,7 @@ Partial Public Class SELDATIXView
             Set(ByVal value As Integer)
                 CapIso.Lapiz.Width = value
                 BoolSaveUndo = True
-                Redibujar(True, True, True)
+                SELDATIXView.Redibujar(True, True, True)
                 CamCONF = True
             End Set
         End Property
@@ -203,7 +203,7 @@ Partial Public Class SELDATIXView
                 CapIso.Fuente = value
                 BoolSaveUndo = True
                 ActivarREDIB = ActivarRedibBACK
-                Redibujar(True, True, True)
+                SELDATIXView.Redibujar(True, True, True)
                 CamCONF = True
             End Set
         End Property

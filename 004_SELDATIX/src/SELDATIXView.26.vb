@@ -300,6 +300,8 @@ fin:        ControlBase.Cursor = System.Windows.Forms.Cursors.Default
         MoverVenta
         MoverBotCentral
         MedirDistancia
+        ModifInfo
+        EditarPuntosMouse
     End Enum
 
     Public Enum TipoEscala
@@ -358,6 +360,8 @@ fin:        ControlBase.Cursor = System.Windows.Forms.Cursors.Default
         Amarillo_Rojo
         Verde_Rojo
         Verde_Amarillo
+        BipolarAlt
+        BipolarColAlt
     End Enum
 
     Public Enum TipoPaleta
@@ -367,6 +371,8 @@ fin:        ControlBase.Cursor = System.Windows.Forms.Cursors.Default
         Lineal_Máximo_Mínimo
         Exponencial_Creciente
         Exponencial_Decreciente
+        Logaritmica_Máximo_Mínimo
+        Logaritmica_balanceada_Máximo_Mínimo
     End Enum
 
     Public Enum TipoSelección

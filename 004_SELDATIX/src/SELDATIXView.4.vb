@@ -540,15 +540,15 @@ LOCALERROR:
 		Me.Cursor = Cursors.Default
 		' Commands not listed leave the picture box cursor as it was.
 		Select Case ComAct
-			Case Comandos.Mover
+			Case Comandos.MoverVenta
 				pbAreaGraf.Cursor = MovVen
-			Case Comandos.Zoom
+			Case Comandos.ZoomVentana
 				pbAreaGraf.Cursor = CurZoom
-			Case Comandos.Identificar
+			Case Comandos.ModifInfo
 				pbAreaGraf.Cursor = Cursors.Hand
-			Case Comandos.MedirRuta
+			Case Comandos.MedirDistancia
 				pbAreaGraf.Cursor = Cursors.Cross
-			Case Comandos.Nada
+			Case Comandos.Ninguno
 				pbAreaGraf.Cursor = CurVacio
 		End Select
 	End Sub

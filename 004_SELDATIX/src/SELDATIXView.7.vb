@@ -212,11 +212,11 @@ Partial Public Class SELDATIXView
         ' Static keeps the time of the last refresh across calls.
         Static Lapso As Single
 
-        If Timer - Lapso > 1 Or RedAhora Then
+        If Microsoft.VisualBasic.DateAndTime.Timer - Lapso > 1 Or RedAhora Then
             AreaPlano.Refresh()
             System.Windows.Forms.Application.DoEvents()
 
-            Lapso = CSng(Timer)
+            Lapso = CSng(Microsoft.VisualBasic.DateAndTime.Timer)
         End If
     End Sub
 
@@ -646,7 +646,7 @@ Partial Public Class SELDATIXView
 
             Select Case value
 
-                Case Comandos.ZoomAmpliar
+                Case Comandos.ZoomMas
 
                     ' Zooms in around the current centre. With a width of 100, X0 moves in by 10
                     ' and the new width is 80.
@@ -659,7 +659,7 @@ Partial Public Class SELDATIXView
                     ' The zoom cases do not set ComAct, so the active tool stays as it was.
                     VentVal = True
 
-                Case Comandos.ZoomReducir
+                Case Comandos.ZoomMenos
 
                     ' Zooms out around the centre. With a width of 100, X0 moves out by 10 and the
                     ' new width is 120.
@@ -671,7 +671,7 @@ Partial Public Class SELDATIXView
                     CentrarVentana(X0, Y0, A1 * FactAmp, A2 * FactAmp)
                     VentVal = True
 
-                Case Comandos.PanDesplazar
+                Case Comandos.MoverVenta
 
                     pbAreaGraf.Cursor = MovVen
 
@@ -689,7 +689,7 @@ Partial Public Class SELDATIXView
 
 
 
-                Case Comandos.ZoomCuadro
+                Case Comandos.ZoomVentana, Comandos.ZoomDinamico
 
                     pbAreaGraf.Cursor = CurZoom
                     Graficos.Clear(pbAreaGraf.BackColor)
@@ -713,7 +713,7 @@ Partial Public Class SELDATIXView
                     ' Only the info tool starts tmEvenInfo.
                     tmEvenInfo.Enabled = True
 
-                Case Comandos.EditarPuntosMouse
+                Case Comandos.EditarPuntosMouse, Comandos.MedirDistancia
 
                     pbAreaGraf.Cursor = Cursors.Cross
                     Graficos.Clear(pbAreaGraf.BackColor)
@@ -737,7 +737,7 @@ Partial Public Class SELDATIXView
                     pbAreaGraf.Refresh()
                     ComAct = value
 
-                Case Comandos.VerTodo
+                Case Comandos.ZoomExtender
 
                     ' The extent starts at +/- infinity, so the first visible item always sets it.
                     ' HayAlgo records whether any item did.
@@ -778,7 +778,7 @@ Partial Public Class SELDATIXView
                     End If
 
 
-                Case Comandos.Vacio
+                Case Comandos.Ninguno
 
                     pbAreaGraf.Cursor = CurVacio
 

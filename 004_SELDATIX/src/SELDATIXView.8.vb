@@ -417,7 +417,7 @@ Partial Public Class SELDATIXView
             ' Moves over the coordinate strip are ignored.
             If Mouse.Y > AltGraf Then Exit Sub
             Select Case ComAer
-                Case ComandosAerea.MoverVentana
+                Case ComandosAerea.MoverVenta
                     If Mouse.Button = Windows.Forms.MouseButtons.Left And _
                             PosIniX >= 0 And PosIniY >= 0 Then
                         MinimaX = Dib2GeoX(0)
@@ -435,7 +435,7 @@ Partial Public Class SELDATIXView
                         'Dibujando área de visualización actual
                         DibAreaVis(MinimaX, MinimaY, MaximaX, MaximaY)
                     End If
-                Case ComandosAerea.RecuadroCentrado
+                Case ComandosAerea.ZoomVentana
                     If Mouse.Button = Windows.Forms.MouseButtons.Left And _
                               PosIniX >= 0 And PosIniY >= 0 Then
                         ' Corners are ordered whatever the drag direction. A smaller pixel Y is a
@@ -487,13 +487,13 @@ Partial Public Class SELDATIXView
             Dim NomArc As String
             Dim i As Integer
             Select Case ComAer
-                Case ComandosAerea.MoverVentana
+                Case ComandosAerea.MoverVenta
                     ControlGraf.Cursor = MovVen2
                     If Mouse.Button = Windows.Forms.MouseButtons.Left Then
                         PosIniX = Mouse.X
                         PosIniY = Mouse.Y
                     End If
-                Case ComandosAerea.RecuadroCentrado, ComandosAerea.RecuadroNoCentrado
+                Case ComandosAerea.ZoomVentana, ComandosAerea.PuntoVisual
                     ControlGraf.Cursor = Cursors.Cross
                     If Mouse.Button = Windows.Forms.MouseButtons.Left Then
                         PosIniX = Mouse.X

@@ -157,9 +157,7 @@ Partial Public Class SELDATIXView
 
 #Region "COMPONENTES"
 
-	Private Property ScrollVer As System.Windows.Forms.VScrollBar ' Scroll Vertical
 
-	Private Property ScrollHor As System.Windows.Forms.HScrollBar ' Scroll Horizontal
 
 	Private WithEvents cmsMenuComandos As System.Windows.Forms.ContextMenuStrip
 

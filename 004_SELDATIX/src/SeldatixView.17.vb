@@ -29,12 +29,7 @@ Partial Class SELDATIXView
         'Clase capa de tipo Linea
         Partial Class PoliLinea
 #Region "Variables Globales"
-            Private Sel As TipoSelección        'Tipo de seleccion
-            Private Cerrada As Boolean
             'Datos de la Linea/Poligono
-            Public Tag As String                'Identificacion del poligono
-            Private Vis As Boolean              'Visible
-            Private RelY As Single        'Relativa de los puntos con respecto a la coordenada geografica
 #End Region
 
             'Borrar un Punto

@@ -312,15 +312,15 @@ Public Class clsAMEFile
         hilo = New System.Threading.Thread(AddressOf Leyendo)
         hilo.Priority = System.Threading.ThreadPriority.Normal
         hilo.Start()
-        Ti = Timer
+        Ti = Microsoft.VisualBasic.DateAndTime.Timer
         ' Waits on this thread until Leyendo sets LecFin, raising Avance every half second with a
         ' value that climbs by 0.1 and wraps back to 0 after 1. It is a sign of activity, not real
         ' progress.
         While Not LecFin
-            If Timer - Ti > 0.5 Then
+            If Microsoft.VisualBasic.DateAndTime.Timer - Ti > 0.5 Then
                 Porc = Porc + 0.1
                 If Porc > 1 Then Porc = 0
-                Ti = Timer
+                Ti = Microsoft.VisualBasic.DateAndTime.Timer
                 RaiseEvent Avance(Porc)
             End If
         End While
@@ -332,7 +332,7 @@ Public Class clsAMEFile
         ' Checks the file again after the background open, before scanning every header.
         If Not ArchivoExiste(Archivo) Then Return Retorno
 
-        Ti = Timer
+        Ti = Microsoft.VisualBasic.DateAndTime.Timer
         Dim TE As Single = Ti
         For J2 = 0 To CType(ObjHaz, WELTEZO.HazardGrid.IAMEGeneral).NumScenarios - 1
             CType(ObjHaz, WELTEZO.HazardGrid.IAMEGeneral).ReadScenario(J2 + 1)
@@ -343,8 +343,8 @@ Public Class clsAMEFile
                     If SubGrilla.Zhi > MaxAME Then MaxAME = SubGrilla.Zhi
                 Next J4
             Next J3
-            If Timer - Ti > 0.5 Then
-                Ti = Timer
+            If Microsoft.VisualBasic.DateAndTime.Timer - Ti > 0.5 Then
+                Ti = Microsoft.VisualBasic.DateAndTime.Timer
                 ' Keeps the window responsive during a long scan.
                 Application.DoEvents()
                 ' Fraction of scenarios scanned. For example, 20 of 80 gives 0.25.
@@ -354,9 +354,9 @@ Public Class clsAMEFile
             ' After each 10 seconds of scanning, skips ahead by (NumScenarios - 1) / 8 scenarios,
             ' so the range may come from a sample. With 81 scenarios J2 jumps by 10, plus 1 from
             ' Next.
-            If Timer - TE > 10 Then
+            If Microsoft.VisualBasic.DateAndTime.Timer - TE > 10 Then
                 J2 = CInt(J2 + (CType(ObjHaz, WELTEZO.HazardGrid.IAMEGeneral).NumScenarios - 1) / 8)
-                TE = Timer
+                TE = Microsoft.VisualBasic.DateAndTime.Timer
             End If
         Next J2
 

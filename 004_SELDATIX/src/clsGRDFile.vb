@@ -401,19 +401,19 @@ Public Class clsGRDFile
 
         t.Start()
 
-        Mitad = Timer
+        Mitad = Microsoft.VisualBasic.DateAndTime.Timer
 
         ' Busy wait; Avance climbs by 0.1 every half second and wraps to 0 past 1, so it shows
         ' activity, not real progress.
         Do While LecFin = False
-            If Timer - Mitad > 0.5 Then
+            If Microsoft.VisualBasic.DateAndTime.Timer - Mitad > 0.5 Then
                 TAvan += 0.1
 
                 If TAvan > 1 Then
                     TAvan = 0
                 End If
 
-                Mitad = Timer
+                Mitad = Microsoft.VisualBasic.DateAndTime.Timer
 
                 RaiseEvent Avance(TAvan)
             End If
