@@ -181,14 +181,14 @@ Partial Public Class SELDATIXView
                 If Mouse.Button = MouseButtons.Left Then
                     XBase = Mouse.X
                     YBase = Mouse.Y
-                    pbAreaGraf.Cursor = CurZoom2
+                    pbAreaGraf.Cursor = CurZoom
                     EnVisDinamica = False
                 End If
             Case Comandos.MoverVenta
                 If Mouse.Button = MouseButtons.Left Then
                     XBase = Mouse.X
                     YBase = Mouse.Y
-                    pbAreaGraf.Cursor = MovVen2
+                    pbAreaGraf.Cursor = MovVen
                 End If
         End Select
         If Mouse.Button = MouseButtons.Middle And (ComAct = Comandos.Ninguno Or ComAct = Comandos.Seleccion) Then
@@ -198,7 +198,7 @@ Partial Public Class SELDATIXView
                 ComUlt = ComAct
                 XBase = Mouse.X
                 YBase = Mouse.Y
-                pbAreaGraf.Cursor = MovVen2
+                pbAreaGraf.Cursor = MovVen
                 ComAct = Comandos.MoverBotCentral
                 Graficos.Clear(pbAreaGraf.BackColor)
                 If Not ImaResp Is Nothing Then

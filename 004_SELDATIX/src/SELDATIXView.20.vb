@@ -296,12 +296,12 @@ Partial Public Class SELDATIXView
 
                 Upper = GrillPal.TotalRangos - 1
                 For Ite = 0 To Upper
-                    ColorAc = GrillPal.Paleta(Ite)
+                    ColorAc = GrillPal.Brocha(Ite)
                     ' Only alpha changes; R, G and B are kept. Alpha is 255 times the fraction, so
                     ' 0.5 gives 127.5, which rounds to 128 on conversion to Integer.
                     ColorAc.Color = Color.FromArgb(255 * TransFondo, ColorAc.Color.R, ColorAc.Color.G, ColorAc.Color.B)
                     ' The brush is written back into the palette slot it was read from.
-                    GrillPal.Paleta(Ite) = ColorAc
+                    GrillPal.Brocha(Ite) = ColorAc
                 Next
                 BoolSaveUndo = True
                 SELDATIXView.Redibujar(True, True, True)

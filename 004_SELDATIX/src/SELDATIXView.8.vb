@@ -116,7 +116,7 @@ Partial Public Class SELDATIXView
             End If
             CrearVisAerea()
             MenuConVis = New ContextMenuStrip
-            MenuConVis.ImageList = Iconos
+            MenuConVis.ImageList = IconHer
         End Sub
         Public Sub New(ByVal VistaAerea As PictureBox, ByVal Fuente As Font)
             ControlGraf = VistaAerea
@@ -133,7 +133,7 @@ Partial Public Class SELDATIXView
             End If
             CrearVisAerea()
             MenuConVis = New ContextMenuStrip
-            MenuConVis.ImageList = Iconos
+            MenuConVis.ImageList = IconHer
         End Sub
 
         Public Sub CrearVisAerea()
@@ -488,7 +488,7 @@ Partial Public Class SELDATIXView
             Dim i As Integer
             Select Case ComAer
                 Case ComandosAerea.MoverVenta
-                    ControlGraf.Cursor = MovVen2
+                    ControlGraf.Cursor = MovVen
                     If Mouse.Button = Windows.Forms.MouseButtons.Left Then
                         PosIniX = Mouse.X
                         PosIniY = Mouse.Y

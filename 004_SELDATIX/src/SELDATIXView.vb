@@ -165,7 +165,7 @@ Partial Public Class SELDATIXView
 	Private WithEvents tmEvenRed As System.Windows.Forms.Timer
 	Private WithEvents ttMensaje As System.Windows.Forms.ToolTip ' Componentes para manejar mensajes
 
-	Private WithEvents IconHer As System.Windows.Forms.ImageList ' Coleccion de iconos de las herramientas
+	Private Shared WithEvents IconHer As System.Windows.Forms.ImageList ' Coleccion de iconos de las herramientas
 
 
 #Region "MENU"

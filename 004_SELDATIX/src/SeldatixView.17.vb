@@ -587,6 +587,21 @@ Partial Class SELDATIXView
                     Next X
                 End If
             End Sub
+            'Leer la configuración en el orden en que Save la escribe
+            Public Sub Open(ByVal Archivo As Integer)
+                Dim Cont As Integer, P As PointF
+                FileGet(Archivo, ID)
+                LeerSTR(Archivo, Tag)
+                If ShapAso Is Nothing Then
+                    FileGet(Archivo, Cont)
+                    Puntos = Nothing
+                    For X As Integer = 0 To Cont
+                        FileGet(Archivo, P.X)
+                        FileGet(Archivo, P.Y)
+                        Add(P)
+                    Next X
+                End If
+            End Sub
 #End Region
 #End Region
         End Class
