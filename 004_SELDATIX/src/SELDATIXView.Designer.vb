@@ -55,6 +55,7 @@ Partial Public Class SELDATIXView
         ReDim Undos(-1) : PosUnd = -1 : ReDim DirBusqueda(-1) : ReDim ValPos(-1)
         PCal = New PointF(-1, -1) : Esc = 1 : ZMax = 1.0E+15 : ZMin = 1.0E-15
         ComAct = Comandos.Ninguno : ActivarREDIB = True
+        VerificarArea()
 
         AddHandler Load, AddressOf SELDATIXPlano_Load
         AddHandler MouseMove, AddressOf SELDATIXPlano_MouseMove

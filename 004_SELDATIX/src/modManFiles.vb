@@ -258,7 +258,7 @@ Module modManFiles
         Else
             NombreRAIZ = Archivo
         End If
-        I = InStrRev(Archivo, "\")
+        I = InStrRev(Replace(Archivo, "/", "\"), "\")
         ' When the last backslash comes after the last dot, the dot belongs to a folder, so the
         ' whole text is returned.
         If I > P Then NombreRAIZ = Archivo
@@ -271,7 +271,7 @@ Module modManFiles
     Public Function NombreDIR(ByVal Archivo As String) As String
         Dim I As Integer
 
-        I = InStrRev(Archivo, "\")
+        I = InStrRev(Replace(Archivo, "/", "\"), "\")
         If I > 0 Then
             NombreDIR = Mid$(Archivo, 1, I - 1)
         Else
@@ -287,7 +287,7 @@ Module modManFiles
     Public Function NombreFILE(ByVal Archivo As String) As String
         Dim I As Integer
 
-        I = InStrRev(Archivo, "\")
+        I = InStrRev(Replace(Archivo, "/", "\"), "\")
         If I > 0 Then
             NombreFILE = Mid$(Archivo, I + 1)
         Else

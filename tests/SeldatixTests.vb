@@ -1,0 +1,114 @@
+Imports System.IO
+Imports SELDATIX
+Imports Xunit
+
+''' <summary>The SELDATIX map control hosted in a Form, with a hand-made Surfer-6 grid and shapefile.</summary>
+Public Class SeldatixTests
+    Implements IDisposable
+
+    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "seldatix" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly Frm As New Form With {.Width = 420, .Height = 340}
+    Private ReadOnly Vista As New SELDATIXView With {.Dock = DockStyle.Fill}
+
+    Public Sub New()
+        Directory.CreateDirectory(Dir)
+        Frm.Controls.Add(Vista)
+        Frm.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Frm.Close() : Frm.Dispose()
+        Try : Directory.Delete(Dir, True) : Catch : End Try
+    End Sub
+
+    ''' <summary>DSBB grid of 4 x 3 nodes over x 10..13, y 20..22; node (c, r) holds c + 10 r.</summary>
+    Private Function HacerGrd() As String
+        Dim f As String = Path.Combine(Dir, "t.grd")
+        Using w As New BinaryWriter(File.Create(f))
+            w.Write("DSBB".ToCharArray()) : w.Write(CShort(4)) : w.Write(CShort(3))
+            For Each d As Double In {10, 13, 20, 22, 0, 23} : w.Write(d) : Next
+            For r As Integer = 0 To 2
+                For c As Integer = 0 To 3 : w.Write(CSng(c + 10 * r)) : Next
+            Next
+        End Using
+        Return f
+    End Function
+
+    Private Shared Sub BE(w As BinaryWriter, v As Integer)
+        Dim b() As Byte = BitConverter.GetBytes(v) : Array.Reverse(b) : w.Write(b)
+    End Sub
+
+    ''' <summary>Polygon shapefile (.shp + .shx): a square (1,1)-(3,3) and the triangle (5,0) (9,0) (5,4).</summary>
+    Private Function HacerShp() As String
+        Dim figs()() As Double = {New Double() {1, 1, 1, 3, 3, 3, 3, 1, 1, 1}, New Double() {5, 0, 5, 4, 9, 0, 5, 0}}
+        Dim f As String = Path.Combine(Dir, "t.shp")
+        Dim shx As New List(Of Integer)
+        Using w As New BinaryWriter(File.Create(f))
+            BE(w, 9994) : For i = 1 To 5 : BE(w, 0) : Next : BE(w, 0) : w.Write(1000) : w.Write(5)
+            For Each d As Double In {1, 0, 9, 4, 0, 0, 0, 0} : w.Write(d) : Next
+            For n As Integer = 0 To figs.Length - 1
+                Dim p() As Double = figs(n), np As Integer = p.Length \ 2
+                shx.Add(CInt(w.BaseStream.Position))
+                BE(w, n + 1) : BE(w, (48 + 16 * np) \ 2) : w.Write(5)
+                Dim xs = Enumerable.Range(0, np).Select(Function(i) p(2 * i)), ys = Enumerable.Range(0, np).Select(Function(i) p(2 * i + 1))
+                For Each d As Double In {xs.Min, ys.Min, xs.Max, ys.Max} : w.Write(d) : Next
+                w.Write(1) : w.Write(np) : w.Write(0)
+                For Each d As Double In p : w.Write(d) : Next
+            Next
+        End Using
+        Using w As New BinaryWriter(File.Create(Path.ChangeExtension(f, "shx")))
+            w.Write(New Byte(99) {}) : For Each o In shx : BE(w, o \ 2) : BE(w, 0) : Next
+        End Using
+        Return f
+    End Function
+
+    Private Function Seleccion(x As Single, y As Single) As Integer()
+        Dim Objs() As Object = Nothing, N As Integer
+        Vista.ObjetoPunto(x, y, x, y, Objs, N)
+        Return Enumerable.Range(0, N + 1).Select(Function(i) CInt(Objs(i).ID)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub GridLoadsWithItsExtentRangeAndNearestNodeValue()
+        Dim g As New SELDATIXView.Grilla(HacerGrd())
+        SELDATIXView.Grillas.Add(g)
+        g.Visible = True
+        Assert.Equal({10.0F, 13.0F, 20.0F, 22.0F}, {g.LMinX, g.LMaxX, g.LMinY, g.LMaxY})
+        Assert.Equal({0.0F, 23.0F}, {g.LMinZ, g.LMaxZ})
+        Assert.Equal(11.0, g(11.2F, 21.1F))
+        Assert.Equal(22.0, g(11.7F, 21.6F))
+        Assert.True(Double.IsNaN(g(9.0F, 21.0F)))
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        Assert.InRange(Vista.MinX, 9.5F, 10.0F) : Assert.InRange(Vista.MaxX, 13.0F, 13.5F)
+        SELDATIXView.Redibujar()
+    End Sub
+
+    <Fact>
+    Public Sub ShapefileLayerLoadsAndSelectsThePolygonUnderThePoint()
+        Dim c As New SELDATIXView.Capa(HacerShp())
+        Assert.Equal(0, SELDATIXView.Capas.Add(c))
+        Assert.Equal({1.0F, 9.0F, 0.0F, 4.0F}, {c.LMinX, c.LMaxX, c.LMinY, c.LMaxY})
+        Assert.Equal(SELDATIXView.SiNO.No, c.DatosAsociados)
+        Assert.Equal({0}, Seleccion(2, 2))
+        Assert.Equal({1}, Seleccion(6, 1))
+        Assert.Empty(Seleccion(8, 3))
+        Assert.Empty(Seleccion(4, 2))
+    End Sub
+
+    <Fact>
+    Public Sub ViewProjectSavesAndReopens()
+        SELDATIXView.Capas.Add(New SELDATIXView.Capa(HacerShp()))
+        SELDATIXView.Grillas.Add(New SELDATIXView.Grilla(HacerGrd()))
+        SELDATIXView.Capas(0).Nombre = "Lotes"
+        Dim f As String = Path.Combine(Dir, "v.sdx")
+        Vista.Save(f, 1)
+        Vista.Close()
+        Assert.Equal(-1, SELDATIXView.Capas.Count)
+        Assert.True(Vista.Open(f, 1, 1))
+        Assert.Equal(0, SELDATIXView.Capas.Count) : Assert.Equal(0, SELDATIXView.Grillas.Count)
+        Assert.Equal("Lotes", SELDATIXView.Capas(0).Nombre)
+        Assert.Equal(11.0, SELDATIXView.Grillas(0)(11.2F, 21.1F))
+        Assert.Equal({0}, Seleccion(2, 2))
+    End Sub
+End Class
