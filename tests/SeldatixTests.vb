@@ -90,6 +90,8 @@ Public Class SeldatixTests
         Assert.Equal(0, SELDATIXView.Capas.Add(c))
         Assert.Equal({1.0F, 9.0F, 0.0F, 4.0F}, {c.LMinX, c.LMaxX, c.LMinY, c.LMaxY})
         Assert.Equal(SELDATIXView.SiNO.No, c.DatosAsociados)
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        Vista.Regenerar()
         Assert.Equal({0}, Seleccion(2, 2))
         Assert.Equal({1}, Seleccion(6, 1))
         Assert.Empty(Seleccion(8, 3))
@@ -101,6 +103,8 @@ Public Class SeldatixTests
         SELDATIXView.Capas.Add(New SELDATIXView.Capa(HacerShp()))
         SELDATIXView.Grillas.Add(New SELDATIXView.Grilla(HacerGrd()))
         SELDATIXView.Capas(0).Nombre = "Lotes"
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        Dim Ventana() As Single = {Vista.MinX, Vista.MaxX, Vista.MinY, Vista.MaxY}
         Dim f As String = Path.Combine(Dir, "v.sdx")
         Vista.Save(f, 1)
         Vista.Close()
@@ -108,6 +112,8 @@ Public Class SeldatixTests
         Assert.True(Vista.Open(f, 1, 1))
         Assert.Equal(0, SELDATIXView.Capas.Count) : Assert.Equal(0, SELDATIXView.Grillas.Count)
         Assert.Equal("Lotes", SELDATIXView.Capas(0).Nombre)
+        Assert.Equal(Ventana, {Vista.MinX, Vista.MaxX, Vista.MinY, Vista.MaxY})
+        Vista.Regenerar()
         Assert.Equal(11.0, SELDATIXView.Grillas(0)(11.2F, 21.1F))
         Assert.Equal({0}, Seleccion(2, 2))
     End Sub

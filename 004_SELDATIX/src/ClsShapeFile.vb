@@ -377,8 +377,8 @@ Public Class clsShapeFile
                         If PCen.Y <= Math.Max(TempPoint.Y, PunPart(Pe).Y) Then
                             If PCen.X <= Math.Max(TempPoint.X, PunPart(Pe).X) Then
                                 If PCen.Y <> PunPart(Pe).Y Then
-                                    PunCorte = (PCen.Y - PCen.Y) * (PunPart(Ind - IndMinim).X - PCen.X) / _
-                                        (PunPart(Pe).Y - PCen.Y) + PCen.X
+                                    PunCorte = (PCen.Y - TempPoint.Y) * (PunPart(Pe).X - TempPoint.X) / _
+                                        (PunPart(Pe).Y - TempPoint.Y) + TempPoint.X
                                     If PCen.X = PunPart(Pe).X Or PCen.X <= PunCorte Then
                                         Cont1 += 1
                                     End If

@@ -364,8 +364,8 @@ Partial Public Class SELDATIXView
         Arc = FreeFile()
         LonFil = FileLen(Archivo)
         FileOpen(Arc, Archivo, OpenMode.Binary, OpenAccess.Read, OpenShare.Shared, -1)
-        'Saltea los ultimos 13 bytes y lee el string INDEX-SELDATIX
-        Seek(Arc, LonFil - 13)
+        'Saltea los ultimos 17 bytes y lee el string INDEX-SELDATIX
+        Seek(Arc, LonFil - 17)
         S = LeerSTR(Arc)
         If S <> "INDEX-SELDATIX" Then
             'si no se encuentra el string INDEX-SELDATIX retorna false
@@ -376,7 +376,7 @@ Partial Public Class SELDATIXView
         End If
 
         ' The two Integer counts (grillas, then capas) take the 8 bytes just before the marker.
-        Seek(Arc, LonFil - 21)
+        Seek(Arc, LonFil - 25)
         FileGet(Arc, NumGri)
         FileGet(Arc, NumCap)
 
@@ -387,9 +387,9 @@ Partial Public Class SELDATIXView
                 Return False
             End If
             ' Each index entry is two Longs, 16 bytes, and the capa entries are the last ones
-            ' written. Example: NumCap = 2, Indice = 0 gives LonFil - 21 - 48, the first of the
+            ' written. Example: NumCap = 2, Indice = 0 gives LonFil - 25 - 48, the first of the
             ' three capa entries.
-            PosIndex = LonFil - 21 - 16 * (NumCap + 1 - Indice)
+            PosIndex = LonFil - 25 - 16 * (NumCap + 1 - Indice)
 
         ElseIf TipObj = TipoDato.Grilla Then
             If Indice > NumGri Then
@@ -397,8 +397,8 @@ Partial Public Class SELDATIXView
                 Return False
             End If
             ' The grilla entries come before all NumCap + 1 capa entries. Example: NumGri = 1,
-            ' NumCap = 2, Indice = 0 gives LonFil - 21 - 16 * 5.
-            PosIndex = LonFil - 21 - 16 * (NumCap + 1 + (NumGri + 1) - Indice)
+            ' NumCap = 2, Indice = 0 gives LonFil - 25 - 16 * 5.
+            PosIndex = LonFil - 25 - 16 * (NumCap + 1 + (NumGri + 1) - Indice)
         End If
         Seek(Arc, PosIndex)
         FileGet(Arc, IniFil)

@@ -266,7 +266,7 @@ Partial Public Class SELDATIXView
                     If VerCerrada Then
                         VerImpar = (Punto1.Y <> Punto3(Dib2).Y)
                         If VerImpar Then
-                            Dist2 = (Punto1.Y - Punto1.Y) * (Punto3(I - Inicio).X - Punto1.X) / (Punto3(Dib2).Y - Punto1.Y) + Punto1.X
+                            Dist2 = (Punto1.Y - Punto2.Y) * (Punto3(Dib2).X - Punto2.X) / (Punto3(Dib2).Y - Punto2.Y) + Punto2.X
                             VerImpar = Punto1.X = Punto3(Dib2).X Or Punto1.X <= Dist2
                             If VerImpar Then Cruces += 1
                         End If

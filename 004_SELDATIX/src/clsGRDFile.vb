@@ -156,13 +156,13 @@ Public Class clsGRDFile
 
     Public ReadOnly Property MaxDat() As Double
         Get
-            MaxDat = MaxGRDY
+            MaxDat = MaxGRD
         End Get
     End Property
 
     Public ReadOnly Property MinDat() As Double
         Get
-            MinDat = MinGRDY
+            MinDat = MinGRD
         End Get
     End Property
 
@@ -255,9 +255,9 @@ Public Class clsGRDFile
             ' Position in cell units from the lower left corner of the grid.
             PosY = (PunY - MinGRDY) / PasoY
 
-            If Fix(PosX) < PosX Then PuntX = Fix(PosX) + 1 Else PuntX = Fix(PosX)
+            PuntX = Fix(PosX)
 
-            If Fix(PosY) < PosY Then PuntY = Fix(PosY) + 1 Else PuntY = Fix(PosY)
+            PuntY = Fix(PosY)
 
             ' Clamping to one below the last index keeps the +1 neighbours below at most NumCol
             ' and NumFil.
