@@ -122,25 +122,25 @@ Public Class ResultadosCapra
         'Da la curva global
         For i = 1 To NumPuntosDeCurva
             Select Case clase
-                Case ClaseDePerdida.Fisica
+                Case ClaseDePerdida.Total
                     ' Column 0 is the total curve across temporalities; the per-temporality
                     ' columns follow only when PMLPorAmenaza is set.
                     Print(iFile, Format(PerdidaAbscisasFis(i), "scientific"), Format(PerdidaTasasFis(i, 0), "scientific") & "   ")
-                ' Social prints no values, but the line break below is still written, so each
+                ' Retenida (the social part) prints no values, but the line break below is still written, so each
                 ' curve point gives an empty line.
-                Case ClaseDePerdida.Social 'beta
+                Case ClaseDePerdida.Retenida 'beta
                     'no tiene parte social
-                Case ClaseDePerdida.Humano
+                Case ClaseDePerdida.Humana
                     Print(iFile, Format(PerdidaAbscisasHum(i), "scientific"), Format(PerdidaTasasHum(i, 0), "scientific") & "   ")
             End Select
             If PMLPorAmenaza Then
                 For j = 1 To NumTemporalidades
                     Select Case clase
-                        Case ClaseDePerdida.Fisica
+                        Case ClaseDePerdida.Total
                             Print(iFile, Format(PerdidaTasasFis(i, j), "scientific") & "   ")
-                        Case ClaseDePerdida.Social 'beta
+                        Case ClaseDePerdida.Retenida 'beta
                             'no tiene parte social
-                        Case ClaseDePerdida.Humano
+                        Case ClaseDePerdida.Humana
                             Print(iFile, Format(PerdidaTasasHum(i, j), "scientific") & "   ")
                     End Select
                 Next j
@@ -190,12 +190,12 @@ Public Class ResultadosCapra
         ReDim tasa(NumPuntosDeCurva)
         For im = 1 To NumPuntosDeCurva
             Select Case clase
-                Case ClaseDePerdida.Fisica
+                Case ClaseDePerdida.Total
                     abscisa(im) = PerdidaAbscisasFis(im)
                     tasa(im) = PerdidaTasasFis(im, indexCurva)
-                Case ClaseDePerdida.Social 'Beta
+                Case ClaseDePerdida.Retenida 'Beta
                     'no tiene social
-                Case ClaseDePerdida.Humano
+                Case ClaseDePerdida.Humana
                     abscisa(im) = PerdidaAbscisasHum(im)
                     tasa(im) = PerdidaTasasHum(im, indexCurva)
             End Select

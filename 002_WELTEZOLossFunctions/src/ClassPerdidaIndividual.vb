@@ -741,4 +741,26 @@ End Class
             Return mvarPP1
         End Get
     End Property
+    'Entrega la perdida agregada como una sola perdida, con la dispersion para la correlacion rho
+    Public Function ConvierteEnIndividual(ByVal rho As Double) As PerdidaIndividual
+        Return New PerdidaIndividual(Esperanza, Sigma(rho), Expuesto, P0, P1)
+    End Function
+    ''' <summary>
+    ''' The aggregate with each class rescaled so that, at correlation rho, its mean, spread,
+    ''' exposure and point masses are those of the same class of p.
+    ''' </summary>
+    Public Function PerdidaCorregidaPorFactores(ByVal p As PerdidaIndividualMultiple, ByVal rho As Double) As PerdidaColectivaMultiple
+        Dim R As New PerdidaColectivaMultiple
+        R.mvarTotal = Corregida(p.Total, rho)
+        R.mvarRetenida = Corregida(p.Retenida, rho)
+        R.mvarHumana = Corregida(p.Humana, rho)
+        Return R
+    End Function
+    Private Function Corregida(ByVal p As PerdidaIndividual, ByVal rho As Double) As PerdidaColectiva
+        Dim fE As Double, fS As Double, fX As Double
+        If mvarSumaEP > 0 Then fE = p.Ep / mvarSumaEP
+        If Sigma(rho) > 0 Then fS = p.Sigma / Sigma(rho)
+        If mvarSumaExp > 0 Then fX = p.Exp / mvarSumaExp
+        Return New PerdidaColectiva(mvarSumaEP * fE, mvarSumaSigma * fS, mvarSumaVar * fS ^ 2, mvarSumaExp * fX, p.P0, p.P1)
+    End Function
 End Class

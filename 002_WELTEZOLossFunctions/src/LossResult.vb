@@ -114,8 +114,8 @@ Public Class PerdidaColectivaMultiple
                     Dim Exc As PerdidaIndividualMultiple
                     pe = mvarTotal.ConvierteEnIndividual(rho)
                     'Calcula los estadísticos de la perdida en exceso libre de deducible
+                    pe.Sigma = Math.Sqrt((pe.Sigma ^ 2 + pe.Ep ^ 2) / (1 - pe.P0) - (pe.Ep / (1 - pe.P0)) ^ 2)
                     pe.Ep = pe.Ep / (1 - pe.P0)
-                    pe.Sigma = (pe.Sigma ^ 2 + pe.Ep ^ 2) / (1 - pe.P0) - pe.Ep ^ 2
                     'Aplica el efecto de las capas de las cláusulas adicionales
                     Exc = pe.EfectoDedCapas(Cabpol)
                     'La perdida neta en exceso es
@@ -244,7 +244,7 @@ Public Class PerdidaPorRubro
         Dim R As New PerdidaIndividualMultiple
         Dim Condiciones As CondicionesDeSeguro
         ' The aggregated Total is treated as a single item whose limit equals its sum insured.
-        Condiciones = CondicionesDeSeguro.Llena(Asegurable, Asegurable, Deducible, 1, Coaseguro)
+        Condiciones = CondicionesDeSeguro.Llena(Asegurable, Asegurable, Deducible, 100, Coaseguro)
         R.Total = Total.BrutaANeta(Condiciones)
         ' In the semi-grouped case the retained loss equals the total, and the human loss is zero.
         R.Retenida.IgualaCon(R.Total)
@@ -267,7 +267,7 @@ Public Class PerdidaPorRubro
         Dim Cond As CondicionesDeSeguro
         Dim NetoDelRubro As PerdidaIndividual
         Dim R As PerdidaIndividualMultiple
-        Dim SeguroRes, SeguroDi As PerdidaPorRubro
+        Dim SeguroRes As PerdidaPorRubro
         R = New PerdidaIndividualMultiple
         Select Case TipoPoliza
             Case 1
@@ -316,10 +316,10 @@ Public Class PerdidaPorRubro
                         Peso(1) = Peso(1) + Peso(2)
                         Peso(2) = Peso(3)
                         Peso(3) = Peso(4) : Peso(4) = 0
-                        SeguroDi = New PerdidaPorRubro(Peso)
-                        SeguroDi.Rubro(1).IgualaCon(Rubro(1) + Rubro(2))
-                        SeguroDi.Rubro(2).IgualaCon(Rubro(3))
-                        SeguroDi.Rubro(3).IgualaCon(Rubro(4))
+                        SeguroRes = New PerdidaPorRubro(Peso)
+                        SeguroRes.Rubro(1).IgualaCon(Rubro(1) + Rubro(2))
+                        SeguroRes.Rubro(2).IgualaCon(Rubro(3))
+                        SeguroRes.Rubro(3).IgualaCon(Rubro(4))
                         ' This shift mirrors the weight shift above. Without it, slot 2 would take
                         ' rubro 2's deductible instead of rubro 3's.
                         DedBruto(2) = DedBruto(3)
@@ -349,7 +349,7 @@ Public Class PerdidaPorRubro
                         ' weight.
                         Cond = CondicionesDeSeguro.Llena(Edificio.Equivalente.Asegurable * Peso(I),
                                                          LimBruto(I), DedBruto(I), 100, CoasBruto(I))
-                        NetoDelRubro = Rubro(I).BrutaANeta(Cond)
+                        NetoDelRubro = SeguroRes.Rubro(I).BrutaANeta(Cond)
                         R.Total = R.Total + NetoDelRubro
                     End If
                 Next

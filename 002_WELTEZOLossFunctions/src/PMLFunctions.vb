@@ -34,6 +34,7 @@ Partial Public Module PMLFunctions
         ' Tr is read from index 1 to N, so slot 0 of the result stays zero.
         Dim N As Integer = UBound(Tr)
         ReDim GetPML(N)
+        Dim Res As PrimaMultiple() = GetPML
         Dim ValLambda As Double
         'Fijar los limites superiores
         For I = 1 To UBound(PerdidaPorAmenaza)
@@ -48,9 +49,9 @@ Partial Public Module PMLFunctions
         For I = 1 To N
             ' The return period is converted to an annual rate. For example, Tr = 100 gives 0.01.
             ValLambda = 1 / Tr(I)
-            GetPML(I).mvarTotal = NuaBeta(ValLambda, LimT, ClaseDePerdida.Total, PerdidaPorAmenaza, rho)
-            GetPML(I).mvarRetenida = NuaBeta(ValLambda, LimR, ClaseDePerdida.Retenida, PerdidaPorAmenaza, rho)
-            GetPML(I).mvarHumana = NuaBeta(ValLambda, LimH, ClaseDePerdida.Humana, PerdidaPorAmenaza, rho)
+            Res(I).mvarTotal = NuaBeta(ValLambda, LimT, ClaseDePerdida.Total, PerdidaPorAmenaza, rho)
+            Res(I).mvarRetenida = NuaBeta(ValLambda, LimR, ClaseDePerdida.Retenida, PerdidaPorAmenaza, rho)
+            Res(I).mvarHumana = NuaBeta(ValLambda, LimH, ClaseDePerdida.Humana, PerdidaPorAmenaza, rho)
         Next
     End Function
     ''' <summary>
@@ -87,7 +88,7 @@ Partial Public Module PMLFunctions
         Do
             '**** Se piensa con una Lambda próxima al 1% anual.
             XNuevo = XDn + (Math.Log(Yobj) - Math.Log(YUp)) * (XUp - XDn) / (Math.Log(YDn) - Math.Log(YUp))
-            If XNuevo > Lim Then XNuevo = 0.9999999
+            If XNuevo > Lim Then XNuevo = 0.9999999 * Lim
             '**** Cálculo de la función de supervivencia
             Y = 0
             ' Only element 0 of the BetaAnu result is used.
