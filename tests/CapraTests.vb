@@ -85,6 +85,17 @@ Public Class CapraTests
     End Sub
 
     <Fact>
+    Public Sub TemporalityFlags()
+        Dim t As Temporalidad = Temporalidad.DefaultTemporalidad(3, 2)
+        Assert.Equal(3, t.Count)
+        Assert.True(t(2)) : Assert.False(t(3))
+        t.SetValue(3, True)
+        Assert.True(t(3))
+        Assert.Throws(Of IndexOutOfRangeException)(Sub() t.SetValue(4, True))
+        Assert.Throws(Of IndexOutOfRangeException)(Function() t(4))
+    End Sub
+
+    <Fact>
     Public Sub ChecksExposureFiles()
         Dim p As New ClaseProyectoCapra
         Assert.Empty(p.ValidaArchivoExposicion(IO.Path.Combine(Datos, "expo_ok.shp")))

@@ -120,6 +120,13 @@ Public Class LossFunctionsTests
     End Sub
 
     <Fact>
+    Public Sub RightJustifiesText()
+        Assert.Equal("   42", MiFormato("42", 5))
+        Assert.Equal("123456", MiFormato("123456", 5))
+        Assert.Equal("    ", MiFormato("", 4))
+    End Sub
+
+    <Fact>
     Public Sub PremiumSumsAndFactors()
         Dim a, b As PrimaMultiple
         a.Fill(10, 20, 30) : b.Fill(1, 2, 3)

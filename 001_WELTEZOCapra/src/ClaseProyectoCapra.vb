@@ -3,7 +3,7 @@
 ''' element the vulnerability key CLAVE and the exposed values FISICO (physical) and HUMANO (human).
 ''' </summary>
 Public Class ClaseProyectoCapra
-    Public Shared ReadOnly CamposExposicion() As String = {"CLAVE", "FISICO", "HUMANO"}
+    Private Shared ReadOnly CamposExposicion() As String = {"CLAVE", "FISICO", "HUMANO"}
     Private Tabla As IO.FileStream
     Private Errores As New ArrayList
 
