@@ -126,8 +126,8 @@ Public Class ResultadosCapra
                     ' Column 0 is the total curve across temporalities; the per-temporality
                     ' columns follow only when PMLPorAmenaza is set.
                     Print(iFile, Format(PerdidaAbscisasFis(i), "scientific"), Format(PerdidaTasasFis(i, 0), "scientific") & "   ")
-                ' Retenida (the social part) prints no values, but the line break below is still written, so each
-                ' curve point gives an empty line.
+                ' Retenida (the social part) prints no values, but the line break below is still
+                ' written, so each curve point gives an empty line.
                 Case ClaseDePerdida.Retenida 'beta
                     'no tiene parte social
                 Case ClaseDePerdida.Humana
