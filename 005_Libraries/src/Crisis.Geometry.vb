@@ -51,4 +51,12 @@ Namespace Crisis.Geometry
         End Operator
     End Class
 
+    ''' <summary>A rectangle from (Xmin, Ymin) to (Xmax, Ymax).</summary>
+    Public Class BoundingBox
+        Public Xmin As Double
+        Public Xmax As Double
+        Public Ymin As Double
+        Public Ymax As Double
+    End Class
+
 End Namespace
