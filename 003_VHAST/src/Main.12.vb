@@ -292,7 +292,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub MedirDistanciaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MedirDistanciaToolStripMenuItem.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.Medición
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.MedirDistancia
     End Sub
 
     Private Sub ToolStripButtonCopyMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonCopyMap.Click

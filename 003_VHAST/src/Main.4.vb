@@ -225,27 +225,27 @@ Partial Public Class Main
     Private Sub ToolStripButtonAcercar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonAcercar.Click
         ' Each toolbar button has a matching View menu item below that sets the same tool. Keep
         ' the pairs in step.
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.Acercar
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZoomMas
     End Sub
 
     Private Sub ToolStripButtonAlejar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonAlejar.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.Alejar
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZoomMenos
     End Sub
 
     Private Sub ToolStripButtonZDinamico_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonZDinamico.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZDinamico
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZoomDinamico
     End Sub
 
     Private Sub ToolStripButtonZventana_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonZventana.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZVentana
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZoomVentana
     End Sub
 
     Private Sub ToolStripButtonZExtents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonZExtents.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZExtents
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZoomExtender
     End Sub
 
     Private Sub ToolStripButtonPan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonPan.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.Desplazar
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.MoverVenta
     End Sub
 
     Private Sub RedibujarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedibujarToolStripMenuItem.Click
@@ -254,27 +254,27 @@ Partial Public Class Main
     End Sub
 
     Private Sub ZoomMasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomMasToolStripMenuItem.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.Acercar
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZoomMas
     End Sub
 
     Private Sub ZoomMenosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomMenosToolStripMenuItem.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.Alejar
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZoomMenos
     End Sub
 
     Private Sub ZoomDinamicoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomDinamicoToolStripMenuItem.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZDinamico
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZoomDinamico
     End Sub
 
     Private Sub ZoomVentanaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomVentanaToolStripMenuItem.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZVentana
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZoomVentana
     End Sub
 
     Private Sub ZoomExtenderToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomExtenderToolStripMenuItem.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZExtents
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.ZoomExtender
     End Sub
 
     Private Sub MoverToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoverToolStripMenuItem.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.Desplazar
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.MoverVenta
     End Sub
 
     Private Sub CopiarImagenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopiarImagenToolStripMenuItem.Click

@@ -498,7 +498,7 @@ Partial Public Class Main
     ''' Returns the map to plain mode with no tool active.
     ''' </summary>
     Private Sub ToolStripButtonModoNormal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonModoNormal.Click
-        SELDATIXView1.Herramienta = Comandos.SinComando
+        SELDATIXView1.Herramienta = Comandos.Ninguno
     End Sub
 
 

@@ -178,7 +178,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonMedirDist.Click
-        SELDATIXView1.Herramienta = SELDATIXView.Comandos.MeasureMode
+        SELDATIXView1.Herramienta = SELDATIXView.Comandos.MedirDistancia
     End Sub
 
     Private Sub ToolStripButtonRedibujar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonRedibujar.Click

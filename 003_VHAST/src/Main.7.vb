@@ -710,7 +710,7 @@ Partial Public Class Main
 
         ' The uniform distribution is chosen before the fixed colours are assigned. RedibPaleta
         ' and Recalcular then run last so the view uses the new palette.
-        GriTmpEsc.Paleta.AutoColor = SELDATIX.SELDATIXView.ColDist.Uniforme
+        GriTmpEsc.Paleta.AutoColor = SELDATIX.SELDATIXView.ColDist.Original
         GriTmpEsc.Paleta.Brocha(GriTmpEsc.Paleta.TotalRangos - 1).Color = Color.Red
         ' The middle index comes from floating division rounded to Integer with banker's rounding.
         ' For example, TotalRangos 10 gives 4.5, which becomes 4, and TotalRangos 8 gives 3.5,

@@ -41,7 +41,7 @@ Public Class PanelGrillaParcial
         Grillas.Add(gr)
         ' Add appends, so the last index is the layer just added.
         Dim index As Integer = Grillas.Count - 1
-        ' Brush colours are set while AutoColor is Manual and only then switched to Usuario1. The
+        ' Brush colours are set while AutoColor is Manual and only then switched to BipolarColAlt. The
         ' result runs from transparent at the lowest range, through yellow, to red at the highest.
         With gr.Paleta
             .AutoColor = SELDATIXView.ColDist.Manual
@@ -51,13 +51,13 @@ Public Class PanelGrillaParcial
             .Brocha((.TotalRangos - 1) / 2).Color = Color.Yellow
             ' A transparent lowest range leaves the map visible where the values are lowest.
             .Brocha(0).Color = Color.Transparent
-            .AutoColor = SELDATIXView.ColDist.Usuario1
-            .Expandir_Rango = SELDATIXView.TipoPaleta.Original
+            .AutoColor = SELDATIXView.ColDist.BipolarColAlt
+            .Expandir_Rango = SELDATIXView.TipoPaleta.Lineal_Máximo_Mínimo
             Dim n As Integer = SELDATIXView.Grillas(index).NumDATX
             .RedibPaleta()
         End With
         gr.Recalcular()
-        Main.SELDATIXView1.Herramienta = SELDATIXView.Comandos.ListarDatos
+        Main.SELDATIXView1.Herramienta = SELDATIXView.Comandos.ModifInfo
     End Sub
 
     ''' <summary>

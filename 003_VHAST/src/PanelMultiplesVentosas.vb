@@ -99,11 +99,11 @@ Public Class PanelMultiplesVentosas
         ' addSingleVent is False in both branches, so this box never leaves single-vent picking
         ' on.
         If CheckBoxSelVents.Checked Then
-            Main.SELDATIXView1.Herramienta = SELDATIX.SELDATIXView.Comandos.DefinirVentosa
+            Main.SELDATIXView1.Herramienta = SELDATIX.SELDATIXView.Comandos.EditarPuntosMouse
             Main.addMultipleVent = True
             Main.addSingleVent = False
         Else
-            Main.SELDATIXView1.Herramienta = SELDATIX.SELDATIXView.Comandos.Seleccionar
+            Main.SELDATIXView1.Herramienta = SELDATIX.SELDATIXView.Comandos.Seleccion
             Main.addMultipleVent = False
             Main.addSingleVent = False
         End If

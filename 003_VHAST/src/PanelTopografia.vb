@@ -60,16 +60,16 @@ Public Class PanelTopografia
             ' that name must already be there.
             Dim novagrilla3 As New Grilla("C:\VTemp\" + Path.GetFileName(topografia.FileName))
             Grillas.Add(novagrilla3)
-            novagrilla3.Paleta.AutoColor = ColDist.EquiArea
+            novagrilla3.Paleta.AutoColor = ColDist.Original
             novagrilla3.Paleta.Brocha(novagrilla3.Paleta.TotalRangos - 1).Color = Color.FromArgb(255, 100, 70, 45)
             ' This is the middle brush. With 11 ranges it gives index 5.
             novagrilla3.Paleta.Brocha(novagrilla3.Paleta.TotalRangos / 2 - 0.5).Color = Color.FromArgb(255, 240, 235, 170)
             novagrilla3.Paleta.Brocha(0).Color = Color.FromArgb(255, 95, 105, 45)
-            ' The three fixed colours are set while EquiArea is active, and only then does the
-            ' palette switch to Manual_Abajo.
-            novagrilla3.Paleta.AutoColor = ColDist.Manual_Abajo
-            novagrilla3.Paleta.Expandir_Rango = TipoPaleta.Media_Manual
-            Main.SELDATIXView1.Herramienta = Comandos.Zoom
+            ' The three fixed colours are set while Original is active, and only then does the
+            ' palette switch to BipolarColAlt.
+            novagrilla3.Paleta.AutoColor = ColDist.BipolarColAlt
+            novagrilla3.Paleta.Expandir_Rango = TipoPaleta.Lineal_Máximo_Mínimo
+            Main.SELDATIXView1.Herramienta = Comandos.ZoomVentana
         End If
 
         HasTopo = True

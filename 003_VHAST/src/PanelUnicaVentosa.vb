@@ -61,7 +61,7 @@ Public Class PanelUnicaVentosa
 
     Private Sub ButtonUbicar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonUbicar.Click
         ' Clears the map tool and the multiple-vent flag so only single-vent picking is active.
-        Main.SELDATIXView1.Herramienta = SELDATIX.SELDATIXView.Comandos.None
+        Main.SELDATIXView1.Herramienta = SELDATIX.SELDATIXView.Comandos.Ninguno
         Main.addSingleVent = True
         Main.addMultipleVent = False
     End Sub
