@@ -20,7 +20,7 @@ Public Class Pais
             For Each volcanNode As System.Xml.XmlElement In volcanes
                 ' Fields are taken by child position 0 to 8, not by tag name. The eighth child is
                 ' an image file name resolved under the img folder.
-                Dim volcan As New Volcan(volcanNode.ChildNodes(0).InnerText, volcanNode.ChildNodes(1).InnerText, volcanNode.ChildNodes(2).InnerText, volcanNode.ChildNodes(3).InnerText, volcanNode.ChildNodes(4).InnerText, volcanNode.ChildNodes(5).InnerText, volcanNode.ChildNodes(6).InnerText, My.Application.Info.DirectoryPath & "\img\" & volcanNode.ChildNodes(7).InnerText, volcanNode.ChildNodes(8).InnerText)
+                Dim volcan As New Volcan(volcanNode.ChildNodes(0).InnerText, volcanNode.ChildNodes(1).InnerText, volcanNode.ChildNodes(2).InnerText, volcanNode.ChildNodes(3).InnerText, volcanNode.ChildNodes(4).InnerText, volcanNode.ChildNodes(5).InnerText, volcanNode.ChildNodes(6).InnerText, IO.Path.Combine(My.Application.Info.DirectoryPath, "img", volcanNode.ChildNodes(7).InnerText), volcanNode.ChildNodes(8).InnerText)
                 listaVolcanes.Add(volcan)
             Next
         Catch ex As Exception
