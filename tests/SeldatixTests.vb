@@ -63,6 +63,15 @@ Public Class SeldatixTests
         Return f
     End Function
 
+    ''' <summary>dBASE table beside the shapefile: one numeric field VALOR, one row per figure.</summary>
+    Private Sub HacerDbf(shp As String)
+        Using w As New BinaryWriter(File.Create(Path.ChangeExtension(shp, "dbf")))
+            w.Write(New Byte() {3, 126, 1, 1}) : w.Write(2) : w.Write(CShort(65)) : w.Write(CShort(9)) : w.Write(New Byte(19) {})
+            w.Write("VALOR".PadRight(11, Chr(0)).ToCharArray()) : w.Write("N"c) : w.Write(0) : w.Write(New Byte() {8, 0}) : w.Write(New Byte(13) {})
+            w.Write(CByte(13)) : w.Write(" 12.5   ".ToCharArray()) : w.Write(" 30     ".ToCharArray()) : w.Write(CByte(26))
+        End Using
+    End Sub
+
     Private Function Seleccion(x As Single, y As Single) As Integer()
         Dim Objs() As Object = Nothing, N As Integer
         Vista.ObjetoPunto(x, y, x, y, Objs, N)
@@ -96,6 +105,16 @@ Public Class SeldatixTests
         Assert.Equal({1}, Seleccion(6, 1))
         Assert.Empty(Seleccion(8, 3))
         Assert.Empty(Seleccion(4, 2))
+    End Sub
+
+    <Fact>
+    Public Sub ShapefileWithDbfLoadsItsFiguresWhenTheTableCannotBeRead()
+        Dim shp As String = HacerShp()
+        HacerDbf(shp)
+        Dim c As New SELDATIXView.Capa(shp)
+        Assert.Equal(0, SELDATIXView.Capas.Add(c))
+        Assert.Equal(1, c.CapPoliLineas.Count)
+        Assert.Equal(SELDATIXView.SiNO.No, c.DatosAsociados)
     End Sub
 
     <Fact>

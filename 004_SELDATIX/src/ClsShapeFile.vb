@@ -485,6 +485,7 @@ PasarDeFrente:
     ''' <param name="BaseDatos">Base de datos Dbase IV (dBase IV)</param>
     ''' <returns>Devuelve cierto si logra cambiar la referencia de la base de datos</returns>
     Public Function OrigenDatos(ByVal BaseDatos As String) As Boolean
+        Dim Pedida As String = BaseDatos
         ' A missing file returns False without touching the current connection.
         If Not ArchivoExiste(BaseDatos) Then Exit Function
         If Not IsNothing(SQLComan) Then SQLComan.Dispose()
@@ -525,7 +526,7 @@ PasarDeFrente:
             Dim DBF As String = Mid(NomArc, 1, Len(NomArc) - 3) & "dbf"
             ' On failure, tries the .dbf named after the open shape file. The result of this call
             ' is still False.
-            If UCase(DBF) <> UCase(BaseDatos) Then OrigenDatos(DBF)
+            If UCase(DBF) <> UCase(Pedida) Then OrigenDatos(DBF)
             OrigenDatos = False
             Exit Function
         End Try
@@ -952,6 +953,8 @@ DejarActivo:
             nombre = DirNomDBF
             DirNomDBF = NombreDIR(nombre)
             NomDBF = NombreRAIZ(NombreFILE(nombre))
+            ' Without a dBASE driver (Jet) the layer is opened without its attribute table.
+            Try
             SQLComan = New OleDb.OleDbCommand
             BaseCon = New OleDb.OleDbConnection
             nombre = """" & DirNomDBF & """"
@@ -979,6 +982,9 @@ DejarActivo:
             End Try
             AdaDATOS = New OleDb.OleDbDataAdapter("SELECT * FROM [" & NomDBF & "]", BaseCon)
             SetDATOS = New DataSet
+            Catch
+                TablaDatos = False : NomDBF = ""
+            End Try
         End If
 
         NomArc = FileShape
