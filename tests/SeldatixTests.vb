@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports SELDATIX
 Imports Xunit
 
@@ -72,6 +73,28 @@ Public Class SeldatixTests
         End Using
     End Sub
 
+    ''' <summary>Lets the control's timers run (the deferred redraw).</summary>
+    Private Shared Sub Esperar(ms As Integer)
+        Dim Fin As Date = Now.AddMilliseconds(ms)
+        Do While Now < Fin : Application.DoEvents() : Threading.Thread.Sleep(5) : Loop
+    End Sub
+
+    ''' <summary>A mouse event on the map area at map point (x, y).</summary>
+    Private Sub Raton(Evento As String, x As Double, y As Double, Optional Boton As MouseButtons = MouseButtons.Left, Optional Delta As Integer = 0)
+        Dim e As New MouseEventArgs(Boton, 1, CInt(SELDATIXView.Geo2DibX(x)), CInt(SELDATIXView.Geo2DibY(y)), Delta)
+        GetType(Control).GetMethod("On" & Evento, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(GetType(SELDATIXView).GetField("_pbAreaGraf", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Vista), {If(Evento = "Click", EventArgs.Empty, e)})
+    End Sub
+
+    Private Sub Arrastrar(x0 As Double, y0 As Double, x1 As Double, y1 As Double)
+        Raton("MouseMove", x0, y0, MouseButtons.None) : Raton("MouseDown", x0, y0)
+        Raton("MouseMove", x1, y1)
+        Raton("Click", x1, y1) : Raton("MouseUp", x1, y1)
+    End Sub
+
+    Private Function Ventana() As Single()
+        Return {Vista.MinX, Vista.MaxX, Vista.MinY, Vista.MaxY}
+    End Function
+
     Private Function Seleccion(x As Single, y As Single) As Integer()
         Dim Objs() As Object = Nothing, N As Integer
         Vista.ObjetoPunto(x, y, x, y, Objs, N)
@@ -115,6 +138,52 @@ Public Class SeldatixTests
         Assert.Equal(0, SELDATIXView.Capas.Add(c))
         Assert.Equal(1, c.CapPoliLineas.Count)
         Assert.Equal(SELDATIXView.SiNO.No, c.DatosAsociados)
+    End Sub
+
+    <Fact>
+    Public Sub ToolsZoomPanMeasureSelectAndRaiseMouseEvents()
+        SELDATIXView.Capas.Add(New SELDATIXView.Capa(HacerShp()))
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        Vista.Regenerar()
+        Dim V() As Single = Ventana(), Ancho As Single = V(1) - V(0)
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomMas
+        Assert.Equal(Ancho * 0.8, Vista.MaxX - Vista.MinX, 2)
+        Assert.Equal((V(0) + V(1)) / 2, (Vista.MinX + Vista.MaxX) / 2, 2)
+
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomVentana
+        Assert.Equal(SELDATIXView.Comandos.ZoomVentana, Vista.Herramienta)
+        Arrastrar(5, 0, 7, 2)
+        Assert.Equal(6.0, (Vista.MinX + Vista.MaxX) / 2, 1) : Assert.Equal(1.0, (Vista.MinY + Vista.MaxY) / 2, 1)
+        Assert.InRange(Vista.MaxY - Vista.MinY, 1.9, 2.1)
+
+        Vista.Herramienta = SELDATIXView.Comandos.MoverVenta
+        V = Ventana()
+        Arrastrar(6, 1, 5.5, 1.5)
+        Assert.Equal(V(0) + 0.5, Vista.MinX, 1) : Assert.Equal(V(2) - 0.5, Vista.MinY, 1)
+
+        V = Ventana()
+        Raton("MouseWheel", 6, 1, MouseButtons.None, 120)
+        Assert.Equal((V(1) - V(0)) * 1.12, Vista.MaxX - Vista.MinX, 1)
+
+        Vista.Herramienta = SELDATIXView.Comandos.MedirDistancia
+        Assert.Equal(SELDATIXView.Comandos.MedirDistancia, Vista.Herramienta)
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomDinamico
+        Assert.Equal(SELDATIXView.Comandos.ZoomDinamico, Vista.Herramienta)
+
+        Dim Sel As Object() = Nothing, Clic As PointF, Mov As PointF
+        Dim hSel As SELDATIXView.SelObjEventHandler = Sub(n As Integer, x As Single, y As Single, ByRef o() As Object) Sel = o
+        Dim hClic As SELDATIXView.ClickMouseEventHandler = Sub(x, y, b) Clic = New PointF(x, y)
+        Dim hMov As SELDATIXView.ChangeMouseEventHandler = Sub(x, y, m) Mov = New PointF(x, y)
+        AddHandler SELDATIXView.SelObj, hSel : AddHandler SELDATIXView.ClickMouse, hClic : AddHandler SELDATIXView.ChangeMouse, hMov
+        Try
+            Vista.Herramienta = SELDATIXView.Comandos.Seleccion
+            Vista.Regenerar()
+            Arrastrar(6, 1, 6, 1)
+        Finally
+            RemoveHandler SELDATIXView.SelObj, hSel : RemoveHandler SELDATIXView.ClickMouse, hClic : RemoveHandler SELDATIXView.ChangeMouse, hMov
+        End Try
+        Assert.Equal(1, Sel.Length) : Assert.Equal(1, CInt(Sel(0).ID))
+        Assert.Equal(6.0, Clic.X, 1) : Assert.Equal(1.0, Clic.Y, 1) : Assert.Equal(6.0, Mov.X, 1)
     End Sub
 
     <Fact>
