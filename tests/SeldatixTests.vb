@@ -91,6 +91,11 @@ Public Class SeldatixTests
         Raton("Click", x1, y1) : Raton("MouseUp", x1, y1)
     End Sub
 
+    Private Function Pixel(Ima As Image, x As Double, y As Double) As Integer
+        Dim pb As Control = CType(GetType(SELDATIXView).GetField("_pbAreaGraf", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Vista), Control)
+        Return CType(Ima, Bitmap).GetPixel(pb.Left + CInt(SELDATIXView.Geo2DibX(x)), pb.Top + CInt(SELDATIXView.Geo2DibY(y))).ToArgb()
+    End Function
+
     Private Function Ventana() As Single()
         Return {Vista.MinX, Vista.MaxX, Vista.MinY, Vista.MaxY}
     End Function
@@ -184,6 +189,44 @@ Public Class SeldatixTests
         End Try
         Assert.Equal(1, Sel.Length) : Assert.Equal(1, CInt(Sel(0).ID))
         Assert.Equal(6.0, Clic.X, 1) : Assert.Equal(1.0, Clic.Y, 1) : Assert.Equal(6.0, Mov.X, 1)
+    End Sub
+
+    <Fact>
+    Public Sub ImageExportShowsFillBackgroundAndCalculationPoint()
+        Dim c As New SELDATIXView.Capa(HacerShp())
+        SELDATIXView.Capas.Add(c)
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        c.Transparencia = 1 : c.Relleno = Color.Red
+        Vista.BackColorPlano = Color.Lime
+        Dim Punto As Boolean = False
+        Dim h As SELDATIXView.CambioPuntoEventHandler = Sub() Punto = True
+        AddHandler SELDATIXView.CambioPunto, h
+        Vista.ActivarPunto = True
+        Arrastrar(4, 3, 4, 3)
+        RemoveHandler SELDATIXView.CambioPunto, h
+        Assert.True(Punto)
+        Assert.Equal(4.0, Vista.PuntoCalculo.X, 1) : Assert.Equal(3.0, Vista.PuntoCalculo.Y, 1)
+        Vista.Regenerar()
+        Dim Ima As Image = Vista.Imagen(False, True)
+        Assert.Equal(Color.Red.ToArgb(), Pixel(Ima, 2, 2))
+        Assert.Equal(Color.Lime.ToArgb(), Pixel(Ima, 4, 1))
+        Assert.Equal(Color.Red.ToArgb(), Pixel(Ima, 4, 3))
+        Assert.Equal(Color.Lime.ToArgb(), Pixel(Vista.Imagen(False, False), 4, 3))
+    End Sub
+
+    <Fact>
+    Public Sub UndoAndRedoRestoreTheViews()
+        SELDATIXView.Capas.Add(New SELDATIXView.Capa(HacerShp()))
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        Vista.Regenerar()
+        Dim V1() As Single = Ventana()
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomMas
+        Vista.Regenerar()
+        Dim V2() As Single = Ventana()
+        Vista.Deshacer()
+        Assert.Equal(V1, Ventana())
+        Vista.ReaHacer()
+        Assert.Equal(V2, Ventana())
     End Sub
 
     <Fact>
