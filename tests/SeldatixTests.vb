@@ -122,6 +122,33 @@ Public Class SeldatixTests
     End Sub
 
     <Fact>
+    Public Sub GridPaletteContoursAndSmoothing()
+        Dim g As New SELDATIXView.Grilla(HacerGrd())
+        SELDATIXView.Grillas.Add(g)
+        g.Visible = True
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        g.Paleta.AutoColor = SELDATIXView.ColDist.Rojo_Azul
+        Vista.Regenerar()
+        Dim Ima As Image = Vista.Imagen(False, False), Medio As Integer = Pixel(Ima, 11.5, 21)
+        Assert.Equal(Color.Blue.ToArgb(), Pixel(Ima, 10.1, 20.1))
+        Assert.Equal(Color.Red.ToArgb(), g.Paleta(g.Paleta.TotalRangos - 1).Color.ToArgb())
+        Assert.NotEqual(Color.Blue.ToArgb(), Medio)
+
+        ' Contours pass through the centres of the cells that Redibujar paints (one cell per node).
+        g.Paso = 5
+        Dim Iso As SELDATIXView.Capa = GetType(SELDATIXView.Grilla).GetField("CapIso", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(g)
+        Assert.Equal(3, Iso.CapPoliLineas.Count)
+        For i = 0 To Iso.CapPoliLineas.Count
+            Dim pl = Iso.CapPoliLineas(i), y As Single = If(CSng(pl.Tag) < 15, 20.5F, 21.5F)
+            Assert.All(Enumerable.Range(0, pl.TotalPuntos + 1), Sub(k) Assert.Equal(y, pl(k).Y, 3))
+        Next
+
+        g.Ponderado = 2
+        Vista.Regenerar()
+        Assert.NotEqual(Medio, Pixel(Vista.Imagen(False, False), 11.5, 21))
+    End Sub
+
+    <Fact>
     Public Sub ShapefileLayerLoadsAndSelectsThePolygonUnderThePoint()
         Dim c As New SELDATIXView.Capa(HacerShp())
         Assert.Equal(0, SELDATIXView.Capas.Add(c))

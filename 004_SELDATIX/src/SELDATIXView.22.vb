@@ -22,10 +22,10 @@ Partial Public Class SELDATIXView
             htilo.Priority = System.Threading.ThreadPriority.AboveNormal
 
             Dim PasX, PasY, pot2 As Single
-            ' Cell width is the visible span over NumDX + 1 cells. For example, IniX 0, FinX 100
-            ' and NumDX 9 give PasX = 10.
-            PasX = (ObjVis.FinX - ObjVis.IniX) / (NumDX + 1)
-            PasY = (ObjVis.FinY - ObjVis.IniY) / (NumDY + 1)
+            ' Cell width is the span over NumDX cells, as Redibujar draws them. For example, IniX 0,
+            ' FinX 100 and NumDX 10 give PasX = 10.
+            PasX = (ObjVis.FinX - ObjVis.IniX) / NumDX
+            PasY = (ObjVis.FinY - ObjVis.IniY) / NumDY
 
 
             CapIso.CapPoliLineas.Clear()
