@@ -41,9 +41,9 @@ Public Class SeldatixTests
     End Sub
 
     ''' <summary>Polygon shapefile (.shp + .shx): a square (1,1)-(3,3) and the triangle (5,0) (9,0) (5,4).</summary>
-    Private Function HacerShp() As String
+    Private Function HacerShp(Optional Nombre As String = "t") As String
         Dim figs()() As Double = {New Double() {1, 1, 1, 3, 3, 3, 3, 1, 1, 1}, New Double() {5, 0, 5, 4, 9, 0, 5, 0}}
-        Dim f As String = Path.Combine(Dir, "t.shp")
+        Dim f As String = Path.Combine(Dir, Nombre & ".shp")
         Dim shx As New List(Of Integer)
         Using w As New BinaryWriter(File.Create(f))
             BE(w, 9994) : For i = 1 To 5 : BE(w, 0) : Next : BE(w, 0) : w.Write(1000) : w.Write(5)
@@ -170,6 +170,45 @@ Public Class SeldatixTests
         Assert.Equal(0, SELDATIXView.Capas.Add(c))
         Assert.Equal(1, c.CapPoliLineas.Count)
         Assert.Equal(SELDATIXView.SiNO.No, c.DatosAsociados)
+    End Sub
+
+    <Fact>
+    Public Sub LayersReorderAndRemove()
+        Dim c() As SELDATIXView.Capa = {New SELDATIXView.Capa(HacerShp("a")), New SELDATIXView.Capa(HacerShp("b")), New SELDATIXView.Capa(HacerShp("c"))}
+        For Each k In c : SELDATIXView.Capas.Add(k) : Next
+        Dim Orden = Function() CType(GetType(SELDATIXView.ColeccionCapas).GetField("OrdenRedib", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Integer())
+        SELDATIXView.Capas.AlFondo(2)
+        Assert.Equal({2, 1, 0}, Orden())
+        SELDATIXView.Capas.AlFrente(2)
+        Assert.Equal({0, 1, 2}, Orden())
+        SELDATIXView.Capas.AlFondo(c(2))
+        Assert.Equal({2, 0, 1}, Orden())
+        SELDATIXView.Capas.Remove(c(1))
+        Assert.Equal(1, SELDATIXView.Capas.Count)
+        Assert.Same(c(2), SELDATIXView.Capas(1))
+        Assert.Equal({1, 0}, Orden())
+    End Sub
+
+    <Fact>
+    Public Sub OverviewMapShowsItsLayersAndMovesTheMainView()
+        Dim c As New SELDATIXView.Capa(HacerShp())
+        SELDATIXView.Capas.Add(c)
+        c.Aerea = SELDATIXView.SiNO.Si
+        Dim pb As New PictureBox With {.Size = New Size(90, 60), .BackColor = Color.White}
+        Frm.Controls.Add(pb) : pb.BringToFront()
+        SELDATIXView.VistaAerea = New SELDATIXView.VisAer(pb)
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        Vista.Regenerar()
+        Dim Ima As Bitmap = CType(pb.Image, Bitmap)
+        Assert.Contains(Enumerable.Range(0, 90).SelectMany(Function(x) Enumerable.Range(0, 50).Select(Function(y) Ima.GetPixel(x, y).ToArgb())), Function(p) p <> Color.White.ToArgb())
+        SELDATIXView.VistaAerea.Herramienta = SELDATIXView.VisAer.ComandosAerea.PuntoVisual
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pb, {New MouseEventArgs(MouseButtons.Left, 1, 45, 25, 0)})
+        Assert.Equal(5.0, (Vista.MinX + Vista.MaxX) / 2, 0) : Assert.Equal(2.0, (Vista.MinY + Vista.MaxY) / 2, 0)
+        Assert.InRange(Vista.MaxX - Vista.MinX, 0.001, 0.01)
+        Dim pb2 As New PictureBox With {.Size = New Size(150, 110)}
+        SELDATIXView.VistaAerea.AreaDibujo = pb2
+        Assert.Equal(150, pb2.Image.Width)
+        SELDATIXView.VistaAerea = Nothing
     End Sub
 
     <Fact>

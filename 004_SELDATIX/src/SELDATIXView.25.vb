@@ -257,7 +257,7 @@ Partial Public Class SELDATIXView
             If Cap Is Nothing Then
                 Return -1
             ElseIf Not Cap.Cargado Then
-                Exit Function
+                Return -1
             ElseIf ACapas Is Nothing Then
                 ReDim ACapas(0)
                 ReDim OrdenRedib(0)
@@ -493,12 +493,12 @@ Partial Public Class SELDATIXView
         End Sub
 
         Public Sub AlFondo(ByVal IndiceCapa As Integer)
-            ' Swaps the order entries at positions 0 and IndiceCapa. All other positions stay
-            ' where they are.
+            ' Swaps layer IndiceCapa's order entry with the one at position 0. All other positions
+            ' stay where they are.
             If OrdenRedib(0) = IndiceCapa Then Exit Sub
             Dim x As Integer = OrdenRedib(0)
-            OrdenRedib(0) = OrdenRedib(IndiceCapa)
-            OrdenRedib(IndiceCapa) = x
+            OrdenRedib(Array.IndexOf(OrdenRedib, IndiceCapa)) = x
+            OrdenRedib(0) = IndiceCapa
         End Sub
 
         Public Sub AlFondo(ByVal SupCapa As Capa)
@@ -521,11 +521,11 @@ Partial Public Class SELDATIXView
         End Sub
 
         Public Sub AlFrente(ByVal IndiceCapa As Integer)
-            ' Swaps the order entries at the last position and at IndiceCapa.
+            ' Swaps layer IndiceCapa's order entry with the one at the last position.
             If OrdenRedib(UBound(OrdenRedib)) = IndiceCapa Then Exit Sub
             Dim x As Integer = OrdenRedib(UBound(OrdenRedib))
-            OrdenRedib(UBound(OrdenRedib)) = OrdenRedib(IndiceCapa)
-            OrdenRedib(IndiceCapa) = x
+            OrdenRedib(Array.IndexOf(OrdenRedib, IndiceCapa)) = x
+            OrdenRedib(UBound(OrdenRedib)) = IndiceCapa
         End Sub
 
         Public Sub AlFrente(ByVal SupCapa As Capa)

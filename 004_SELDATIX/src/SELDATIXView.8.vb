@@ -389,9 +389,9 @@ Partial Public Class SELDATIXView
                 Return ControlGraf
             End Get
             Set(ByVal value As PictureBox)
+                ControlGraf = value
                 AltGraf = ControlGraf.ClientSize.Height - 10
                 AncGraf = ControlGraf.ClientSize.Width
-                ControlGraf = value
 
                 If AltGraf > 0 And AncGraf > 0 Then
                     ControlGraf.Image = _
