@@ -122,6 +122,25 @@ Public Class SeldatixTests
     End Sub
 
     <Fact>
+    Public Sub AmeHazardGridLoadsWithItsScenarioAndValues()
+        Dim g As New WELTEZO.FileTypes.ModGRN(WELTEZO.FileTypes.Enumeraciones.TipoVariable.hazardtype, 3, 2, 10, 12, 20, 21, 0, 12)
+        For i = 1 To 3 : For j = 1 To 2 : g.SetZValue(i, j, i + 10 * (j - 1)) : Next : Next
+        Dim e As New WELTEZO.HazardGrid.EscenarioNormal("VEI 3", 0.25, 1, 1)
+        e.mvarGrids(1, 1) = g
+        Dim f As String = Path.Combine(Dir, "t.ame")
+        WELTEZO.HazardGrid.AMENormal.WriteAME(f, WELTEZO.HazardGrid.TipoAmenaza.FlujosLava, New WELTEZO.MetadatosCAPRA.MetaDatosCAPRA, {e})
+        Dim gr As New SELDATIXView.Grilla(f)
+        SELDATIXView.Grillas.Add(gr)
+        gr.Visible = True
+        Assert.Equal({10.0F, 12.0F, 20.0F, 21.0F}, {gr.LMinX, gr.LMaxX, gr.LMinY, gr.LMaxY})
+        Assert.Equal("VEI 3", gr.NomEscenario(0))
+        Assert.Equal(0.25F, gr.Frecuencia)
+        Assert.Equal(12.0, gr(11.0F, 21.0F), 3)
+        Assert.Equal(3.0, gr(12.0F, 20.0F), 3)
+        Assert.Equal(7.5, gr(11.5F, 20.5F), 3)
+    End Sub
+
+    <Fact>
     Public Sub GridPaletteContoursAndSmoothing()
         Dim g As New SELDATIXView.Grilla(HacerGrd())
         SELDATIXView.Grillas.Add(g)
