@@ -254,11 +254,17 @@ Public Class SeldatixTests
         V = Ventana()
         Raton("MouseWheel", 6, 1, MouseButtons.None, 120)
         Assert.Equal((V(1) - V(0)) * 1.12, Vista.MaxX - Vista.MinX, 1)
+        Esperar(700)
 
         Vista.Herramienta = SELDATIXView.Comandos.MedirDistancia
         Assert.Equal(SELDATIXView.Comandos.MedirDistancia, Vista.Herramienta)
         Vista.Herramienta = SELDATIXView.Comandos.ZoomDinamico
         Assert.Equal(SELDATIXView.Comandos.ZoomDinamico, Vista.Herramienta)
+        V = Ventana()
+        Dim Alto As Double = SELDATIXView.Geo2DibY(V(2)) - SELDATIXView.Geo2DibY(V(3)), Sube As Double = (V(3) - V(2)) / 4
+        Arrastrar(6, 1, 6, 1 + Sube)
+        Assert.Equal((V(1) - V(0)) * (1 + 0.05 * Alto / 4 / Alto), Vista.MaxX - Vista.MinX, 2)
+        Esperar(200)
 
         Dim Sel As Object() = Nothing, Clic As PointF, Mov As PointF
         Dim hSel As SELDATIXView.SelObjEventHandler = Sub(n As Integer, x As Single, y As Single, ByRef o() As Object) Sel = o
