@@ -100,9 +100,9 @@ Public Class SeldatixTests
         Return {Vista.MinX, Vista.MaxX, Vista.MinY, Vista.MaxY}
     End Function
 
-    Private Function Seleccion(x As Single, y As Single) As Integer()
+    Private Function Seleccion(x As Single, y As Single, Optional x2 As Single = Single.NaN, Optional y2 As Single = Single.NaN) As Integer()
         Dim Objs() As Object = Nothing, N As Integer
-        Vista.ObjetoPunto(x, y, x, y, Objs, N)
+        Vista.ObjetoPunto(x, y, If(Single.IsNaN(x2), x, x2), If(Single.IsNaN(y2), y, y2), Objs, N)
         Return Enumerable.Range(0, N + 1).Select(Function(i) CInt(Objs(i).ID)).ToArray()
     End Function
 
@@ -179,6 +179,7 @@ Public Class SeldatixTests
         Assert.Equal({1}, Seleccion(6, 1))
         Assert.Empty(Seleccion(8, 3))
         Assert.Empty(Seleccion(4, 2))
+        Assert.Equal({1}, Seleccion(4.5, 0.5, 7, 3.5))
     End Sub
 
     <Fact>

@@ -105,7 +105,6 @@ Partial Public Class SELDATIXView
                     For Dib1 = 0 To Capa.CapPoliLineas.Count
                         Pol = Capa.CapPoliLineas(Dib1)
                         Seleccionado = ObjetoVisibleArea(Pol.MinX, Pol.MinY, Pol.MaxX, Pol.MaxY, X1, Y1, X2, Y2)
-                        Seleccionado = Seleccionado And DentroPolilinea(GeoX0, GeoY0, Pol)
                         If Pol.Visible And Seleccionado Then
                             TotObj += 1
                             ReDim Preserve Objetos(TotObj)
