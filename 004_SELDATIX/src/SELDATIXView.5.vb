@@ -105,7 +105,6 @@ Partial Public Class SELDATIXView
                     For Dib1 = 0 To Capa.CapPoliLineas.Count
                         Pol = Capa.CapPoliLineas(Dib1)
                         Seleccionado = ObjetoVisibleArea(Pol.MinX, Pol.MinY, Pol.MaxX, Pol.MaxY, X1, Y1, X2, Y2)
-                        Seleccionado = Seleccionado And DentroPolilinea(GeoX0, GeoY0, Pol)
                         If Pol.Visible And Seleccionado Then
                             TotObj += 1
                             ReDim Preserve Objetos(TotObj)
@@ -266,7 +265,7 @@ Partial Public Class SELDATIXView
                     If VerCerrada Then
                         VerImpar = (Punto1.Y <> Punto3(Dib2).Y)
                         If VerImpar Then
-                            Dist2 = (Punto1.Y - Punto1.Y) * (Punto3(I - Inicio).X - Punto1.X) / (Punto3(Dib2).Y - Punto1.Y) + Punto1.X
+                            Dist2 = (Punto1.Y - Punto2.Y) * (Punto3(Dib2).X - Punto2.X) / (Punto3(Dib2).Y - Punto2.Y) + Punto2.X
                             VerImpar = Punto1.X = Punto3(Dib2).X Or Punto1.X <= Dist2
                             If VerImpar Then Cruces += 1
                         End If
