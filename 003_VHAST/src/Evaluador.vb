@@ -882,4 +882,185 @@ Public Class Evaluador
 
 #End Region
 
+#Region "Análisis de amenaza"
+
+    ''' <summary>
+    ''' Deterministic run from one vent with the given intensity. Returns the name of a temporary .ame
+    ''' file, or Nothing with the reason in errMessage.
+    ''' </summary>
+    Public Function analizar(ByVal tipoProductoPrm As String, ByVal modelo As IModelo, ByVal ventPrm As PointType, ByVal intensidad As Double, ByRef errMessage As String) As String
+        Return CorrerAnalisis(tipoProductoPrm, modelo, New PointType() {ventPrm}, intensidad, 0, errMessage)
+    End Function
+
+    ''' <summary>
+    ''' Probabilistic run from one vent: iteracionesPrm simulations for each VEI of the product's rate
+    ''' table.
+    ''' </summary>
+    Public Function analizar(ByVal tipoProductoPrm As String, ByVal modelo As IModelo, ByVal ventPrm As PointType, ByVal iteracionesPrm As Integer, ByRef errMessage As String) As String
+        Return CorrerAnalisis(tipoProductoPrm, modelo, New PointType() {ventPrm}, 0, Math.Max(iteracionesPrm, 1), errMessage)
+    End Function
+
+    ''' <summary>
+    ''' Deterministic run from the vents held in vent (multiple vents or the susceptibility maxima).
+    ''' </summary>
+    Public Function analizar(ByVal tipoProductoPrm As String, ByVal modelo As IModelo, ByVal intensidad As Double, ByRef errMessage As String) As String
+        Return CorrerAnalisis(tipoProductoPrm, modelo, vent, intensidad, 0, errMessage)
+    End Function
+
+    Public Function analizar(ByVal tipoProductoPrm As String, ByVal modelo As IModelo, ByVal iteracionesPrm As Integer, ByRef errMessage As String) As String
+        Return CorrerAnalisis(tipoProductoPrm, modelo, vent, 0, Math.Max(iteracionesPrm, 1), errMessage)
+    End Function
+
+    ''' <summary>
+    ''' Runs the product from every vent, deterministic (iteracionesPrm = 0, the given intensity) or
+    ''' probabilistic (iteracionesPrm intensities per VEI drawn from the normal of the intensity row
+    ''' VEI, mean, deviation). Each vent, VEI and wind field gives one scenario, whose moment 1 is the
+    ''' mean grid of its runs and moment 2 their deviation. Its frequency is the vent's share (the
+    ''' susceptibility at the vent over the sum at all vents for the grid, equal shares otherwise)
+    ''' times the VEI's rate of occurrence (its exceedance rate minus that of the next VEI, 1 when
+    ''' deterministic) times the wind field's frequency.
+    ''' </summary>
+    Private Function CorrerAnalisis(ByVal tipoProductoPrm As String, ByVal modelo As IModelo, ByVal ventosas() As PointType, ByVal intensidad As Double, ByVal iteracionesPrm As Integer, ByRef errMessage As String) As String
+        Dim topo As ModGRN = topografia.darTopografia()
+        Dim prod As IProducto, pyro As PyroFlowHazard = Nothing, tasas As PointPairList
+        Dim tipo As WELTEZO.HazardGrid.TipoAmenaza
+        Dim vs As New List(Of PointType), pesos As New List(Of Double), fuera As Integer = 0
+        Dim casos As New List(Of Double()) ' VEI, frecuencia, media, desviación
+        Dim escenarios As New List(Of WELTEZO.HazardGrid.EscenarioNormal)
+        Dim frm As Main = My.Forms.Main
+        errMessage = ""
+        Try
+            If tipoProductoPrm = FLUJOS_LAVA Then
+                prod = New LavaFlowHazard : tasas = veiLava : tipo = WELTEZO.HazardGrid.TipoAmenaza.FlujosLava
+            ElseIf tipoProductoPrm = FLUJOS_PIROCLASTICOS Then
+                pyro = New PyroFlowHazard : prod = pyro : tasas = veiPDC : tipo = WELTEZO.HazardGrid.TipoAmenaza.FlujosPiroclasticos
+            Else
+                prod = New TephraFallHazard : tasas = veiTephra : tipo = WELTEZO.HazardGrid.TipoAmenaza.CaidaCeniza
+            End If
+            prod.setModelo(modelo)
+            TipoProducto = tipoProductoPrm
+            Iteraciones = iteracionesPrm
+
+            If Not IsNothing(ventosas) Then
+                For Each v As PointType In ventosas
+                    If Not IsNothing(v) Then
+                        If Not topo.InsideGrid(v) Then fuera += 1
+                        vs.Add(v)
+                        pesos.Add(If(TipoVentosa = GRILLA_SUSCEPTIBILIDAD AndAlso Not IsNothing(susceptibilidad), susceptibilidad.sgrid.GetZValue(v, TipoInterpolacion.Bilineal), 1))
+                    End If
+                Next
+            End If
+            If vs.Count = 0 Then
+                errMessage = My.Resources.NoVentAdded
+            ElseIf fuera > 0 Then
+                errMessage = If(vs.Count = 1, My.Resources.VentOutOfBounds, fuera & My.Resources.MultiVentOutOfBounds)
+            End If
+            If errMessage <> "" Then Return Nothing
+            If pesos.Sum() <= 0 Then pesos = vs.Select(Function(v) 1.0).ToList()
+            Dim sumaPesos As Double = pesos.Sum()
+
+            If iteracionesPrm = 0 Then
+                casos.Add(New Double() {0, 1, intensidad, 0})
+            ElseIf Not IsNothing(tasas) Then
+                Dim orden As List(Of PointPair) = tasas.OrderBy(Function(p) p.X).ToList()
+                For k As Integer = 0 To orden.Count - 1
+                    Dim vei As Double = orden(k).X
+                    Dim frec As Double = orden(k).Y - If(k < orden.Count - 1, orden(k + 1).Y, 0)
+                    If frec > 0 Then
+                        Dim fila As PointPair = If(IsNothing(intensidades), Nothing, intensidades.FirstOrDefault(Function(p) p.X = vei))
+                        If IsNothing(fila) Then
+                            errMessage = My.Resources.AnalysisIntensity & " " & My.Resources.VEI & " " & vei
+                            Return Nothing
+                        End If
+                        casos.Add(New Double() {vei, frec, fila.Y, fila.Z})
+                    End If
+                Next
+            End If
+            If casos.Count = 0 Then
+                errMessage = My.Resources.VEIRate & ": " & tipoProductoPrm
+                Return Nothing
+            End If
+
+            If Not IsNothing(pyro) Then
+                frm.ToolStripStatusLabel2.Text = My.Resources.EnergyConeAngle & ": " & pyro.AnguloCaracteristico
+                frm.ToolStripStatusLabel2.Text = My.Resources.EnergyConeAccessVerify & ": " & pyro.VerificarAccesibilidad
+            ElseIf TypeOf prod Is LavaFlowHazard Then
+                frm.ToolStripStatusLabel2.Text = My.Resources.LavaFlowThickness & ": " & CType(prod, LavaFlowHazard).EspesorFlujo
+            End If
+
+            Dim campos As Integer = Math.Max(prod.FieldCount, 1)
+            Dim corridas As Integer = Math.Max(iteracionesPrm, 1)
+            TephraFallHazard.DetSingleVent = (vs.Count * casos.Count * campos * corridas = 1)
+            frm.ToolStripProgressBar1.Maximum = vs.Count * casos.Count * campos * corridas
+            frm.ToolStripProgressBar1.Value = 0
+            frm.ToolStripProgressBar1.Step = 1
+
+            For k As Integer = 0 To vs.Count - 1
+                frm.ToolStripStatusLabel2.Text = My.Resources.AnalysisOnCurrentVent & " (" & vs(k).x & ", " & vs(k).y & ")"
+                For Each caso As Double() In casos
+                    If iteracionesPrm > 0 Then prod.setvolumen(CInt(caso(0)))
+                    For f As Integer = 0 To campos - 1
+                        prod.SetFieldID(f)
+                        Dim nombre As String = If(iteracionesPrm = 0, My.Resources.AnalysisIntensity & " " & caso(2), My.Resources.VEI & " " & caso(0))
+                        If prod.FieldCount > 0 Then nombre &= ", " & My.Resources.WindDirection & " " & CType(modelo.darParametroCompuesto(TephraFallHazard.CARACTERISTICAS_VIENTO), List(Of WindField))(f).Name
+                        If vs.Count > 1 Then nombre &= " (" & vs(k).x & ", " & vs(k).y & ")"
+                        frm.ToolStripStatusLabel2.Text = nombre
+
+                        VMath.NewInt(topo)
+                        For it As Integer = 1 To corridas
+                            Dim intensidadRun As Double = caso(2)
+                            If iteracionesPrm > 0 Then
+                                frm.ToolStripStatusLabel2.Text = My.Resources.AnalysisSimulation & " " & it & " / " & corridas
+                                ' Draws again until the intensity (a length or a height) is positive.
+                                Do
+                                    intensidadRun = Normal(caso(3), caso(2))
+                                Loop Until intensidadRun > 0 Or caso(3) <= 0
+                            End If
+                            prod.correrAnalisis(topo, vs(k), intensidadRun, False, f)
+                            If Cancelado(errMessage) Then Return Nothing
+                            If Not IsNothing(pyro) AndAlso pyro.VerificarAccesibilidad Then
+                                frm.ToolStripStatusLabel2.Text = My.Resources.AnalysisVerifyingAccess
+                                VerificarAccesibilidad(vs(k), topo, pyro.hflowgrid, pyro.pyroflowgrid, pyro.hflowgrid)
+                                If Cancelado(errMessage) Then Return Nothing
+                            End If
+                            VMath.addInt(prod.getGrid())
+                            frm.ToolStripProgressBar1.PerformStep()
+                        Next
+
+                        Dim esc As New WELTEZO.HazardGrid.EscenarioNormal(nombre, pesos(k) / sumaPesos * caso(1) * prod(f), 1, 2)
+                        esc.mvarGrids(1, 1) = GetMedia(VMath.Int, corridas)
+                        esc.mvarGrids(1, 2) = GetDesv(VMath.Int, VMath.Int2, corridas)
+                        ' With one run GetMedia hands back the accumulator itself, so the next
+                        ' scenario gets a new one.
+                        VMath.Int = New ModGRN(TipoVariable.Altura)
+                        escenarios.Add(esc)
+                    Next
+                Next
+            Next
+
+            Dim archivo As String = Path.GetTempFileName()
+            WELTEZO.HazardGrid.AMENormal.WriteAME(archivo, tipo, CreaMetadatosFI(tipoProductoPrm, escenarios.Count), escenarios)
+            frm.ToolStripStatusLabel2.Text = My.Resources.AnalysisDone
+            Return archivo
+        Catch ex As Exception
+            errMessage = ex.Message
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Lets a pending cancel click run; True, with the cancel text in errMessage, when the run was
+    ''' cancelled.
+    ''' </summary>
+    Private Function Cancelado(ByRef errMessage As String) As Boolean
+        Application.DoEvents()
+        If My.Forms.Main.cancelled Then
+            My.Forms.Main.AfterCancel()
+            errMessage = My.Resources.ProcessCancelledByUser
+        End If
+        Return My.Forms.Main.cancelled
+    End Function
+
+#End Region
+
 End Class
