@@ -695,11 +695,8 @@ Public Class Evaluador
         Next
 
         'Celda de la ventosa
-        accesible.SetZValue(CInt(accesible.Nx - accesible.Nx * (accesible.Xhi - vent.x) / (accesible.Xhi - accesible.Xlo)),
-                            CInt(accesible.Ny - accesible.Ny * (accesible.Yhi - vent.y) / (accesible.Yhi - accesible.Ylo)), 2)
-        ' Maps the vent coordinate to a cell by its fraction of the extent. Example: Nx=100,
-        ' Xlo=0, Xhi=1000 and x=250 give 100 - 100*750/1000 = 25. The vent cell becomes the front
-        ' even when its flow height is 0.
+        accesible.SetZValue(accesible.SacaIndices(vent, TipoInterpolacion.Bilineal).X, accesible.SacaIndices(vent, TipoInterpolacion.Bilineal).Y, 2)
+        ' The node nearest to the vent becomes the front even when its flow height is 0.
         terminado = False
 
         ' Each pass grows the reached area by one ring. Cells marked 1 do not spread until the

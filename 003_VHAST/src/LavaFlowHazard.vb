@@ -38,13 +38,13 @@ Public Class LavaFlowHazard
     End Sub
 
     ''' <summary>
-    ''' Values arrive as text and go through CDbl before CInt, so "3.0" is accepted; CInt rounds, so
-    ''' an angle of "2.6" becomes 3.
+    ''' Values arrive as text and go through CDbl, so "3.0" is accepted; the counts are rounded by
+    ''' CInt and the angle (degrees) is kept whole, so "22.5" stays 22.5.
     ''' </summary>
     Public Sub setModelo(ByVal modelo As IModelo) Implements IProducto.setModelo
         Me.EspesorFlujo = CDbl(modelo.darParametro(ESPESOR_FLUJO))
         Me.N = CInt(CDbl(modelo.darParametro(N_DIRECCIONES)))
-        Me.alpha = CInt(CDbl(modelo.darParametro(ANGULO_ALPHA)))
+        Me.alpha = CDbl(modelo.darParametro(ANGULO_ALPHA))
         Me.Niter = CInt(CDbl(modelo.darParametro(ITERACIONES)))
 
     End Sub
@@ -78,14 +78,13 @@ Public Class LavaFlowHazard
         End Set
     End Property
     ''' <summary>
-    ''' Stored as Double but read and written as Integer, so any fraction is lost. nextpoint passes
-    ''' j * alpha to Math.Cos and Math.Sin, which take radians.
+    ''' The angle between direction axes, in degrees; nextpoint turns j * alpha into radians.
     ''' </summary>
-    Public Property alpha() As Integer
+    Public Property alpha() As Double
         Get
-            Return CInt(_alpha)
+            Return _alpha
         End Get
-        Set(ByVal Value As Integer)
+        Set(ByVal Value As Double)
             _alpha = Value
         End Set
     End Property
@@ -390,9 +389,9 @@ Public Class LavaFlowHazard
         Ventpoint.y = Vent.y + R
         Dim pto As Crisis.Geometry.PointType = Ventpoint
 
-        ' The geodesic length of one diagonal R offset, in metres. It is used as the length of
-        ' each step.
-        Distancia_Minima = pto.DistGeo(Ventpoint, Vent) * 1000   ''Factor 1000 para pasar el dato a m
+        ' The length of one diagonal R offset, in metres (geodesic when the grid is geographic). It
+        ' is used as the length of each step.
+        Distancia_Minima = If(PanelTopografia.UTM, R * Math.Sqrt(2), pto.DistGeo(Ventpoint, Vent) * 1000)   ''Factor 1000 para pasar el dato a m
 
         ReDim points(0) : points(0) = Vent : N = 1
 
@@ -434,20 +433,20 @@ Public Class LavaFlowHazard
 
         z_t = CSng(topo.GetZValue(lastpoint, WELTEZO.FileTypes.TipoInterpolacion.Bilineal))
 
-        ' N here is the N property, so there are N + 1 candidate directions, indexed 0 to N.
-        ReDim nz(N), zz(N), Pzn(N), Pznacum(N), zpoint(N)
+        ' N here is the N property, so there are N candidate directions, indexed 0 to N - 1.
+        ReDim nz(N - 1), zz(N - 1), Pzn(N - 1), Pznacum(N - 1), zpoint(N - 1)
 
         p = New Crisis.Geometry.PointType(lastpoint)
 
         TotalPz = 0.0 : Delta = 1    ''Variable incremento de barrido de la observación de profundidad
 
         ' Generar los N puntos para los ejes
-        For j = 0 To N
+        For j = 0 To N - 1
 
             zpoint(j) = Crisis.Geometry.PointType.PuntoNulo
             ' Candidates lie at angle j * alpha and distance R * Delta from the last point.
-            zpoint(j).x = lastpoint.x + (R * Delta * Math.Cos(j * alpha))
-            zpoint(j).y = lastpoint.y + (R * Delta * Math.Sin(j * alpha))
+            zpoint(j).x = lastpoint.x + (R * Delta * Math.Cos(j * alpha * Math.PI / 180))
+            zpoint(j).y = lastpoint.y + (R * Delta * Math.Sin(j * alpha * Math.PI / 180))
             nz(j) = CSng(topo.GetZValue(zpoint(j), WELTEZO.FileTypes.TipoInterpolacion.Bilineal))
             ' The weight is how far the flow surface (terrain plus hc) stands above the neighbour;
             ' neighbours at or above that surface get 0. For example, with z_t 100 and hc 2,
@@ -461,17 +460,18 @@ Public Class LavaFlowHazard
             TotalPz = TotalPz + zz(j)
         Next
 
-        For j = 0 To N
+        For j = 0 To N - 1
             Pzn(j) = zz(j) / TotalPz
         Next
 
         Pznacum(0) = Pzn(0)
-        For j = 1 To N
+        For j = 1 To N - 1
             Pznacum(j) = Pznacum(j - 1) + Pzn(j)
         Next
 
 
-        If Pznacum(N) = 0 Then
+        ' Every neighbour above the flow surface gives 0 / 0, so NaN counts as no way down.
+        If Not Pznacum(N - 1) > 0 Then
 
             Delta += 1
 

@@ -54,8 +54,8 @@ Public Class PyroFlowHazard
     End Sub
 
     Private Function CAccBol(ByVal valor As String) As Boolean
-        ' Only the localized Yes text gives True; any other text, including empty, gives False.
-        If valor = My.Resources.Yes Then
+        ' The panel passes "True" or "False"; any other text, including empty, gives False.
+        If valor = "True" Then
             Return True
         Else
             Return False
@@ -173,11 +173,10 @@ Public Class PyroFlowHazard
             For j = 1 To topo.Ny
 
                 If PanelTopografia.UTM Then
-                    ' Cell coordinates use span * i / N for i from 1, so i = Nx lands on Xhi. For
-                    ' example, Xlo 0, Xhi 100 and Nx 10 give 10 for i = 1.
-                    dist = Math.Sqrt((topo.Xlo + (topo.Xhi - topo.Xlo) * i / topo.Nx - vent.x) ^ 2 + (topo.Ylo + (topo.Yhi - topo.Ylo) * j / topo.Ny - vent.y) ^ 2)
+                    ' Grid units are metres here.
+                    dist = Math.Sqrt((topo.GetCoordinates(i, j).x - vent.x) ^ 2 + (topo.GetCoordinates(i, j).y - vent.y) ^ 2) / 1000 '[km]
                 Else
-                    Points = New PointType(topo.Xlo + (topo.Xhi - topo.Xlo) * i / topo.Nx, topo.Ylo + (topo.Yhi - topo.Ylo) * j / topo.Ny)
+                    Points = topo.GetCoordinates(i, j)
                     Dim pNorm As PointType = vent.KiloNormaliza(Points)
                     dist = Math.Sqrt((pNorm.x) ^ 2 + (pNorm.y) ^ 2) '[km]
                 End If

@@ -1,0 +1,152 @@
+Imports Xunit
+Imports WELTEZO.FileTypes
+Imports WELTEZO.HazardGrid
+Imports Crisis.Geometry
+Imports ZedGraph
+Imports VHAST
+
+''' <summary>Hazard runs through Evaluador.analizar, as Main.Ejecutar calls it, read back from the .ame written.</summary>
+Public Class AnalysisTests
+
+    ''' <summary>An evaluator on a 41 x 41 UTM topography over (1000..5000, 1000..5000) with height z(x, y).</summary>
+    Private Shared Function EnTopografia(z As Func(Of Double, Double, Double)) As Evaluador
+        Dim g As New ModGRN(Enumeraciones.TipoVariable.Altura, 41, 41, 1000, 5000, 1000, 5000, 0, 0)
+        For i As Integer = 1 To 41
+            For j As Integer = 1 To 41
+                Dim p As PointType = g.GetCoordinates(i, j)
+                g.SetZValue(i, j, z(p.x, p.y))
+            Next
+        Next
+        Dim archivo As String = IO.Path.GetTempFileName()
+        g.WriteGRNToFile(archivo)
+        PanelTopografia.UTM = True
+        Dim e As New Evaluador
+        e.cargarTopografia(archivo, False)
+        Return e
+    End Function
+
+    ''' <summary>Lava parameters as PanelFlujosLava.getModelo gives them.</summary>
+    Private Shared Function ModeloLava(iteraciones As String) As Modelo
+        Dim m As New Modelo
+        m.agregarParametro("Espesor de flujo", "1")
+        m.agregarParametro("Número de direcciones", "8")
+        m.agregarParametro("Ángulo entre ejes de dirección", "45")
+        m.agregarParametro("Número de iteraciones", iteraciones)
+        Return m
+    End Function
+
+    ''' <summary>A string of VHAST's resources.</summary>
+    Private Shared Function Texto(nombre As String) As String
+        Return New Resources.ResourceManager("VHAST.Resources", GetType(Evaluador).Assembly).GetString(nombre)
+    End Function
+
+    Private Shared Function Abre(archivo As String, err As String) As AMENormal
+        Assert.Equal("", err)
+        Dim ame As New AMENormal
+        Assert.True(ame.OpenRead(archivo))
+        Return ame
+    End Function
+
+    <Fact>
+    Public Sub LavaFromAVentOnASlopeHitsOnlyDownhill()
+        ' The ground falls towards the west (low x).
+        Dim e As Evaluador = EnTopografia(Function(x, y) 0.2 * x)
+        Dim vent As New PointType(3000, 3000, 0)
+        Dim err As String = ""
+        Dim ame As AMENormal = Abre(e.analizar(Evaluador.FLUJOS_LAVA, ModeloLava("30"), vent, 1500.0, err), err)
+        Assert.Equal(TipoAmenaza.FlujosLava, ame.HazardType)
+        Assert.Equal(1, ame.NumScenarios)
+        Assert.Equal(1.0, ame.Frequency(1))
+        ame.ReadScenario(1)
+        Dim g As ModGRN = ame.CurrentScenario.mvarGrids(1, 1)
+        Dim oeste As Integer = 0
+        For i As Integer = 1 To g.Nx
+            For j As Integer = 1 To g.Ny
+                If g.GetZ(i, j) > 0 Then
+                    Assert.True(g.GetCoordinates(i, j).x <= vent.x, "hit uphill at column " & i)
+                    If g.GetCoordinates(i, j).x < vent.x - 500 Then oeste += 1
+                End If
+                Assert.Equal(0.0, ame.CurrentScenario.mvarGrids(1, 2).GetZ(i, j))
+            Next
+        Next
+        ' The paths run about 1500 m downhill.
+        Assert.True(oeste > 0)
+    End Sub
+
+    <Fact>
+    Public Sub ProbabilisticRunFromTwoVentsReopensWithOneScenarioPerVentAndVei()
+        Dim e As Evaluador = EnTopografia(Function(x, y) 0.2 * x)
+        e.TipoVentosa = Evaluador.MULTIPLES_VENTOSAS
+        e.agregarVentosa(New PointType(3000, 2000, 0))
+        e.agregarVentosa(New PointType(3000, 4000, 0))
+        ' Exceedance rates: VEI >= 1 0.1 a year, VEI >= 2 0.02 a year.
+        Dim tasas As New PointPairList
+        tasas.Add(2, 0.02)
+        tasas.Add(1, 0.1)
+        e.setTasaVEI(tasas, Evaluador.FLUJOS_LAVA)
+        Dim intensidades As New PointPairList
+        intensidades.Add(1, 500, 100)
+        intensidades.Add(2, 1500, 100)
+        e.setIntensidades(intensidades)
+        Dim err As String = ""
+        Dim ame As AMENormal = Abre(e.analizar(Evaluador.FLUJOS_LAVA, ModeloLava("0"), 4, err), err)
+
+        Assert.Equal(4, ame.NumScenarios)
+        Dim frecuencias As Double() = Enumerable.Range(1, 4).Select(Function(s) ame.Frequency(s)).ToArray()
+        Assert.Equal({0.04, 0.01, 0.04, 0.01}, frecuencias.Select(Function(f) Math.Round(f, 10)).ToArray())
+        Assert.Contains("(3000, 4000)", ame.ScenarioName(4))
+        ' Four paths of different lengths: the mean and its spread are set where they reached.
+        ame.ReadScenario(4)
+        Dim media As ModGRN = ame.CurrentScenario.mvarGrids(1, 1)
+        Assert.True(media.GetZValue(New PointType(3000, 4000, 0), TipoInterpolacion.Bilineal) > 0)
+        Assert.True(ame.GetBoundsXYZ(1, 2).Zhi > 0)
+    End Sub
+
+    <Fact>
+    Public Sub PyroclasticCurrentStopsBehindARidgeWhenAccessIsVerified()
+        ' A flat plain at 1000 m with a 600 m high wall at x = 3500.
+        Dim e As Evaluador = EnTopografia(Function(x, y) If(Math.Abs(x - 3500) < 150, 1600, 1000))
+        Dim vent As New PointType(3000, 3000, 0)
+        Dim resultado = Function(verificar As String)
+                            Dim m As New Modelo
+                            m.agregarParametro("Angulo caracteristico", "10")
+                            m.agregarParametro("Verificar accesibilidad", verificar)
+                            m.agregarParametro("Variable salida", Texto("Susceptibility"))
+                            m.agregarParametro("Densidad", "0")
+                            Dim err As String = ""
+                            Dim ame As AMENormal = Abre(e.analizar(Evaluador.FLUJOS_PIROCLASTICOS, m, vent, 0.2, err), err)
+                            ame.ReadScenario(1)
+                            Return ame.CurrentScenario.mvarGrids(1, 1)
+                        End Function
+        Dim detras As New PointType(3800, 3000, 0), delante As New PointType(3200, 3000, 0)
+        ' The 200 m apex with a 10 degree cone reaches 1.1 km on the plain, over the wall's far side.
+        Assert.Equal(1.0, resultado("False").GetZValue(detras, TipoInterpolacion.Bilineal))
+        Dim verificado As ModGRN = resultado("True")
+        Assert.Equal(0.0, verificado.GetZValue(detras, TipoInterpolacion.Bilineal))
+        Assert.Equal(1.0, verificado.GetZValue(delante, TipoInterpolacion.Bilineal))
+        Assert.Equal(1.0, verificado.GetZValue(vent, TipoInterpolacion.Bilineal))
+    End Sub
+
+    <Fact>
+    Public Sub VentsOutsideTheTopographyAreReportedAndNothingIsWritten()
+        Dim e As Evaluador = EnTopografia(Function(x, y) 0.2 * x)
+        Dim err As String = ""
+        Assert.Null(e.analizar(Evaluador.FLUJOS_LAVA, ModeloLava("5"), New PointType(9000, 3000, 0), 1000.0, err))
+        Assert.Equal(Texto("VentOutOfBounds"), err)
+
+        e.agregarVentosa(New PointType(3000, 3000, 0))
+        e.agregarVentosa(New PointType(3000, 9000, 0))
+        Assert.Null(e.analizar(Evaluador.FLUJOS_LAVA, ModeloLava("5"), 1000.0, err))
+        Assert.Equal("1" & Texto("MultiVentOutOfBounds"), err)
+    End Sub
+
+    <Fact>
+    Public Sub ProbabilisticRunWithAnEmptyVeiTableIsAnError()
+        Dim e As Evaluador = EnTopografia(Function(x, y) 0.2 * x)
+        e.setTasaVEI(New PointPairList, Evaluador.FLUJOS_LAVA)
+        Dim err As String = ""
+        Assert.Null(e.analizar(Evaluador.FLUJOS_LAVA, ModeloLava("0"), New PointType(3000, 3000, 0), 10, err))
+        Assert.Contains(Texto("VEIRate"), err)
+    End Sub
+
+End Class
