@@ -57,6 +57,7 @@ Public Class AnalysisTests
         Assert.Equal(TipoAmenaza.FlujosLava, ame.HazardType)
         Assert.Equal(1, ame.NumScenarios)
         Assert.Equal(1.0, ame.Frequency(1))
+        Assert.Equal(1.0, ame.GetBoundsXYZ(1, 1).Zhi)
         ame.ReadScenario(1)
         Dim g As ModGRN = ame.CurrentScenario.mvarGrids(1, 1)
         Dim oeste As Integer = 0
@@ -125,6 +126,38 @@ Public Class AnalysisTests
         Assert.Equal(0.0, verificado.GetZValue(detras, TipoInterpolacion.Bilineal))
         Assert.Equal(1.0, verificado.GetZValue(delante, TipoInterpolacion.Bilineal))
         Assert.Equal(1.0, verificado.GetZValue(vent, TipoInterpolacion.Bilineal))
+    End Sub
+
+    <Fact>
+    Public Sub AshFallsDownwindOnly()
+        Dim e As Evaluador = EnTopografia(Function(x, y) 100)
+        ' The fixed wind table of PanelCenizas: five heights in km, 10 m/s towards the east.
+        Dim viento As New WindField(4, 1) With {.Frequency = 1}
+        For i As Integer = 0 To 4
+            viento(i) = 10
+        Next
+        viento.FillUTable({0, 3, 6, 9, 12}, {0, 0, 0, 0, 0})
+        Dim m As New Modelo
+        m.agregarParametroCompuesto("Características del viento", New List(Of WindField) From {viento})
+        For Each p As String() In {({"Número de capas de la columna eruptiva", "10"}), ({"Coeficiente de difusión", "3000"}),
+                                   ({"Factor de forma de la distribución de partículas", "3"}), ({"Volument total de material expulsado", "1E7"}),
+                                   ({"Valor Esperado(Distribución de partículas)", "1"}), ({"Desviación Estandar(Distribución de partículas)", "1.5"}),
+                                   ({"Límite inferior de truncamiento de la distribución", "-3"}), ({"Límite superior de truncamiento de la distribución", "5"}),
+                                   ({"Step X", "4"}), ({"Step Y", "4"}), ({"Radio de la columna eruptiva", "500"})}
+            m.agregarParametro(p(0), p(1))
+        Next
+        Dim err As String = ""
+        Dim ame As AMENormal = Abre(e.analizar(Evaluador.CAIDA_CENIZAS, m, New PointType(3500, 3000, 0), 10.0, err), err)
+        Assert.Equal(TipoAmenaza.CaidaCeniza, ame.HazardType)
+        ame.ReadScenario(1)
+        Dim g As ModGRN = ame.CurrentScenario.mvarGrids(1, 1)
+        ' A 10 km column: the deposit lies east of the vent, reaches 500 m upwind and not 1.5 km, past the
+        ' radius where it thins out.
+        Assert.True(g.GetZValue(New PointType(4500, 3000, 0), TipoInterpolacion.Bilineal) > 0)
+        Assert.True(g.GetZValue(New PointType(3000, 3000, 0), TipoInterpolacion.Bilineal) > 0)
+        For j As Integer = 1 To g.Ny
+            Assert.Equal(0.0, g.GetZValue(New PointType(2000, g.GetCoordinates(1, j).y, 0), TipoInterpolacion.Bilineal))
+        Next
     End Sub
 
     <Fact>

@@ -1027,9 +1027,15 @@ Public Class Evaluador
                         Dim esc As New WELTEZO.HazardGrid.EscenarioNormal(nombre, pesos(k) / sumaPesos * caso(1) * prod(f), 1, 2)
                         esc.mvarGrids(1, 1) = GetMedia(VMath.Int, corridas)
                         esc.mvarGrids(1, 2) = GetDesv(VMath.Int, VMath.Int2, corridas)
-                        ' With one run GetMedia hands back the accumulator itself, so the next
-                        ' scenario gets a new one.
-                        VMath.Int = New ModGRN(TipoVariable.Altura)
+                        If corridas = 1 Then
+                            ' One run comes back as the accumulator itself, with the 0 range NewInt
+                            ' gave it; the next scenario gets a new accumulator.
+                            Dim media As ModGRN = VMath.Int
+                            Dim valores = From i In Enumerable.Range(1, media.Nx) From j In Enumerable.Range(1, media.Ny) Select media.GetZ(i, j)
+                            media.SetZhi(valores.Max())
+                            media.SetZlo(valores.Min())
+                            VMath.Int = New ModGRN(TipoVariable.Altura)
+                        End If
                         escenarios.Add(esc)
                     Next
                 Next

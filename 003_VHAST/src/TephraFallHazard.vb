@@ -331,8 +331,9 @@ Public Class TephraFallHazard
             Next
         Next
 
+        ' Coarse node k holds Vol(k), computed at fine node k * stepX, so it takes that node's position.
         pretephragrid = New ModGRN(Enumeraciones.TipoVariable.undefined, Int(topo.Nx / stepX), Int(topo.Ny / stepY), _
-                                                                        topo.Xlo, topo.Xhi, topo.Ylo, topo.Yhi, 0, currentMaxThick)
+                                   coorX(stepX, topo), coorX(stepX * Int(topo.Nx / stepX), topo), coorY(stepY, topo), coorY(stepY * Int(topo.Ny / stepY), topo), 0, currentMaxThick)
         For XOne As Integer = 1 To pretephragrid.Nx
             For YOne As Integer = 1 To pretephragrid.Ny
                 If acumulativo = True Then
@@ -429,8 +430,8 @@ Public Class TephraFallHazard
         PPoint1.y = Math.Abs(PPoint1.y) * UnitsConversion
 
         ' Turns the radius in metres back into grid units, using the ratio of one panel cell to
-        ' its length in metres along x.
-        setRMax = setRMax * PanelTopografia.Dx / PPoint1.x
+        ' its length in metres along x, when the grid is geographic.
+        If Not PanelTopografia.UTM Then setRMax = setRMax * PanelTopografia.Dx / PPoint1.x
     End Function
 
     ' Function that sets the particle's distribution normalization factor
