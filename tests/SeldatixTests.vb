@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports SELDATIX
 Imports Xunit
 
@@ -63,6 +64,42 @@ Public Class SeldatixTests
         Return f
     End Function
 
+    ''' <summary>dBASE table beside the shapefile: one numeric field VALOR, one row per figure.</summary>
+    Private Sub HacerDbf(shp As String)
+        Using w As New BinaryWriter(File.Create(Path.ChangeExtension(shp, "dbf")))
+            w.Write(New Byte() {3, 126, 1, 1}) : w.Write(2) : w.Write(CShort(65)) : w.Write(CShort(9)) : w.Write(New Byte(19) {})
+            w.Write("VALOR".PadRight(11, Chr(0)).ToCharArray()) : w.Write("N"c) : w.Write(0) : w.Write(New Byte() {8, 0}) : w.Write(New Byte(13) {})
+            w.Write(CByte(13)) : w.Write(" 12.5   ".ToCharArray()) : w.Write(" 30     ".ToCharArray()) : w.Write(CByte(26))
+        End Using
+    End Sub
+
+    ''' <summary>Lets the control's timers run (the deferred redraw).</summary>
+    Private Shared Sub Esperar(ms As Integer)
+        Dim Fin As Date = Now.AddMilliseconds(ms)
+        Do While Now < Fin : Application.DoEvents() : Threading.Thread.Sleep(5) : Loop
+    End Sub
+
+    ''' <summary>A mouse event on the map area at map point (x, y).</summary>
+    Private Sub Raton(Evento As String, x As Double, y As Double, Optional Boton As MouseButtons = MouseButtons.Left, Optional Delta As Integer = 0)
+        Dim e As New MouseEventArgs(Boton, 1, CInt(SELDATIXView.Geo2DibX(x)), CInt(SELDATIXView.Geo2DibY(y)), Delta)
+        GetType(Control).GetMethod("On" & Evento, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(GetType(SELDATIXView).GetField("_pbAreaGraf", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Vista), {If(Evento = "Click", EventArgs.Empty, e)})
+    End Sub
+
+    Private Sub Arrastrar(x0 As Double, y0 As Double, x1 As Double, y1 As Double)
+        Raton("MouseMove", x0, y0, MouseButtons.None) : Raton("MouseDown", x0, y0)
+        Raton("MouseMove", x1, y1)
+        Raton("Click", x1, y1) : Raton("MouseUp", x1, y1)
+    End Sub
+
+    Private Function Pixel(Ima As Image, x As Double, y As Double) As Integer
+        Dim pb As Control = CType(GetType(SELDATIXView).GetField("_pbAreaGraf", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Vista), Control)
+        Return CType(Ima, Bitmap).GetPixel(pb.Left + CInt(SELDATIXView.Geo2DibX(x)), pb.Top + CInt(SELDATIXView.Geo2DibY(y))).ToArgb()
+    End Function
+
+    Private Function Ventana() As Single()
+        Return {Vista.MinX, Vista.MaxX, Vista.MinY, Vista.MaxY}
+    End Function
+
     Private Function Seleccion(x As Single, y As Single) As Integer()
         Dim Objs() As Object = Nothing, N As Integer
         Vista.ObjetoPunto(x, y, x, y, Objs, N)
@@ -85,6 +122,33 @@ Public Class SeldatixTests
     End Sub
 
     <Fact>
+    Public Sub GridPaletteContoursAndSmoothing()
+        Dim g As New SELDATIXView.Grilla(HacerGrd())
+        SELDATIXView.Grillas.Add(g)
+        g.Visible = True
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        g.Paleta.AutoColor = SELDATIXView.ColDist.Rojo_Azul
+        Vista.Regenerar()
+        Dim Ima As Image = Vista.Imagen(False, False), Medio As Integer = Pixel(Ima, 11.5, 21)
+        Assert.Equal(Color.Blue.ToArgb(), Pixel(Ima, 10.1, 20.1))
+        Assert.Equal(Color.Red.ToArgb(), g.Paleta(g.Paleta.TotalRangos - 1).Color.ToArgb())
+        Assert.NotEqual(Color.Blue.ToArgb(), Medio)
+
+        ' Contours pass through the centres of the cells that Redibujar paints (one cell per node).
+        g.Paso = 5
+        Dim Iso As SELDATIXView.Capa = GetType(SELDATIXView.Grilla).GetField("CapIso", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(g)
+        Assert.Equal(3, Iso.CapPoliLineas.Count)
+        For i = 0 To Iso.CapPoliLineas.Count
+            Dim pl = Iso.CapPoliLineas(i), y As Single = If(CSng(pl.Tag) < 15, 20.5F, 21.5F)
+            Assert.All(Enumerable.Range(0, pl.TotalPuntos + 1), Sub(k) Assert.Equal(y, pl(k).Y, 3))
+        Next
+
+        g.Ponderado = 2
+        Vista.Regenerar()
+        Assert.NotEqual(Medio, Pixel(Vista.Imagen(False, False), 11.5, 21))
+    End Sub
+
+    <Fact>
     Public Sub ShapefileLayerLoadsAndSelectsThePolygonUnderThePoint()
         Dim c As New SELDATIXView.Capa(HacerShp())
         Assert.Equal(0, SELDATIXView.Capas.Add(c))
@@ -96,6 +160,100 @@ Public Class SeldatixTests
         Assert.Equal({1}, Seleccion(6, 1))
         Assert.Empty(Seleccion(8, 3))
         Assert.Empty(Seleccion(4, 2))
+    End Sub
+
+    <Fact>
+    Public Sub ShapefileWithDbfLoadsItsFiguresWhenTheTableCannotBeRead()
+        Dim shp As String = HacerShp()
+        HacerDbf(shp)
+        Dim c As New SELDATIXView.Capa(shp)
+        Assert.Equal(0, SELDATIXView.Capas.Add(c))
+        Assert.Equal(1, c.CapPoliLineas.Count)
+        Assert.Equal(SELDATIXView.SiNO.No, c.DatosAsociados)
+    End Sub
+
+    <Fact>
+    Public Sub ToolsZoomPanMeasureSelectAndRaiseMouseEvents()
+        SELDATIXView.Capas.Add(New SELDATIXView.Capa(HacerShp()))
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        Vista.Regenerar()
+        Dim V() As Single = Ventana(), Ancho As Single = V(1) - V(0)
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomMas
+        Assert.Equal(Ancho * 0.8, Vista.MaxX - Vista.MinX, 2)
+        Assert.Equal((V(0) + V(1)) / 2, (Vista.MinX + Vista.MaxX) / 2, 2)
+
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomVentana
+        Assert.Equal(SELDATIXView.Comandos.ZoomVentana, Vista.Herramienta)
+        Arrastrar(5, 0, 7, 2)
+        Assert.Equal(6.0, (Vista.MinX + Vista.MaxX) / 2, 1) : Assert.Equal(1.0, (Vista.MinY + Vista.MaxY) / 2, 1)
+        Assert.InRange(Vista.MaxY - Vista.MinY, 1.9, 2.1)
+
+        Vista.Herramienta = SELDATIXView.Comandos.MoverVenta
+        V = Ventana()
+        Arrastrar(6, 1, 5.5, 1.5)
+        Assert.Equal(V(0) + 0.5, Vista.MinX, 1) : Assert.Equal(V(2) - 0.5, Vista.MinY, 1)
+
+        V = Ventana()
+        Raton("MouseWheel", 6, 1, MouseButtons.None, 120)
+        Assert.Equal((V(1) - V(0)) * 1.12, Vista.MaxX - Vista.MinX, 1)
+
+        Vista.Herramienta = SELDATIXView.Comandos.MedirDistancia
+        Assert.Equal(SELDATIXView.Comandos.MedirDistancia, Vista.Herramienta)
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomDinamico
+        Assert.Equal(SELDATIXView.Comandos.ZoomDinamico, Vista.Herramienta)
+
+        Dim Sel As Object() = Nothing, Clic As PointF, Mov As PointF
+        Dim hSel As SELDATIXView.SelObjEventHandler = Sub(n As Integer, x As Single, y As Single, ByRef o() As Object) Sel = o
+        Dim hClic As SELDATIXView.ClickMouseEventHandler = Sub(x, y, b) Clic = New PointF(x, y)
+        Dim hMov As SELDATIXView.ChangeMouseEventHandler = Sub(x, y, m) Mov = New PointF(x, y)
+        AddHandler SELDATIXView.SelObj, hSel : AddHandler SELDATIXView.ClickMouse, hClic : AddHandler SELDATIXView.ChangeMouse, hMov
+        Try
+            Vista.Herramienta = SELDATIXView.Comandos.Seleccion
+            Vista.Regenerar()
+            Arrastrar(6, 1, 6, 1)
+        Finally
+            RemoveHandler SELDATIXView.SelObj, hSel : RemoveHandler SELDATIXView.ClickMouse, hClic : RemoveHandler SELDATIXView.ChangeMouse, hMov
+        End Try
+        Assert.Equal(1, Sel.Length) : Assert.Equal(1, CInt(Sel(0).ID))
+        Assert.Equal(6.0, Clic.X, 1) : Assert.Equal(1.0, Clic.Y, 1) : Assert.Equal(6.0, Mov.X, 1)
+    End Sub
+
+    <Fact>
+    Public Sub ImageExportShowsFillBackgroundAndCalculationPoint()
+        Dim c As New SELDATIXView.Capa(HacerShp())
+        SELDATIXView.Capas.Add(c)
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        c.Transparencia = 1 : c.Relleno = Color.Red
+        Vista.BackColorPlano = Color.Lime
+        Dim Punto As Boolean = False
+        Dim h As SELDATIXView.CambioPuntoEventHandler = Sub() Punto = True
+        AddHandler SELDATIXView.CambioPunto, h
+        Vista.ActivarPunto = True
+        Arrastrar(4, 3, 4, 3)
+        RemoveHandler SELDATIXView.CambioPunto, h
+        Assert.True(Punto)
+        Assert.Equal(4.0, Vista.PuntoCalculo.X, 1) : Assert.Equal(3.0, Vista.PuntoCalculo.Y, 1)
+        Vista.Regenerar()
+        Dim Ima As Image = Vista.Imagen(False, True)
+        Assert.Equal(Color.Red.ToArgb(), Pixel(Ima, 2, 2))
+        Assert.Equal(Color.Lime.ToArgb(), Pixel(Ima, 4, 1))
+        Assert.Equal(Color.Red.ToArgb(), Pixel(Ima, 4, 3))
+        Assert.Equal(Color.Lime.ToArgb(), Pixel(Vista.Imagen(False, False), 4, 3))
+    End Sub
+
+    <Fact>
+    Public Sub UndoAndRedoRestoreTheViews()
+        SELDATIXView.Capas.Add(New SELDATIXView.Capa(HacerShp()))
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        Vista.Regenerar()
+        Dim V1() As Single = Ventana()
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomMas
+        Vista.Regenerar()
+        Dim V2() As Single = Ventana()
+        Vista.Deshacer()
+        Assert.Equal(V1, Ventana())
+        Vista.ReaHacer()
+        Assert.Equal(V2, Ventana())
     End Sub
 
     <Fact>
