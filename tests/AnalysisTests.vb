@@ -7,6 +7,17 @@ Imports VHAST
 
 ''' <summary>Hazard runs through Evaluador.analizar, as Main.Ejecutar calls it, read back from the .ame written.</summary>
 Public Class AnalysisTests
+    Implements IDisposable
+
+    ''' <summary>
+    ''' analizar's status and cancel polls make Main, which is never loaded here but handles the map's
+    ''' shared mouse events; those handlers are taken off so map tests moving the mouse don't reach it.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each evento As String In {"ChangeMouseEvent", "ClickMouseEvent"}
+            GetType(SELDATIX.SELDATIXView).GetField(evento, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        Next
+    End Sub
 
     ''' <summary>An evaluator on a 41 x 41 UTM topography over (1000..5000, 1000..5000) with height z(x, y).</summary>
     Private Shared Function EnTopografia(z As Func(Of Double, Double, Double)) As Evaluador
@@ -72,6 +83,8 @@ Public Class AnalysisTests
         Next
         ' The paths run about 1500 m downhill.
         Assert.True(oeste > 0)
+        ' From 300 m above the downhill edge the paths run off the grid.
+        Abre(e.analizar(Evaluador.FLUJOS_LAVA, ModeloLava("30"), New PointType(1300, 3000, 0), 1500.0, err), err)
     End Sub
 
     <Fact>

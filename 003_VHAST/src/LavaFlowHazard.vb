@@ -406,11 +406,11 @@ Public Class LavaFlowHazard
 
         Loop
         ' Each point adds 1 to its cell, so a path that stays on one point counts that cell once
-        ' per repeat.
+        ' per repeat. Points of a path that has run off the grid are not counted.
         For N = 0 To UBound(points)
 
             indices = lavagrid.SacaIndices(points(N), WELTEZO.FileTypes.TipoInterpolacion.Bilineal)
-            lavagrid.SetZValue(indices.X, indices.Y, lavagrid.GetZ(indices.X, indices.Y) + 1)
+            If lavagrid.InsideGrid(points(N)) Then lavagrid.SetZValue(indices.X, indices.Y, lavagrid.GetZ(indices.X, indices.Y) + 1)
 
         Next
       
