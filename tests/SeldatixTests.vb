@@ -41,9 +41,9 @@ Public Class SeldatixTests
     End Sub
 
     ''' <summary>Polygon shapefile (.shp + .shx): a square (1,1)-(3,3) and the triangle (5,0) (9,0) (5,4).</summary>
-    Private Function HacerShp() As String
+    Private Function HacerShp(Optional Nombre As String = "t") As String
         Dim figs()() As Double = {New Double() {1, 1, 1, 3, 3, 3, 3, 1, 1, 1}, New Double() {5, 0, 5, 4, 9, 0, 5, 0}}
-        Dim f As String = Path.Combine(Dir, "t.shp")
+        Dim f As String = Path.Combine(Dir, Nombre & ".shp")
         Dim shx As New List(Of Integer)
         Using w As New BinaryWriter(File.Create(f))
             BE(w, 9994) : For i = 1 To 5 : BE(w, 0) : Next : BE(w, 0) : w.Write(1000) : w.Write(5)
@@ -100,9 +100,9 @@ Public Class SeldatixTests
         Return {Vista.MinX, Vista.MaxX, Vista.MinY, Vista.MaxY}
     End Function
 
-    Private Function Seleccion(x As Single, y As Single) As Integer()
+    Private Function Seleccion(x As Single, y As Single, Optional x2 As Single = Single.NaN, Optional y2 As Single = Single.NaN) As Integer()
         Dim Objs() As Object = Nothing, N As Integer
-        Vista.ObjetoPunto(x, y, x, y, Objs, N)
+        Vista.ObjetoPunto(x, y, If(Single.IsNaN(x2), x, x2), If(Single.IsNaN(y2), y, y2), Objs, N)
         Return Enumerable.Range(0, N + 1).Select(Function(i) CInt(Objs(i).ID)).ToArray()
     End Function
 
@@ -119,6 +119,25 @@ Public Class SeldatixTests
         Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
         Assert.InRange(Vista.MinX, 9.5F, 10.0F) : Assert.InRange(Vista.MaxX, 13.0F, 13.5F)
         SELDATIXView.Redibujar()
+    End Sub
+
+    <Fact>
+    Public Sub AmeHazardGridLoadsWithItsScenarioAndValues()
+        Dim g As New WELTEZO.FileTypes.ModGRN(WELTEZO.FileTypes.Enumeraciones.TipoVariable.hazardtype, 3, 2, 10, 12, 20, 21, 0, 12)
+        For i = 1 To 3 : For j = 1 To 2 : g.SetZValue(i, j, i + 10 * (j - 1)) : Next : Next
+        Dim e As New WELTEZO.HazardGrid.EscenarioNormal("VEI 3", 0.25, 1, 1)
+        e.mvarGrids(1, 1) = g
+        Dim f As String = Path.Combine(Dir, "t.ame")
+        WELTEZO.HazardGrid.AMENormal.WriteAME(f, WELTEZO.HazardGrid.TipoAmenaza.FlujosLava, New WELTEZO.MetadatosCAPRA.MetaDatosCAPRA, {e})
+        Dim gr As New SELDATIXView.Grilla(f)
+        SELDATIXView.Grillas.Add(gr)
+        gr.Visible = True
+        Assert.Equal({10.0F, 12.0F, 20.0F, 21.0F}, {gr.LMinX, gr.LMaxX, gr.LMinY, gr.LMaxY})
+        Assert.Equal("VEI 3", gr.NomEscenario(0))
+        Assert.Equal(0.25F, gr.Frecuencia)
+        Assert.Equal(12.0, gr(11.0F, 21.0F), 3)
+        Assert.Equal(3.0, gr(12.0F, 20.0F), 3)
+        Assert.Equal(7.5, gr(11.5F, 20.5F), 3)
     End Sub
 
     <Fact>
@@ -160,6 +179,7 @@ Public Class SeldatixTests
         Assert.Equal({1}, Seleccion(6, 1))
         Assert.Empty(Seleccion(8, 3))
         Assert.Empty(Seleccion(4, 2))
+        Assert.Equal({1}, Seleccion(4.5, 0.5, 7, 3.5))
     End Sub
 
     <Fact>
@@ -170,6 +190,45 @@ Public Class SeldatixTests
         Assert.Equal(0, SELDATIXView.Capas.Add(c))
         Assert.Equal(1, c.CapPoliLineas.Count)
         Assert.Equal(SELDATIXView.SiNO.No, c.DatosAsociados)
+    End Sub
+
+    <Fact>
+    Public Sub LayersReorderAndRemove()
+        Dim c() As SELDATIXView.Capa = {New SELDATIXView.Capa(HacerShp("a")), New SELDATIXView.Capa(HacerShp("b")), New SELDATIXView.Capa(HacerShp("c"))}
+        For Each k In c : SELDATIXView.Capas.Add(k) : Next
+        Dim Orden = Function() CType(GetType(SELDATIXView.ColeccionCapas).GetField("OrdenRedib", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Integer())
+        SELDATIXView.Capas.AlFondo(2)
+        Assert.Equal({2, 1, 0}, Orden())
+        SELDATIXView.Capas.AlFrente(2)
+        Assert.Equal({0, 1, 2}, Orden())
+        SELDATIXView.Capas.AlFondo(c(2))
+        Assert.Equal({2, 0, 1}, Orden())
+        SELDATIXView.Capas.Remove(c(1))
+        Assert.Equal(1, SELDATIXView.Capas.Count)
+        Assert.Same(c(2), SELDATIXView.Capas(1))
+        Assert.Equal({1, 0}, Orden())
+    End Sub
+
+    <Fact>
+    Public Sub OverviewMapShowsItsLayersAndMovesTheMainView()
+        Dim c As New SELDATIXView.Capa(HacerShp())
+        SELDATIXView.Capas.Add(c)
+        c.Aerea = SELDATIXView.SiNO.Si
+        Dim pb As New PictureBox With {.Size = New Size(90, 60), .BackColor = Color.White}
+        Frm.Controls.Add(pb) : pb.BringToFront()
+        SELDATIXView.VistaAerea = New SELDATIXView.VisAer(pb)
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        Vista.Regenerar()
+        Dim Ima As Bitmap = CType(pb.Image, Bitmap)
+        Assert.Contains(Enumerable.Range(0, 90).SelectMany(Function(x) Enumerable.Range(0, 50).Select(Function(y) Ima.GetPixel(x, y).ToArgb())), Function(p) p <> Color.White.ToArgb())
+        SELDATIXView.VistaAerea.Herramienta = SELDATIXView.VisAer.ComandosAerea.PuntoVisual
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pb, {New MouseEventArgs(MouseButtons.Left, 1, 45, 25, 0)})
+        Assert.Equal(5.0, (Vista.MinX + Vista.MaxX) / 2, 0) : Assert.Equal(2.0, (Vista.MinY + Vista.MaxY) / 2, 0)
+        Assert.InRange(Vista.MaxX - Vista.MinX, 0.001, 0.01)
+        Dim pb2 As New PictureBox With {.Size = New Size(150, 110)}
+        SELDATIXView.VistaAerea.AreaDibujo = pb2
+        Assert.Equal(150, pb2.Image.Width)
+        SELDATIXView.VistaAerea = Nothing
     End Sub
 
     <Fact>
@@ -196,11 +255,17 @@ Public Class SeldatixTests
         V = Ventana()
         Raton("MouseWheel", 6, 1, MouseButtons.None, 120)
         Assert.Equal((V(1) - V(0)) * 1.12, Vista.MaxX - Vista.MinX, 1)
+        Esperar(700)
 
         Vista.Herramienta = SELDATIXView.Comandos.MedirDistancia
         Assert.Equal(SELDATIXView.Comandos.MedirDistancia, Vista.Herramienta)
         Vista.Herramienta = SELDATIXView.Comandos.ZoomDinamico
         Assert.Equal(SELDATIXView.Comandos.ZoomDinamico, Vista.Herramienta)
+        V = Ventana()
+        Dim Alto As Double = SELDATIXView.Geo2DibY(V(2)) - SELDATIXView.Geo2DibY(V(3)), Sube As Double = (V(3) - V(2)) / 4
+        Arrastrar(6, 1, 6, 1 + Sube)
+        Assert.Equal((V(1) - V(0)) * (1 + 0.05 * Alto / 4 / Alto), Vista.MaxX - Vista.MinX, 2)
+        Esperar(200)
 
         Dim Sel As Object() = Nothing, Clic As PointF, Mov As PointF
         Dim hSel As SELDATIXView.SelObjEventHandler = Sub(n As Integer, x As Single, y As Single, ByRef o() As Object) Sel = o
