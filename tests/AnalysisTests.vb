@@ -4,18 +4,32 @@ Imports WELTEZO.HazardGrid
 Imports Crisis.Geometry
 Imports ZedGraph
 Imports VHAST
+Imports System.Reflection
 
 ''' <summary>Hazard runs through Evaluador.analizar, as Main.Ejecutar calls it, read back from the .ame written.</summary>
 Public Class AnalysisTests
     Implements IDisposable
 
+    Private Shared ReadOnly Formularios As Object = GetType(Evaluador).Assembly.GetType("VHAST.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+
     ''' <summary>
-    ''' analizar's status and cancel polls make Main, which is never loaded here but handles the map's
-    ''' shared mouse events; those handlers are taken off so map tests moving the mouse don't reach it.
+    ''' analizar's status and cancel polls use the program's Main form: its map does not redraw, its
+    ''' handlers of the map's shared mouse events are taken off after each test and it is thrown away
+    ''' when never shown, so that other tests' maps and this one's message pumping don't reach each other.
     ''' </summary>
+    Public Sub New()
+        Dim principal As Form = CType(Formularios.GetType().GetProperty("Main").GetValue(Formularios), Form)
+        CType(GetType(Main).GetProperty("SELDATIXView1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(principal), SELDATIX.SELDATIXView).HabilitarRedibujado = False
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each evento As String In {"ChangeMouseEvent", "ClickMouseEvent"}
-            GetType(SELDATIX.SELDATIXView).GetField(evento, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+            GetType(SELDATIX.SELDATIXView).GetField(evento, BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
+        Next
+        If Not CType(Formularios.GetType().GetProperty("Main").GetValue(Formularios), Form).Created Then Formularios.GetType().GetProperty("Main").SetValue(Formularios, Nothing)
+        ' Each run shows the metadata of the file it wrote.
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(v) v.Text = Texto("MDIntro") & "VHAST").ToList()
+            f.Close()
         Next
     End Sub
 
