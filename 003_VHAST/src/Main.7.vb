@@ -425,6 +425,7 @@ Partial Public Class Main
     Private Sub Ejecutar()
 
         Done = False
+        cancelled = False
 
         ' Controls are disabled before the save dialog opens. If the dialog is dismissed,
         ' execution falls through to the re-enable at the end.
@@ -574,6 +575,9 @@ Partial Public Class Main
             End If
 
             If IsNothing(AMEName) Then
+                RunDetails.Close()
+                Me.WindowState = FormWindowState.Normal
+                EnableEnvironment(True)
                 Exit Sub
             End If
 
@@ -626,6 +630,7 @@ Partial Public Class Main
             helpindex = 6
             Done = True
             RunDetails.Close()
+            Me.WindowState = FormWindowState.Normal
         End If
 
         EnableEnvironment(True)
