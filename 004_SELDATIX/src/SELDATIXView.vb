@@ -157,9 +157,7 @@ Partial Public Class SELDATIXView
 
 #Region "COMPONENTES"
 
-	Private Property ScrollVer As System.Windows.Forms.VScrollBar ' Scroll Vertical
 
-	Private Property ScrollHor As System.Windows.Forms.HScrollBar ' Scroll Horizontal
 
 	Private WithEvents cmsMenuComandos As System.Windows.Forms.ContextMenuStrip
 
@@ -167,7 +165,7 @@ Partial Public Class SELDATIXView
 	Private WithEvents tmEvenRed As System.Windows.Forms.Timer
 	Private WithEvents ttMensaje As System.Windows.Forms.ToolTip ' Componentes para manejar mensajes
 
-	Private WithEvents IconHer As System.Windows.Forms.ImageList ' Coleccion de iconos de las herramientas
+	Private Shared WithEvents IconHer As System.Windows.Forms.ImageList ' Coleccion de iconos de las herramientas
 
 
 #Region "MENU"

@@ -29,12 +29,7 @@ Partial Class SELDATIXView
         'Clase capa de tipo Linea
         Partial Class PoliLinea
 #Region "Variables Globales"
-            Private Sel As TipoSelección        'Tipo de seleccion
-            Private Cerrada As Boolean
             'Datos de la Linea/Poligono
-            Public Tag As String                'Identificacion del poligono
-            Private Vis As Boolean              'Visible
-            Private RelY As Single        'Relativa de los puntos con respecto a la coordenada geografica
 #End Region
 
             'Borrar un Punto
@@ -589,6 +584,21 @@ Partial Class SELDATIXView
                     For X As Integer = 0 To Cont
                         FilePut(Archivo, Puntos(X).X)
                         FilePut(Archivo, Puntos(X).Y)
+                    Next X
+                End If
+            End Sub
+            'Leer la configuración en el orden en que Save la escribe
+            Public Sub Open(ByVal Archivo As Integer)
+                Dim Cont As Integer, P As PointF
+                FileGet(Archivo, ID)
+                LeerSTR(Archivo, Tag)
+                If ShapAso Is Nothing Then
+                    FileGet(Archivo, Cont)
+                    Puntos = Nothing
+                    For X As Integer = 0 To Cont
+                        FileGet(Archivo, P.X)
+                        FileGet(Archivo, P.Y)
+                        Add(P)
                     Next X
                 End If
             End Sub
