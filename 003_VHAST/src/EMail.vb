@@ -122,7 +122,7 @@ Public Class EMail
         ' Send to contact:
         mailMsg = New MailMessage(strFrom, strTo, strSubject, strBody)
         ' SMTP Servers
-        Dim Smtp_Server As New SmtpClient(SERVER, PORT)
+        Dim Smtp_Server As New SmtpClient(My.Settings.SmtpHost, My.Settings.SmtpPort)
         Try
             Smtp_Server.Send(mailMsg)
         Catch ex As Exception
