@@ -1,8 +1,8 @@
 Public Class Addvolcan
 
     ''' <summary>
-    ''' Read by the caller after the dialog closes. Only the accept button sets it True; closing
-    ''' from the title bar leaves it unchanged.
+    ''' Read by the caller after the dialog closes. Only the accept button sets it True; each
+    ''' opening starts it False.
     ''' </summary>
     Public Addresult As Boolean
 
@@ -32,6 +32,7 @@ Public Class Addvolcan
     End Sub
 
     Private Sub Addvolcan_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        Addresult = False
         ' Rebuilt from the main panel's countries on every load; countries added here stay in this
         ' list only.
         ComboBoxPais.Items.Clear()

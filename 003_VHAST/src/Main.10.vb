@@ -93,9 +93,7 @@ Partial Public Class Main
             newRow.InnerText = panelMultiplesVentosas.DataGridViewVents.Item(0, ID).Value & "," & panelMultiplesVentosas.DataGridViewVents.Item(1, ID).Value
             Vent.InsertAfter(newRow, Vent.LastChild)
         Next
-        ' This removes the second child, not the first, so the first child of MultipleVents stays
-        ' in the saved file.
-        Vent.RemoveChild(Vent.ChildNodes(1))
+        Vent.RemoveChild(Vent.ChildNodes(0))
         ''''''''' SUSCEPTIBILIDAD ''''''''''
         If weltezo.TipoVentosa = 3 Then
             ' The susceptibility grid is written as a separate file, named from archivo with a
@@ -127,6 +125,8 @@ Partial Public Class Main
         Vent.RemoveChild(Vent.ChildNodes(0))
         xmlProyecto.GetElementsByTagName("LavaSimulations")(0).InnerText = panelFlujosLava.getIteraciones()
         xmlProyecto.GetElementsByTagName("DetLavaSimulations")(0).InnerText = panelFlujosLava.TextBoxIteracionesDet.Text
+        xmlProyecto.GetElementsByTagName("LavaDirections")(0).InnerText = panelFlujosLava.TextBoxN.Text
+        xmlProyecto.GetElementsByTagName("LavaAngle")(0).InnerText = panelFlujosLava.TextBoxAlpha.Text
 
         If weltezo.TipoAnalisis = 1 Then
             xmlProyecto.GetElementsByTagName("DetApexHeight")(0).InnerText = panelFlujosPiro.getIntensidad()
@@ -134,6 +134,7 @@ Partial Public Class Main
         xmlProyecto.GetElementsByTagName("ConeAngle")(0).InnerText = panelFlujosPiro.TextBoxalpha.Text
         xmlProyecto.GetElementsByTagName("VerifyAccess")(0).InnerText = panelFlujosPiro.ComboBoxA.Text
         xmlProyecto.GetElementsByTagName("Density")(0).InnerText = panelFlujosPiro.TextBoxDensidad.Text
+        xmlProyecto.GetElementsByTagName("OutputVariable")(0).InnerText = panelFlujosPiro.ComboBoxSalida.SelectedIndex
 
         Vent = xmlProyecto.GetElementsByTagName("PDC")(0)
         Vent = Vent.GetElementsByTagName("IntensityTable")(0)
@@ -159,6 +160,9 @@ Partial Public Class Main
         xmlProyecto.GetElementsByTagName("sf")(0).InnerText = panelCenizas.TextBoxsPhi.Text
         xmlProyecto.GetElementsByTagName("SX")(0).InnerText = panelCenizas.TextBoxSX.Text
         xmlProyecto.GetElementsByTagName("SY")(0).InnerText = panelCenizas.TextBoxSY.Text
+        xmlProyecto.GetElementsByTagName("PhiInf")(0).InnerText = panelCenizas.TextBoxFhiInf.Text
+        xmlProyecto.GetElementsByTagName("PhiSup")(0).InnerText = panelCenizas.TextBoxPhiSup.Text
+        xmlProyecto.GetElementsByTagName("ColumnRadius")(0).InnerText = panelCenizas.TextBoxR.Text
 
         If panelCenizas.VientoProb.IsProbabilistic = False Then
             ' WindType 1 means fixed wind and 2 means probabilistic wind.

@@ -49,6 +49,8 @@ Partial Public Class Main
         borrarSusceptibilidad()
 
         panelTasaVei.DataGridViewTasaLava.Rows.Clear()
+        panelTasaVei.DataGridViewTasaPiro.Rows.Clear()
+        panelTasaVei.DataGridViewTasaTefra.Rows.Clear()
 
         panelFlujosLava.TextBoxhc.Text = ""
         panelFlujosLava.TextBoxintensidadLava.Text = ""
@@ -80,6 +82,9 @@ Partial Public Class Main
         panelCenizas.TextBoxVentX.Text = ""
         panelCenizas.TextBoxVentY.Text = ""
         panelCenizas.TextBoxVTotal.Text = ""
+        panelCenizas.TextBoxFhiInf.Text = ""
+        panelCenizas.TextBoxPhiSup.Text = ""
+        panelCenizas.TextBoxR.Text = ""
         panelCenizas.DataGridViewIntensidad.Rows.Clear()
         panelCenizas.GraphIntensidad.Visible = False
 
@@ -94,6 +99,8 @@ Partial Public Class Main
         EnvironmentStartCondition()
 
         ' This is cleared after the panels and map have been reset.
+        ReDim outAmeName(2)
+        panelTopografia.HasTopo = False
         CurrentProject = Nothing
 
     End Sub
@@ -148,9 +155,11 @@ Partial Public Class Main
             fb.Description = My.Resources.FolderBrowserText
             If fb.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' The project is saved under its current file name in the chosen folder. The
-                ' topography and AME outputs are then copied next to it.
+                ' topography and AME outputs are then copied next to it; the current project stays.
+                Dim Actual As String = CurrentProject
                 GuardarProyecto(fb.SelectedPath & "\" & Path.GetFileName(CurrentProject), True)
                 Metadata.WriteMetadataToXML()
+                CurrentProject = Actual
                 If File.Exists(panelTopografia.TextFileTopo.Text) Then File.Copy(panelTopografia.TextFileTopo.Text, _
                     fb.SelectedPath & "\" & Path.GetFileName(panelTopografia.TextFileTopo.Text))
                 Dim i As Integer
@@ -257,13 +266,18 @@ Partial Public Class Main
         allFiles(1) = CurrentProject
         Dim l As Integer
         For l = 0 To UBound(outAmeName)
-            If outAmeName(l) <> "Empty" Then
+            If Not IsNothing(outAmeName(l)) Then
                 ' Output l always lands in slot l + 2. The array only grows as far as the last
-                ' output that is not "Empty".
+                ' output that is present.
                 ReDim Preserve allFiles(l + 2)
                 allFiles(l + 2) = outAmeName(l)
             End If
         Next
+        ' The susceptibility grid saved beside the project goes in too.
+        If weltezo.TipoVentosa = 3 Then
+            ReDim Preserve allFiles(UBound(allFiles) + 1)
+            allFiles(UBound(allFiles)) = ponerext(CurrentProject, ".grd")
+        End If
         FileZipper.SetFiles(allFiles)
         FileZipper.ShowDialog()
     End Sub

@@ -45,7 +45,7 @@ Partial Public Class Main
 
         'guardando en archivo
         If res = Windows.Forms.DialogResult.Yes Then
-            If Not IsNothing(CurrentProject) Then
+            If IsNothing(CurrentProject) Then
                 Dim sfd As New SaveFileDialog
                 Try
                     sfd.Filter = My.Resources.ProjectFileFilter & " (*.vpr)|*.vpr"
@@ -70,8 +70,6 @@ Partial Public Class Main
                     ToolStripStatusLabel2.Text = My.Resources.StatusErrorSave
                 End Try
             End If
-
-            End
         End If
 
         'borrando archivo temporal 

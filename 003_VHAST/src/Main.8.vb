@@ -173,9 +173,9 @@ Partial Public Class Main
             Dim xlist As XmlNodeList
             Dim xElem As XmlElement
             Dim prodRates As XmlNodeList
-            ' Only the lava grid is cleared in this method. Pyroclastic and tephra rows are added
-            ' after whatever those grids already hold.
             panelTasaVei.DataGridViewTasaLava.Rows.Clear()
+            panelTasaVei.DataGridViewTasaPiro.Rows.Clear()
+            panelTasaVei.DataGridViewTasaTefra.Rows.Clear()
             prodRates = xmldoc.GetElementsByTagName("ProdRate")
             xElem = prodRates.Item(0)
             xlist = xElem.GetElementsByTagName("Rate")
@@ -284,6 +284,11 @@ Partial Public Class Main
 
         panelFlujosLava.TextBoxIteraciones.Text = xmldoc.GetElementsByTagName("LavaSimulations").Item(0).InnerText
         panelFlujosLava.TextBoxIteracionesDet.Text = xmldoc.GetElementsByTagName("DetLavaSimulations").Item(0).InnerText
+        Try
+            panelFlujosLava.TextBoxN.Text = xmldoc.GetElementsByTagName("LavaDirections").Item(0).InnerText
+            panelFlujosLava.TextBoxAlpha.Text = xmldoc.GetElementsByTagName("LavaAngle").Item(0).InnerText
+        Catch ex As Exception
+        End Try
 
         ' Flujos piroclasticos
         panelFlujosPiro.TextBoxalpha.Text = xmldoc.GetElementsByTagName("ConeAngle").Item(0).InnerText
@@ -294,8 +299,12 @@ Partial Public Class Main
         Else : panelFlujosPiro.ComboBoxA.SelectedIndex = 1
         End If
         panelFlujosPiro.TextBoxDensidad.Text = xmldoc.GetElementsByTagName("Density").Item(0).InnerText
-        ' The output choice always comes back as index 2, whatever the file holds.
+        ' Files without OutputVariable take the output choice at index 2.
         panelFlujosPiro.ComboBoxSalida.SelectedIndex = 2
+        Try
+            panelFlujosPiro.ComboBoxSalida.SelectedIndex = CInt(xmldoc.GetElementsByTagName("OutputVariable").Item(0).InnerText)
+        Catch ex As Exception
+        End Try
         panelFlujosPiro.TextBoxintensidadPiro.Text = xmldoc.GetElementsByTagName("DetApexHeight").Item(0).InnerText
         panelFlujosPiro.DataGridViewIntensidad.Rows.Clear()
         Dim PdcElement As XmlElement = xmldoc.GetElementsByTagName("PDC").Item(0)
@@ -320,6 +329,12 @@ Partial Public Class Main
         panelCenizas.TextBoxsPhi.Text = xmldoc.GetElementsByTagName("sf").Item(0).InnerText
         panelCenizas.TextBoxSX.Text = xmldoc.GetElementsByTagName("SX").Item(0).InnerText
         panelCenizas.TextBoxSY.Text = xmldoc.GetElementsByTagName("SY").Item(0).InnerText
+        Try
+            panelCenizas.TextBoxFhiInf.Text = xmldoc.GetElementsByTagName("PhiInf").Item(0).InnerText
+            panelCenizas.TextBoxPhiSup.Text = xmldoc.GetElementsByTagName("PhiSup").Item(0).InnerText
+            panelCenizas.TextBoxR.Text = xmldoc.GetElementsByTagName("ColumnRadius").Item(0).InnerText
+        Catch ex As Exception
+        End Try
         If xmldoc.GetElementsByTagName("FixedWind").Item(0).InnerText <> "" Then
             panelCenizas.VientoProb.DataGridViewWind.Rows.Clear()
             Dim element As XmlElement = xmldoc.GetElementsByTagName("FixedWindTable").Item(0)
@@ -423,6 +438,10 @@ Partial Public Class Main
             ToolStripAME.Enabled = True
             EnableControlsAfterCalculation()
         End If
+        ' An absent result is kept as Nothing, as after a new project.
+        For i = 0 To 2
+            If outAmeName(i) = "Empty" Then outAmeName(i) = Nothing
+        Next
 
         ' The topography panel is shown at the end, whether or not the topography loaded.
         PanelActual.Controls.Clear()

@@ -300,6 +300,10 @@ Partial Public Class Main
             Me.ToolStripAME.Enabled = True
             EnableControlsAfterCalculation()
         End If
+        ' An absent result is kept as Nothing, as after a new project.
+        For i = 0 To 2
+            If outAmeName(i) = "Empty" Then outAmeName(i) = Nothing
+        Next
      
         ' FileClose with no arguments closes every file opened with FileOpen, not just this one.
         FileClose() 'Cerrar archivo

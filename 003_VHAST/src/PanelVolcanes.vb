@@ -146,7 +146,7 @@ Public Class PanelVolcanes
 
 
                 docvol.Load(My.Application.Info.DirectoryPath + "\Vol.xml")
-                auxnode = docvol.LastChild.LastChild.FirstChild
+                auxnode = docvol.LastChild.LastChild.FirstChild.CloneNode(True)
 
                 ' The volcano just added is taken to be the last one in listaVolcanes.
                 Dim mivol As Volcan = weltezo.pais.listaVolcanes(weltezo.pais.listaVolcanes.Count - 1)
