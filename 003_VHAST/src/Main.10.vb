@@ -93,7 +93,9 @@ Partial Public Class Main
             newRow.InnerText = panelMultiplesVentosas.DataGridViewVents.Item(0, ID).Value & "," & panelMultiplesVentosas.DataGridViewVents.Item(1, ID).Value
             Vent.InsertAfter(newRow, Vent.LastChild)
         Next
-        Vent.RemoveChild(Vent.ChildNodes(0))
+        ' This removes the second child, not the first, so the first child of MultipleVents stays
+        ' in the saved file.
+        Vent.RemoveChild(Vent.ChildNodes(1))
         ''''''''' SUSCEPTIBILIDAD ''''''''''
         If weltezo.TipoVentosa = 3 Then
             ' The susceptibility grid is written as a separate file, named from archivo with a
