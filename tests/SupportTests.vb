@@ -68,7 +68,7 @@ Public Class SupportTests
     ''' path picked in a file or folder dialog, an Action(Of Form) works the form itself.
     ''' </summary>
     Private Sub Responder(ParamArray respuestas() As Object)
-        For Each r In respuestas : Pasos.Enqueue(r) : Next
+        For Each x In respuestas : Pasos.Enqueue(x) : Next
         Reloj.Start()
     End Sub
 
