@@ -44,8 +44,12 @@ Public Class SupportTests
     ''' <summary>A member of o, public or not; a dotted path walks through members.</summary>
     Private Shared Function G(o As Object, ruta As String) As Object
         For Each n In ruta.Split("."c)
-            Dim p = o.GetType().GetProperty(n, Flags)
-            o = If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(n, Flags).GetValue(o))
+            Dim t As Type = o.GetType()
+            Do While t.GetProperty(n, Flags) Is Nothing AndAlso t.GetField(n, Flags) Is Nothing
+                t = t.BaseType
+            Loop
+            Dim p = t.GetProperty(n, Flags)
+            o = If(p IsNot Nothing, p.GetValue(o), t.GetField(n, Flags).GetValue(o))
         Next
         Return o
     End Function
@@ -79,8 +83,13 @@ Public Class SupportTests
         Dim paso As Object = Pasos.Dequeue()
         If TypeOf paso Is String Then
             Dim d As Object = f.GetType().GetField("owner", Flags).GetValue(f)
-            If TypeOf d Is FileDialog Then d.FileName = paso Else GetType(FolderBrowserDialog).GetField("selectedPath", Flags).SetValue(d, paso)
-            f.DialogResult = DialogResult.OK
+            If TypeOf d Is FileDialog Then
+                G(d, "fileNameComboBox").Text = paso
+                G(d, "openSaveButton").PerformClick()
+            Else
+                GetType(FolderBrowserDialog).GetField("selectedPath", Flags).SetValue(d, paso)
+                f.DialogResult = DialogResult.OK
+            End If
         ElseIf TypeOf paso Is DialogResult Then
             f.DialogResult = CType(paso, DialogResult)
         Else
@@ -93,6 +102,15 @@ Public Class SupportTests
         M.AbrirProyecto(Muestra)
         Application.DoEvents()
     End Sub
+
+    ''' <summary>The volcano pane shown, on the sample's volcano.</summary>
+    Private Shared Function Volcanes() As Object
+        Clic(M, "VolcanesActivosToolStripMenuItem1")
+        G(M, "panelVolcanes.ComboBoxPais").Text = Pais
+        G(M, "panelVolcanes.ListVolcanes").SelectedValue = Volcan
+        Application.DoEvents()
+        Return M.panelVolcanes
+    End Function
 
     Private Function Guardado(nombre As String) As String
         Dim f As String = IO.Path.Combine(Dir, nombre)
@@ -122,6 +140,8 @@ Public Class SupportTests
         G(M, "panelFlujosPiro.ComboBoxSalida").SelectedIndex = 1
         G(M, "panelFlujosLava.TextBoxN").Text = "16"
         M.TipoVentosa = 2
+        G(M, "panelUnicaVentosa.TextBoxVentX").Text = ""
+        G(M, "panelUnicaVentosa.TextBoxVentY").Text = ""
         M.weltezo.vent = {New Crisis.Geometry.PointType(-86.17, 11.98, 0), New Crisis.Geometry.PointType(-86.15, 11.99, 0)}
         Llama(G(M, "panelMultiplesVentosas"), "ActualizarDataGridVentosas", M.weltezo.darVentosas())
         Dim uno As String = IO.Path.Combine(Dir, "uno.vpr")
@@ -173,7 +193,10 @@ Public Class SupportTests
         AbrirMuestra()
         Guardado("zip.vpr")
         Dim zip As String = IO.Path.Combine(Dir, "p.zip")
-        Responder(New Action(Of Form)(Sub(f) G(f, "ButtonZip").PerformClick()), zip, New Action(Of Form)(Sub(f) f.Close()))
+        Responder(New Action(Of Form)(Sub(f)
+                                          G(f, "ButtonZip").PerformClick()
+                                          f.Close()
+                                      End Sub), zip)
         Clic(M, "ComprimirProyectoAZIPToolStripMenuItem")
         Using z = IO.Compression.ZipFile.OpenRead(zip)
             Xunit.Assert.Equal({Volcan & ".grd", "zip.vpr"}, z.Entries.Select(Function(x) x.Name).OrderBy(Function(x) x))
@@ -182,6 +205,7 @@ Public Class SupportTests
 
     <Xunit.Fact>
     Public Sub RecentProjectsAreKeptAndOpenByIndex()
+        AbrirMuestra()
         Dim f As String = Guardado("reciente.vpr")
         AbrirMuestra()
         Xunit.Assert.Equal(IO.Path.GetFullPath(Muestra), G(M, "ProyectosRecientesToolStripMenuItem").DropDownItems(0).Text)
@@ -206,6 +230,7 @@ Public Class SupportTests
 
     <Xunit.Fact>
     Public Sub ReferenceShapeIsAddedAndRemoved()
+        AbrirMuestra()
         Dim n As Integer = SELDATIX.SELDATIXView.Capas.Count
         Responder(IO.Path.Combine(AppContext.BaseDirectory, "data", "support", "ref.shp"))
         Clic(M, "CargarShapeDeReferenciaToolStripMenuItem")
@@ -219,6 +244,7 @@ Public Class SupportTests
         AbrirMuestra()
         Dim f As String = Guardado("salir.vpr")
         G(M, "panelCenizas.TextBoxR").Text = "7"
+        IO.Directory.CreateDirectory(IO.Path.GetFullPath("C:\VTemp"))
         IO.File.WriteAllText("C:\VTemp\resto.tmp", "x")
         Dim cierre As New FormClosingEventArgs(CloseReason.UserClosing, False)
         Responder(DialogResult.Cancel)
@@ -234,10 +260,7 @@ Public Class SupportTests
 
     <Xunit.Fact>
     Public Sub VolcanoPaneBrowsesCopiesAndOpensTheSample()
-        Dim pv As Object = M.panelVolcanes
-        G(pv, "ComboBoxPais").Text = Pais
-        G(pv, "ListVolcanes").SelectedValue = Volcan
-        Application.DoEvents()
+        Dim pv As Object = Volcanes()
         Xunit.Assert.True(G(pv, "ButtonUpLoadVolcano").Enabled)
         Xunit.Assert.True(G(pv, "ButtonGE").Enabled)
         Xunit.Assert.NotNull(G(pv, "PictureBoxFotos").Image)
@@ -252,10 +275,7 @@ Public Class SupportTests
 
     <Xunit.Fact>
     Public Sub MissingSampleIsReported()
-        Dim pv As Object = M.panelVolcanes
-        G(pv, "ComboBoxPais").Text = Pais
-        G(pv, "ListVolcanes").SelectedValue = Volcan
-        Application.DoEvents()
+        Dim pv As Object = Volcanes()
         IO.File.Move(Muestra, Muestra & ".x")
         Try
             Clic(pv, "ButtonUpLoadVolcano")
@@ -272,7 +292,7 @@ Public Class SupportTests
         Dim antes As String = IO.File.ReadAllText(vol), paises As String = IO.File.ReadAllText(vpva)
         Dim foto As String = IO.Path.Combine(Dir, "nuevo.png")
         Using b As New Bitmap(8, 8) : b.Save(foto) : End Using
-        Dim pv As Object = M.panelVolcanes
+        Dim pv As Object = Volcanes()
         Try
             Dim n As Integer = Xml.Linq.XDocument.Load(vol).Descendants("Volcan").Count
             Responder(New Action(Of Form)(Sub(d)
@@ -309,7 +329,7 @@ Public Class SupportTests
     Public Sub UpdateSavesTheProjectWithBareNames()
         AbrirMuestra()
         Dim f As String = Guardado("act.vpr")
-        Clic(M.panelVolcanes, "ButtonActualizar")
+        Clic(Volcanes(), "ButtonActualizar")
         Xunit.Assert.Contains("<TopoGrid>" & Volcan & ".grd</TopoGrid>", IO.File.ReadAllText(f))
     End Sub
 

@@ -79,7 +79,7 @@ Partial Public Class Main
             ' The first failed delete ends the loop, its error is ignored, and the rest are left
             ' behind.
             If Directory.Exists("C:\VTemp") Then
-                Dim files() As String = Directory.GetFiles("C:\VTemp")
+                Dim files() As String = Directory.GetFiles(Path.GetFullPath("C:\VTemp"))
                 Dim i As Integer
                 ' With no files, UBound returns -1 and the loop body never runs.
                 For i = 0 To UBound(files)
