@@ -267,7 +267,7 @@ Public Class SupportTests
         Clic(pv, "ButtonCopiarProps")
         Xunit.Assert.Contains(Volcan & " - " & Pais, Clipboard.GetText())
         Clic(pv, "ButtonUpLoadVolcano")
-        Xunit.Assert.Equal(Muestra, M.CurrentProject)
+        Xunit.Assert.Equal(Muestra, IO.Path.GetFullPath(M.CurrentProject))
         Using kmz = IO.Compression.ZipFile.OpenRead(IO.Path.Combine(App, "kmz", Volcan & ".kmz"))
             Xunit.Assert.Contains("<name>" & Volcan & "</name>", New IO.StreamReader(kmz.GetEntry("doc.kml").Open()).ReadToEnd())
         End Using
@@ -321,6 +321,7 @@ Public Class SupportTests
             Xunit.Assert.False(IO.File.Exists(IO.Path.Combine(App, "img", "nuevo.png")))
         Finally
             IO.File.WriteAllText(vol, antes) : IO.File.WriteAllText(vpva, paises)
+            IO.File.Delete(IO.Path.Combine(App, "img", "nuevo.png"))
             pv.UpdateCountryList()
         End Try
     End Sub
@@ -372,8 +373,9 @@ Public Class SupportTests
     Public Sub TreeShowsThePanelOfTheNode()
         AbrirMuestra()
         Dim arbol As TreeView = G(M, "TreeView1")
-        arbol.SelectedNode = arbol.Nodes(3)
-        Xunit.Assert.Same(G(M, "panelTasaVei"), G(M, "PanelActual").Controls(0))
+        arbol.SelectedNode = arbol.Nodes(1)
+        Xunit.Assert.Same(G(M, "ContextMenuStripTipo"), arbol.ContextMenuStrip)
+        Xunit.Assert.Equal(7, M.helpindex)
         arbol.SelectedNode = arbol.Nodes(0)
         Xunit.Assert.Same(M.panelTopografia, G(M, "PanelActual").Controls(0))
     End Sub
@@ -439,23 +441,28 @@ Public Class SupportTests
         Dim smtp As Process = Process.Start(New ProcessStartInfo(IO.Path.Combine(App, "SmtpStub.exe"), puerto & " """ & Dir & """ 2") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Try
             smtp.StandardOutput.ReadLine()
-            Dim correo As Object = Forma("EMail")
-            G(correo, "TextBoxUsuario").Text = "Ana"
-            G(correo, "TextBoxMailContacto").Text = "not an address"
-            Xunit.Assert.False(G(correo, "GroupBox1").Enabled)
-            G(correo, "TextBoxMailContacto").Text = "ana@example.org"
-            Xunit.Assert.True(G(correo, "GroupBox1").Enabled)
-            G(correo, "Asunto").Text = "Lava run"
-            G(correo, "Mensaje").Text = "The run stops."
-            G(correo, "Copia").Text = "copia@example.org"
-            Clic(correo, "Enviar")
+            Dim malo As Boolean = True, estado As String = Nothing
+            Responder(New Action(Of Form)(Sub(correo)
+                                              G(correo, "TextBoxUsuario").Text = "Ana"
+                                              G(correo, "TextBoxMailContacto").Text = "not an address"
+                                              malo = G(correo, "GroupBox1").Enabled
+                                              G(correo, "TextBoxMailContacto").Text = "ana@example.org"
+                                              G(correo, "Asunto").Text = "Lava run"
+                                              G(correo, "Mensaje").Text = "The run stops."
+                                              G(correo, "Copia").Text = "copia@example.org"
+                                              G(correo, "Enviar").PerformClick()
+                                              estado = G(correo, "LabelStatus").Text
+                                              correo.Close()
+                                          End Sub))
+            Clic(M, "SoporteToolStripMenuItem")
+            Xunit.Assert.False(malo)
+            Xunit.Assert.Equal(Texto("MailSent"), estado)
             Xunit.Assert.True(smtp.WaitForExit(20000))
             Dim emls = IO.Directory.GetFiles(Dir, "*.eml").OrderBy(Function(x) x).Select(AddressOf IO.File.ReadAllText).ToArray
             Xunit.Assert.Contains("X-Receiver: support@helpdesk.example", emls(0))
             Xunit.Assert.Contains("Subject: Lava run", emls(0))
             Xunit.Assert.Contains("Ana <ana@example.org>", emls(0))
             Xunit.Assert.Contains("X-Receiver: copia@example.org", emls(1))
-            Xunit.Assert.Equal(Texto("MailSent"), G(correo, "LabelStatus").Text)
         Finally
             If Not smtp.HasExited Then smtp.Kill()
             ajustes("SmtpHost") = "mail.helpdesk.example" : ajustes("SmtpPort") = 25
