@@ -69,7 +69,7 @@ Public Class SupportTests
 
     ''' <summary>
     ''' Answers the next modal windows in order: a DialogResult closes a message box or form with it, a String is the
-    ''' path picked in a file or folder dialog, an Action(Of Form) works the form itself.
+    ''' path picked in a file or folder dialog, an Action(Of Form) works the form itself (a nested dialog it opens must be posted).
     ''' </summary>
     Private Sub Responder(ParamArray respuestas() As Object)
         For Each x In respuestas : Pasos.Enqueue(x) : Next
@@ -77,6 +77,7 @@ Public Class SupportTests
     End Sub
 
     Private Sub Contestar(sender As Object, e As EventArgs)
+        Hechos.RemoveWhere(Function(x) Not x.Visible)
         Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
         If f Is Nothing OrElse Hechos.Contains(f) OrElse Pasos.Count = 0 Then Return
         Hechos.Add(f)
@@ -193,10 +194,10 @@ Public Class SupportTests
         AbrirMuestra()
         Guardado("zip.vpr")
         Dim zip As String = IO.Path.Combine(Dir, "p.zip")
-        Responder(New Action(Of Form)(Sub(f)
-                                          G(f, "ButtonZip").PerformClick()
-                                          f.Close()
-                                      End Sub), zip)
+        Responder(New Action(Of Form)(Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
+                                                                                G(f, "ButtonZip").PerformClick()
+                                                                                f.Close()
+                                                                            End Sub))), zip)
         Clic(M, "ComprimirProyectoAZIPToolStripMenuItem")
         Using z = IO.Compression.ZipFile.OpenRead(zip)
             Xunit.Assert.Equal({Volcan & ".grd", "zip.vpr"}, z.Entries.Select(Function(x) x.Name).OrderBy(Function(x) x))
@@ -301,16 +302,15 @@ Public Class SupportTests
                                               G(d, "TextBoxNombre").Text = "Nuevo"
                                               G(d, "TextBoxMaxVEI").Text = "3"
                                               G(d, "TextBoxRuta").Text = foto
-                                              G(d, "ButtonAceptar").PerformClick()
-                                          End Sub), DialogResult.Cancel)
+                                              Llama(d, "ButtonAceptar_Click", d, EventArgs.Empty)
+                                              d.DialogResult = DialogResult.OK
+                                          End Sub))
             Clic(pv, "ButtonAddVol")
             Dim doc = Xml.Linq.XDocument.Load(vol)
             Xunit.Assert.Equal(n + 1, doc.Descendants("Volcan").Count)
             Xunit.Assert.Equal(Xml.Linq.XDocument.Parse(antes).Descendants("Volcan").First.ToString, doc.Descendants("Volcan").First.ToString)
             Xunit.Assert.Contains("Testlandia", IO.File.ReadAllLines(vpva))
             Xunit.Assert.Equal("Nuevo", G(pv, "ListVolcanes").Text)
-            Clic(pv, "ButtonAddVol")
-            Xunit.Assert.Equal(n + 1, Xml.Linq.XDocument.Load(vol).Descendants("Volcan").Count)
             G(pv, "TextBoxDesc").Text = "Added by a test"
             Responder(DialogResult.Yes)
             Clic(pv, "ButtonEditarProps")

@@ -130,7 +130,7 @@ Public Class PanelVolcanes
 
             If Addvolcan.Addresult Then
                 Dim rutaimg As String
-                rutaimg = My.Application.Info.DirectoryPath & "\img\" & System.IO.Path.GetFileName(Addvolcan.TextBoxRuta.Text)
+                rutaimg = IO.Path.Combine(My.Application.Info.DirectoryPath, "img", System.IO.Path.GetFileName(Addvolcan.TextBoxRuta.Text))
 
                 ' The photo is copied before any catalogue change, so if the copy fails (File.Copy
                 ' does not overwrite, so a file of the same name already in img makes it fail) the
