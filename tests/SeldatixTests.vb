@@ -41,9 +41,9 @@ Public Class SeldatixTests
     End Sub
 
     ''' <summary>Polygon shapefile (.shp + .shx): a square (1,1)-(3,3) and the triangle (5,0) (9,0) (5,4).</summary>
-    Private Function HacerShp() As String
+    Private Function HacerShp(Optional Nombre As String = "t") As String
         Dim figs()() As Double = {New Double() {1, 1, 1, 3, 3, 3, 3, 1, 1, 1}, New Double() {5, 0, 5, 4, 9, 0, 5, 0}}
-        Dim f As String = Path.Combine(Dir, "t.shp")
+        Dim f As String = Path.Combine(Dir, Nombre & ".shp")
         Dim shx As New List(Of Integer)
         Using w As New BinaryWriter(File.Create(f))
             BE(w, 9994) : For i = 1 To 5 : BE(w, 0) : Next : BE(w, 0) : w.Write(1000) : w.Write(5)
@@ -91,13 +91,18 @@ Public Class SeldatixTests
         Raton("Click", x1, y1) : Raton("MouseUp", x1, y1)
     End Sub
 
+    Private Function Pixel(Ima As Image, x As Double, y As Double) As Integer
+        Dim pb As Control = CType(GetType(SELDATIXView).GetField("_pbAreaGraf", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Vista), Control)
+        Return CType(Ima, Bitmap).GetPixel(pb.Left + CInt(SELDATIXView.Geo2DibX(x)), pb.Top + CInt(SELDATIXView.Geo2DibY(y))).ToArgb()
+    End Function
+
     Private Function Ventana() As Single()
         Return {Vista.MinX, Vista.MaxX, Vista.MinY, Vista.MaxY}
     End Function
 
-    Private Function Seleccion(x As Single, y As Single) As Integer()
+    Private Function Seleccion(x As Single, y As Single, Optional x2 As Single = Single.NaN, Optional y2 As Single = Single.NaN) As Integer()
         Dim Objs() As Object = Nothing, N As Integer
-        Vista.ObjetoPunto(x, y, x, y, Objs, N)
+        Vista.ObjetoPunto(x, y, If(Single.IsNaN(x2), x, x2), If(Single.IsNaN(y2), y, y2), Objs, N)
         Return Enumerable.Range(0, N + 1).Select(Function(i) CInt(Objs(i).ID)).ToArray()
     End Function
 
@@ -117,6 +122,52 @@ Public Class SeldatixTests
     End Sub
 
     <Fact>
+    Public Sub AmeHazardGridLoadsWithItsScenarioAndValues()
+        Dim g As New WELTEZO.FileTypes.ModGRN(WELTEZO.FileTypes.Enumeraciones.TipoVariable.hazardtype, 3, 2, 10, 12, 20, 21, 0, 12)
+        For i = 1 To 3 : For j = 1 To 2 : g.SetZValue(i, j, i + 10 * (j - 1)) : Next : Next
+        Dim e As New WELTEZO.HazardGrid.EscenarioNormal("VEI 3", 0.25, 1, 1)
+        e.mvarGrids(1, 1) = g
+        Dim f As String = Path.Combine(Dir, "t.ame")
+        WELTEZO.HazardGrid.AMENormal.WriteAME(f, WELTEZO.HazardGrid.TipoAmenaza.FlujosLava, New WELTEZO.MetadatosCAPRA.MetaDatosCAPRA, {e})
+        Dim gr As New SELDATIXView.Grilla(f)
+        SELDATIXView.Grillas.Add(gr)
+        gr.Visible = True
+        Assert.Equal({10.0F, 12.0F, 20.0F, 21.0F}, {gr.LMinX, gr.LMaxX, gr.LMinY, gr.LMaxY})
+        Assert.Equal("VEI 3", gr.NomEscenario(0))
+        Assert.Equal(0.25F, gr.Frecuencia)
+        Assert.Equal(12.0, gr(11.0F, 21.0F), 3)
+        Assert.Equal(3.0, gr(12.0F, 20.0F), 3)
+        Assert.Equal(7.5, gr(11.5F, 20.5F), 3)
+    End Sub
+
+    <Fact>
+    Public Sub GridPaletteContoursAndSmoothing()
+        Dim g As New SELDATIXView.Grilla(HacerGrd())
+        SELDATIXView.Grillas.Add(g)
+        g.Visible = True
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        g.Paleta.AutoColor = SELDATIXView.ColDist.Rojo_Azul
+        Vista.Regenerar()
+        Dim Ima As Image = Vista.Imagen(False, False), Medio As Integer = Pixel(Ima, 11.5, 21)
+        Assert.Equal(Color.Blue.ToArgb(), Pixel(Ima, 10.1, 20.1))
+        Assert.Equal(Color.Red.ToArgb(), g.Paleta(g.Paleta.TotalRangos - 1).Color.ToArgb())
+        Assert.NotEqual(Color.Blue.ToArgb(), Medio)
+
+        ' Contours pass through the centres of the cells that Redibujar paints (one cell per node).
+        g.Paso = 5
+        Dim Iso As SELDATIXView.Capa = GetType(SELDATIXView.Grilla).GetField("CapIso", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(g)
+        Assert.Equal(3, Iso.CapPoliLineas.Count)
+        For i = 0 To Iso.CapPoliLineas.Count
+            Dim pl = Iso.CapPoliLineas(i), y As Single = If(CSng(pl.Tag) < 15, 20.5F, 21.5F)
+            Assert.All(Enumerable.Range(0, pl.TotalPuntos + 1), Sub(k) Assert.Equal(y, pl(k).Y, 3))
+        Next
+
+        g.Ponderado = 2
+        Vista.Regenerar()
+        Assert.NotEqual(Medio, Pixel(Vista.Imagen(False, False), 11.5, 21))
+    End Sub
+
+    <Fact>
     Public Sub ShapefileLayerLoadsAndSelectsThePolygonUnderThePoint()
         Dim c As New SELDATIXView.Capa(HacerShp())
         Assert.Equal(0, SELDATIXView.Capas.Add(c))
@@ -128,6 +179,7 @@ Public Class SeldatixTests
         Assert.Equal({1}, Seleccion(6, 1))
         Assert.Empty(Seleccion(8, 3))
         Assert.Empty(Seleccion(4, 2))
+        Assert.Equal({1}, Seleccion(4.5, 0.5, 7, 3.5))
     End Sub
 
     <Fact>
@@ -138,6 +190,45 @@ Public Class SeldatixTests
         Assert.Equal(0, SELDATIXView.Capas.Add(c))
         Assert.Equal(1, c.CapPoliLineas.Count)
         Assert.Equal(SELDATIXView.SiNO.No, c.DatosAsociados)
+    End Sub
+
+    <Fact>
+    Public Sub LayersReorderAndRemove()
+        Dim c() As SELDATIXView.Capa = {New SELDATIXView.Capa(HacerShp("a")), New SELDATIXView.Capa(HacerShp("b")), New SELDATIXView.Capa(HacerShp("c"))}
+        For Each k In c : SELDATIXView.Capas.Add(k) : Next
+        Dim Orden = Function() CType(GetType(SELDATIXView.ColeccionCapas).GetField("OrdenRedib", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Integer())
+        SELDATIXView.Capas.AlFondo(2)
+        Assert.Equal({2, 1, 0}, Orden())
+        SELDATIXView.Capas.AlFrente(2)
+        Assert.Equal({0, 1, 2}, Orden())
+        SELDATIXView.Capas.AlFondo(c(2))
+        Assert.Equal({2, 0, 1}, Orden())
+        SELDATIXView.Capas.Remove(c(1))
+        Assert.Equal(1, SELDATIXView.Capas.Count)
+        Assert.Same(c(2), SELDATIXView.Capas(1))
+        Assert.Equal({1, 0}, Orden())
+    End Sub
+
+    <Fact>
+    Public Sub OverviewMapShowsItsLayersAndMovesTheMainView()
+        Dim c As New SELDATIXView.Capa(HacerShp())
+        SELDATIXView.Capas.Add(c)
+        c.Aerea = SELDATIXView.SiNO.Si
+        Dim pb As New PictureBox With {.Size = New Size(90, 60), .BackColor = Color.White}
+        Frm.Controls.Add(pb) : pb.BringToFront()
+        SELDATIXView.VistaAerea = New SELDATIXView.VisAer(pb)
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        Vista.Regenerar()
+        Dim Ima As Bitmap = CType(pb.Image, Bitmap)
+        Assert.Contains(Enumerable.Range(0, 90).SelectMany(Function(x) Enumerable.Range(0, 50).Select(Function(y) Ima.GetPixel(x, y).ToArgb())), Function(p) p <> Color.White.ToArgb())
+        SELDATIXView.VistaAerea.Herramienta = SELDATIXView.VisAer.ComandosAerea.PuntoVisual
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pb, {New MouseEventArgs(MouseButtons.Left, 1, 45, 25, 0)})
+        Assert.Equal(5.0, (Vista.MinX + Vista.MaxX) / 2, 0) : Assert.Equal(2.0, (Vista.MinY + Vista.MaxY) / 2, 0)
+        Assert.InRange(Vista.MaxX - Vista.MinX, 0.001, 0.01)
+        Dim pb2 As New PictureBox With {.Size = New Size(150, 110)}
+        SELDATIXView.VistaAerea.AreaDibujo = pb2
+        Assert.Equal(150, pb2.Image.Width)
+        SELDATIXView.VistaAerea = Nothing
     End Sub
 
     <Fact>
@@ -164,11 +255,17 @@ Public Class SeldatixTests
         V = Ventana()
         Raton("MouseWheel", 6, 1, MouseButtons.None, 120)
         Assert.Equal((V(1) - V(0)) * 1.12, Vista.MaxX - Vista.MinX, 1)
+        Esperar(700)
 
         Vista.Herramienta = SELDATIXView.Comandos.MedirDistancia
         Assert.Equal(SELDATIXView.Comandos.MedirDistancia, Vista.Herramienta)
         Vista.Herramienta = SELDATIXView.Comandos.ZoomDinamico
         Assert.Equal(SELDATIXView.Comandos.ZoomDinamico, Vista.Herramienta)
+        V = Ventana()
+        Dim Alto As Double = SELDATIXView.Geo2DibY(V(2)) - SELDATIXView.Geo2DibY(V(3)), Sube As Double = (V(3) - V(2)) / 4
+        Arrastrar(6, 1, 6, 1 + Sube)
+        Assert.Equal((V(1) - V(0)) * (1 + 0.05 * Alto / 4 / Alto), Vista.MaxX - Vista.MinX, 2)
+        Esperar(200)
 
         Dim Sel As Object() = Nothing, Clic As PointF, Mov As PointF
         Dim hSel As SELDATIXView.SelObjEventHandler = Sub(n As Integer, x As Single, y As Single, ByRef o() As Object) Sel = o
@@ -184,6 +281,44 @@ Public Class SeldatixTests
         End Try
         Assert.Equal(1, Sel.Length) : Assert.Equal(1, CInt(Sel(0).ID))
         Assert.Equal(6.0, Clic.X, 1) : Assert.Equal(1.0, Clic.Y, 1) : Assert.Equal(6.0, Mov.X, 1)
+    End Sub
+
+    <Fact>
+    Public Sub ImageExportShowsFillBackgroundAndCalculationPoint()
+        Dim c As New SELDATIXView.Capa(HacerShp())
+        SELDATIXView.Capas.Add(c)
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        c.Transparencia = 1 : c.Relleno = Color.Red
+        Vista.BackColorPlano = Color.Lime
+        Dim Punto As Boolean = False
+        Dim h As SELDATIXView.CambioPuntoEventHandler = Sub() Punto = True
+        AddHandler SELDATIXView.CambioPunto, h
+        Vista.ActivarPunto = True
+        Arrastrar(4, 3, 4, 3)
+        RemoveHandler SELDATIXView.CambioPunto, h
+        Assert.True(Punto)
+        Assert.Equal(4.0, Vista.PuntoCalculo.X, 1) : Assert.Equal(3.0, Vista.PuntoCalculo.Y, 1)
+        Vista.Regenerar()
+        Dim Ima As Image = Vista.Imagen(False, True)
+        Assert.Equal(Color.Red.ToArgb(), Pixel(Ima, 2, 2))
+        Assert.Equal(Color.Lime.ToArgb(), Pixel(Ima, 4, 1))
+        Assert.Equal(Color.Red.ToArgb(), Pixel(Ima, 4, 3))
+        Assert.Equal(Color.Lime.ToArgb(), Pixel(Vista.Imagen(False, False), 4, 3))
+    End Sub
+
+    <Fact>
+    Public Sub UndoAndRedoRestoreTheViews()
+        SELDATIXView.Capas.Add(New SELDATIXView.Capa(HacerShp()))
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
+        Vista.Regenerar()
+        Dim V1() As Single = Ventana()
+        Vista.Herramienta = SELDATIXView.Comandos.ZoomMas
+        Vista.Regenerar()
+        Dim V2() As Single = Ventana()
+        Vista.Deshacer()
+        Assert.Equal(V1, Ventana())
+        Vista.ReaHacer()
+        Assert.Equal(V2, Ventana())
     End Sub
 
     <Fact>
