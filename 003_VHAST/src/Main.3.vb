@@ -45,7 +45,7 @@ Partial Public Class Main
 
         'guardando en archivo
         If res = Windows.Forms.DialogResult.Yes Then
-            If Not IsNothing(CurrentProject) Then
+            If IsNothing(CurrentProject) Then
                 Dim sfd As New SaveFileDialog
                 Try
                     sfd.Filter = My.Resources.ProjectFileFilter & " (*.vpr)|*.vpr"
@@ -70,8 +70,6 @@ Partial Public Class Main
                     ToolStripStatusLabel2.Text = My.Resources.StatusErrorSave
                 End Try
             End If
-
-            End
         End If
 
         'borrando archivo temporal 
@@ -81,7 +79,7 @@ Partial Public Class Main
             ' The first failed delete ends the loop, its error is ignored, and the rest are left
             ' behind.
             If Directory.Exists("C:\VTemp") Then
-                Dim files() As String = Directory.GetFiles("C:\VTemp")
+                Dim files() As String = Directory.GetFiles(Path.GetFullPath("C:\VTemp"))
                 Dim i As Integer
                 ' With no files, UBound returns -1 and the loop body never runs.
                 For i = 0 To UBound(files)

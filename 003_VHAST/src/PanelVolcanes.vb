@@ -130,7 +130,7 @@ Public Class PanelVolcanes
 
             If Addvolcan.Addresult Then
                 Dim rutaimg As String
-                rutaimg = My.Application.Info.DirectoryPath & "\img\" & System.IO.Path.GetFileName(Addvolcan.TextBoxRuta.Text)
+                rutaimg = IO.Path.Combine(My.Application.Info.DirectoryPath, "img", System.IO.Path.GetFileName(Addvolcan.TextBoxRuta.Text))
 
                 ' The photo is copied before any catalogue change, so if the copy fails (File.Copy
                 ' does not overwrite, so a file of the same name already in img makes it fail) the
@@ -146,7 +146,7 @@ Public Class PanelVolcanes
 
 
                 docvol.Load(My.Application.Info.DirectoryPath + "\Vol.xml")
-                auxnode = docvol.LastChild.LastChild.FirstChild
+                auxnode = docvol.LastChild.LastChild.FirstChild.CloneNode(True)
 
                 ' The volcano just added is taken to be the last one in listaVolcanes.
                 Dim mivol As Volcan = weltezo.pais.listaVolcanes(weltezo.pais.listaVolcanes.Count - 1)

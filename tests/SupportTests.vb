@@ -1,0 +1,451 @@
+''' <summary>VHAST's project, volcano, tool, help and support jobs run from its main form (My.Forms.Main, started once).</summary>
+Public Class SupportTests
+    Implements IDisposable
+
+    Private Const Flags As Reflection.BindingFlags = CType(60, Reflection.BindingFlags) ' public, non-public, instance, shared
+    Private Const Volcan As String = "Masaya", Pais As String = "Nicaragua"
+    Private Shared ReadOnly App As String = IO.Path.GetDirectoryName(GetType(VHAST.Main).Assembly.Location)
+    Private Shared ReadOnly Muestra As String = P(App, "Samples", Volcan & ".vpr")
+    Private Shared _m As Object
+    Private ReadOnly Dir As String = IO.Directory.CreateDirectory(P(IO.Path.GetTempPath(), "vhast" & Guid.NewGuid().ToString("N"))).FullName
+    Private WithEvents Reloj As New Timer With {.Interval = 100}
+    Private ReadOnly Pasos As New Queue(Of Object)
+    Private ReadOnly Hechos As New HashSet(Of Form)
+
+    Private Class A
+        Inherits Xunit.Assert
+    End Class
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Reloj.Stop()
+        Try : IO.Directory.Delete(Dir, True) : Catch : End Try
+    End Sub
+
+    ''' <summary>The main form, shown once (Main_Load runs the start).</summary>
+    Private Shared ReadOnly Property M As Object
+        Get
+            If _m Is Nothing Then
+                _m = Forma("Main")
+                _m.Show()
+                Application.DoEvents()
+            End If
+            Return _m
+        End Get
+    End Property
+
+    ''' <summary>A form's default instance (My.Forms); G reads a member path, public or not.</summary>
+    Private Shared Function Forma(nombre As String) As Object
+        Return G(GetType(VHAST.Main).Assembly.GetType("VHAST.My.MyProject").GetProperty("Forms", Flags).GetValue(Nothing), nombre)
+    End Function
+
+    Private Shared Function G(o As Object, ruta As String) As Object
+        For Each n In ruta.Split("."c)
+            Dim t As Type = o.GetType()
+            Do While t.GetProperty(n, Flags) Is Nothing AndAlso t.GetField(n, Flags) Is Nothing
+                t = t.BaseType
+            Loop
+            Dim p = t.GetProperty(n, Flags)
+            o = If(p IsNot Nothing, p.GetValue(o), t.GetField(n, Flags).GetValue(o))
+        Next
+        Return o
+    End Function
+
+    Private Shared Function P(ParamArray partes() As String) As String
+        Return IO.Path.Combine(partes)
+    End Function
+
+    Private Shared Function Llama(o As Object, metodo As String, ParamArray args() As Object) As Object
+        Return o.GetType().GetMethod(metodo, Flags).Invoke(o, args)
+    End Function
+
+    Private Shared Sub Clic(o As Object, ruta As String)
+        G(o, ruta).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Texto(nombre As String) As String
+        Return New Resources.ResourceManager("VHAST.Resources", GetType(VHAST.Main).Assembly).GetString(nombre)
+    End Function
+
+    ''' <summary>Answers the next modal windows: a DialogResult closes one, a String is the path picked in a file or
+    ''' folder dialog, an Action(Of Form) works the form (a nested dialog it opens must be posted).</summary>
+    Private Sub Responder(ParamArray respuestas() As Object)
+        For Each x In respuestas : Pasos.Enqueue(x) : Next
+        Reloj.Start()
+    End Sub
+
+    Private Sub Contestar(sender As Object, e As EventArgs) Handles Reloj.Tick
+        Hechos.RemoveWhere(Function(x) Not x.Visible)
+        Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
+        If f Is Nothing OrElse Hechos.Contains(f) OrElse Pasos.Count = 0 Then Return
+        Hechos.Add(f)
+        Dim paso As Object = Pasos.Dequeue()
+        If TypeOf paso Is String Then
+            Dim d As Object = f.GetType().GetField("owner", Flags).GetValue(f)
+            If TypeOf d Is FileDialog Then
+                G(d, "fileNameComboBox").Text = paso
+                G(d, "openSaveButton").PerformClick()
+            Else
+                GetType(FolderBrowserDialog).GetField("selectedPath", Flags).SetValue(d, paso)
+                f.DialogResult = DialogResult.OK
+            End If
+        ElseIf TypeOf paso Is DialogResult Then
+            f.DialogResult = CType(paso, DialogResult)
+        Else
+            f.BeginInvoke(paso, f)
+        End If
+    End Sub
+
+    Private Shared Sub AbrirMuestra()
+        M.AbrirProyecto(Muestra)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The volcano pane shown, on the sample's volcano.</summary>
+    Private Shared Function Volcanes() As Object
+        Clic(M, "VolcanesActivosToolStripMenuItem1")
+        G(M, "panelVolcanes.ComboBoxPais").Text = Pais
+        G(M, "panelVolcanes.ListVolcanes").SelectedValue = Volcan
+        Application.DoEvents()
+        Return M.panelVolcanes
+    End Function
+
+    Private Function Guardado(nombre As String) As String
+        Dim f As String = P(Dir, nombre)
+        M.GuardarProyecto(f, False)
+        Return f
+    End Function
+
+    <Xunit.Fact>
+    Public Sub NewProjectLeavesNothingOfThePreviousOne()
+        AbrirMuestra()
+        M.outAmeName(0) = P(Dir, "lava.ame")
+        A.True(M.ProjectHasData)
+        Responder(DialogResult.No)
+        Clic(M, "NuevoProyectoToolStripMenuItem")
+        A.False(M.ProjectHasData)
+        A.Null(M.CurrentProject)
+        A.Null(M.outAmeName(0))
+        A.Equal(0, G(M, "panelTasaVei.DataGridViewTasaTefra").Rows.Count)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub SavedProjectReopensWithTheSameInputs()
+        AbrirMuestra()
+        G(M, "panelCenizas.TextBoxR").Text = "2.5"
+        G(M, "panelFlujosPiro.ComboBoxSalida").SelectedIndex = 1
+        G(M, "panelFlujosLava.TextBoxN").Text = "16"
+        M.TipoVentosa = 2
+        G(M, "panelUnicaVentosa.TextBoxVentX").Text = ""
+        G(M, "panelUnicaVentosa.TextBoxVentY").Text = ""
+        M.weltezo.vent = {New Crisis.Geometry.PointType(-86.17, 11.98, 0), New Crisis.Geometry.PointType(-86.15, 11.99, 0)}
+        Llama(G(M, "panelMultiplesVentosas"), "ActualizarDataGridVentosas", M.weltezo.darVentosas())
+        Dim uno As String = P(Dir, "uno.vpr")
+        Responder(uno)
+        Clic(M, "GuardarComoToolStripMenuItem")
+        A.Equal(uno, M.CurrentProject)
+        Responder(DialogResult.No, uno)
+        Clic(M, "AbrirToolStripMenuItem")
+        A.Equal("2.5", G(M, "panelCenizas.TextBoxR").Text)
+        A.Equal(1, G(M, "panelFlujosPiro.ComboBoxSalida").SelectedIndex)
+        A.Equal("16", G(M, "panelFlujosLava.TextBoxN").Text)
+        Dim v() As Crisis.Geometry.PointType = M.weltezo.darVentosas()
+        A.Equal({-86.17, -86.15}, v.Select(Function(p) p.x))
+        A.Equal(IO.File.ReadAllText(uno), IO.File.ReadAllText(Guardado("dos.vpr")).Replace("dos.vpr", "uno.vpr"))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub LegacyTextProjectOpens()
+        Dim f As String = P(Dir, "viejo.vpr")
+        IO.File.Copy(P(App, "Samples", Volcan & ".grd"), P(Dir, "topo.grd"))
+        IO.File.WriteAllLines(f, {"[VHAST]", "topo.grd", "1", "[Ventosa]", "1,0", "-86.161,11.984", "3",
+            "[Lava]", "5", "10", "[PDC]", "15,No", "600", "[Tephra]", "12", "50,0.5,1,1000000,1,2,0,0",
+            "0,5,90", "1000,10,90", "2000,15,90", "3000,20,90", "4000,25,90", "Empty", "Empty", "Empty"})
+        M.AbrirProyecto(f)
+        A.False(M.ProjectIsXml)
+        A.Equal(f, M.CurrentProject)
+        A.Equal("-86.161", G(M, "panelUnicaVentosa.TextBoxVentX").Text)
+        A.Equal("12", G(M, "panelCenizas.TextBoxHcTeprha").Text)
+        A.True(G(M, "CaidaDeCenizasToolStripMenuItem").Checked)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ExportCopiesTheProjectAndKeepsTheCurrentOne()
+        AbrirMuestra()
+        Dim f As String = Guardado("exp.vpr")
+        Dim destino As String = IO.Directory.CreateDirectory(P(Dir, "copia")).FullName
+        Responder(destino)
+        Clic(M, "ExportarProyectoADirectorioToolStripMenuItem")
+        A.Equal(f, M.CurrentProject)
+        A.True(IO.File.Exists(P(destino, Volcan & ".grd")))
+        A.Contains("<TopoGrid>" & Volcan & ".grd<", IO.File.ReadAllText(P(destino, "exp.vpr")))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ZipHoldsTheProjectFiles()
+        AbrirMuestra()
+        Guardado("zip.vpr")
+        Dim zip As String = P(Dir, "p.zip")
+        Responder(New Action(Of Form)(Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
+                G(f, "ButtonZip").PerformClick()
+                f.Close()
+            End Sub))), zip)
+        Clic(M, "ComprimirProyectoAZIPToolStripMenuItem")
+        Using z = IO.Compression.ZipFile.OpenRead(zip)
+            A.Equal({Volcan & ".grd", "zip.vpr"}, z.Entries.Select(Function(x) x.Name).OrderBy(Function(x) x))
+        End Using
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub RecentProjectsAreKeptAndOpenByIndex()
+        AbrirMuestra()
+        Dim f As String = Guardado("reciente.vpr")
+        AbrirMuestra()
+        A.Equal(IO.Path.GetFullPath(Muestra), G(M, "ProyectosRecientesToolStripMenuItem").DropDownItems(0).Text)
+        Dim siguiente As Object = Activator.CreateInstance(GetType(VHAST.Main).Assembly.GetType("VHAST.RecentProjects"))
+        A.Equal({IO.Path.GetFullPath(Muestra), f}, CType(G(siguiente, "Projects"), List(Of String)).Take(2))
+        siguiente.OpenRecentProject(1)
+        A.Equal(f, M.CurrentProject)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub MetadataEditedIsWrittenOnSave()
+        AbrirMuestra()
+        Dim f As String = Guardado("meta.vpr")
+        Responder(New Action(Of Form)(Sub(ed)
+                G(ed, "TextBoxTitle").Text = "Hazard of " & Volcan
+                G(ed, "ButtonCerrar").PerformClick()
+            End Sub))
+        Clic(M, "MetadatosDeProyectoToolStripMenuItem")
+        M.SaveProject()
+        A.Contains("<ProjectTitle>Hazard of " & Volcan & "</ProjectTitle>", IO.File.ReadAllText(f))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ReferenceShapeIsAddedAndRemoved()
+        AbrirMuestra()
+        Dim n As Integer = SELDATIX.SELDATIXView.Capas.Count
+        Responder(P(AppContext.BaseDirectory, "data", "support", "ref.shp"))
+        Clic(M, "CargarShapeDeReferenciaToolStripMenuItem")
+        A.Equal(n + 1, SELDATIX.SELDATIXView.Capas.Count)
+        Clic(M, "EliminarShapeDeReferenciaToolStripMenuItem")
+        A.Equal(n, SELDATIX.SELDATIXView.Capas.Count)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ExitSavesAndCleansTheWorkFolder()
+        AbrirMuestra()
+        Dim f As String = Guardado("salir.vpr")
+        G(M, "panelCenizas.TextBoxR").Text = "7"
+        IO.Directory.CreateDirectory(IO.Path.GetFullPath("C:\VTemp"))
+        IO.File.WriteAllText("C:\VTemp\resto.tmp", "x")
+        Dim cierre As New FormClosingEventArgs(CloseReason.UserClosing, False)
+        Responder(DialogResult.Cancel)
+        Llama(M, "Main_FormClosing", M, cierre)
+        A.True(cierre.Cancel)
+        cierre = New FormClosingEventArgs(CloseReason.UserClosing, False)
+        Responder(DialogResult.Yes)
+        Llama(M, "Main_FormClosing", M, cierre)
+        A.False(cierre.Cancel)
+        A.Contains("<ColumnRadius>7</ColumnRadius>", IO.File.ReadAllText(f))
+        A.False(IO.File.Exists("C:\VTemp\resto.tmp"))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub VolcanoPaneBrowsesCopiesAndOpensTheSample()
+        Dim pv As Object = Volcanes()
+        A.True(G(pv, "ButtonUpLoadVolcano").Enabled)
+        A.True(G(pv, "ButtonGE").Enabled)
+        Clic(pv, "ButtonCopiarProps")
+        A.Contains(Volcan & " - " & Pais, Clipboard.GetText())
+        Clic(pv, "ButtonUpLoadVolcano")
+        A.Equal(Muestra, IO.Path.GetFullPath(M.CurrentProject))
+        Using kmz = IO.Compression.ZipFile.OpenRead(P(App, "kmz", Volcan & ".kmz"))
+            A.Contains("<name>" & Volcan & "</name>", New IO.StreamReader(kmz.GetEntry("doc.kml").Open()).ReadToEnd())
+        End Using
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub MissingSampleIsReported()
+        Dim pv As Object = Volcanes()
+        IO.File.Move(Muestra, Muestra & ".x")
+        Try
+            Clic(pv, "ButtonUpLoadVolcano")
+        Finally
+            IO.File.Move(Muestra & ".x", Muestra)
+        End Try
+        Dim reporte As Object = Forma("ReporteError")
+        A.StartsWith(Texto("VPRSampleNotFound") & Volcan, G(reporte, "TextBoxError").Text)
+        reporte.Close()
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub VolcanoIsAddedEditedAndDeleted()
+        Dim vol As String = P(App, "Vol.xml"), vpva As String = P(App, "VPVA")
+        Dim antes As String = IO.File.ReadAllText(vol), paises As String = IO.File.ReadAllText(vpva)
+        Dim foto As String = P(Dir, "nuevo.png")
+        Using b As New Bitmap(8, 8) : b.Save(foto) : End Using
+        Dim pv As Object = Volcanes()
+        Try
+            Dim n As Integer = Xml.Linq.XDocument.Load(vol).Descendants("Volcan").Count
+            Responder(New Action(Of Form)(Sub(d)
+                G(d, "ComboBoxPais").Items.Add("Testlandia")
+                G(d, "ComboBoxPais").Text = "Testlandia"
+                G(d, "TextBoxNombre").Text = "Nuevo"
+                G(d, "TextBoxMaxVEI").Text = "3"
+                G(d, "TextBoxRuta").Text = foto
+                Llama(d, "ButtonAceptar_Click", d, EventArgs.Empty)
+                d.DialogResult = DialogResult.OK
+            End Sub))
+            Clic(pv, "ButtonAddVol")
+            Dim doc = Xml.Linq.XDocument.Load(vol)
+            A.Equal(n + 1, doc.Descendants("Volcan").Count)
+            A.Equal(Xml.Linq.XDocument.Parse(antes).Descendants("Volcan").First.ToString, doc.Descendants("Volcan").First.ToString)
+            A.Contains("Testlandia", IO.File.ReadAllLines(vpva))
+            G(pv, "TextBoxDesc").Text = "Added by a test"
+            Responder(DialogResult.Yes)
+            Clic(pv, "ButtonEditarProps")
+            A.Contains("Added by a test", IO.File.ReadAllText(vol))
+            Responder(DialogResult.Yes)
+            Clic(pv, "ButtonDelVol")
+            A.Equal(n, Xml.Linq.XDocument.Load(vol).Descendants("Volcan").Count)
+            A.False(IO.File.Exists(P(App, "img", "nuevo.png")))
+        Finally
+            IO.File.WriteAllText(vol, antes) : IO.File.WriteAllText(vpva, paises)
+            IO.File.Delete(P(App, "img", "nuevo.png"))
+            pv.UpdateCountryList()
+        End Try
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub UpdateSavesTheProjectWithBareNames()
+        AbrirMuestra()
+        Dim f As String = Guardado("act.vpr")
+        Clic(Volcanes(), "ButtonActualizar")
+        A.Contains("<TopoGrid>" & Volcan & ".grd</TopoGrid>", IO.File.ReadAllText(f))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub CapraGisIsAskedForAndLaunched()
+        Dim dat As String = P(App, "CPRApp.dat"), log As String = P(App, "CapraGis.log")
+        Dim exe As String = P(App, "CapraGis.exe")
+        IO.File.WriteAllText(dat, P(Dir, "nada.exe") & vbCrLf)
+        IO.File.Delete(log)
+        Responder(DialogResult.Yes, exe)
+        Clic(M, "EjecutarCAPRAGISToolStripMenuItem")
+        A.Equal(exe, IO.File.ReadAllLines(dat)(0))
+        Dim fin As Date = Now.AddSeconds(20)
+        Do Until IO.File.Exists(log) OrElse Now > fin : Threading.Thread.Sleep(100) : Loop
+        A.Contains("CAPRA-GIS stand-in started", IO.File.ReadAllText(log))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub CompactModeAndPanesShowAndHide()
+        Clic(M, "CompactoToolStripMenuItem")
+        A.True(G(M, "SplitContainerMain").Panel2Collapsed)
+        Clic(M, "NormalToolStripMenuItem")
+        A.False(G(M, "SplitContainerMain").Panel2Collapsed)
+        Clic(M, "ToolStripButtonCerrarArbol")
+        Clic(M, "ToolStripButtonCerrarProps")
+        A.True(G(M, "SplitContainerMain").Panel1Collapsed)
+        Clic(M, "ÁrbolDeConfiguraciónToolStripMenuItem")
+        A.False(G(M, "SplitContainerMain").Panel1Collapsed)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub TreeShowsThePanelOfTheNode()
+        AbrirMuestra()
+        Dim arbol As TreeView = G(M, "TreeView1")
+        arbol.SelectedNode = arbol.Nodes(1)
+        A.Same(G(M, "ContextMenuStripTipo"), arbol.ContextMenuStrip)
+        A.Equal(7, M.helpindex)
+        arbol.SelectedNode = arbol.Nodes(0)
+        A.Same(M.panelTopografia, G(M, "PanelActual").Controls(0))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub HelpAndAboutOpen()
+        A.True(IO.File.Exists(P(App, "help", "VHAST.chm")))
+        M.helpindex = 12
+        Clic(M, "AyudaToolStripMenuItem1")
+        Dim titulo As String = Nothing
+        Responder(New Action(Of Form)(Sub(f)
+                titulo = f.Text
+                f.Close()
+            End Sub))
+        Clic(M, "AcercaDeWELTEZOVolcánToolStripMenuItem")
+        A.Equal(M.Text.ToString.Split(" "c)(0), titulo)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub LanguageChoiceIsStoredAndMarked()
+        Dim antes As String = GetSetting("CAPRASIG", "CONFIGURACION", "LENGUAJE", "")
+        Try
+            Responder(DialogResult.No)
+            Clic(M, "EspañolToolStripMenuItem")
+            A.Equal("es-MX", GetSetting("CAPRASIG", "CONFIGURACION", "LENGUAJE", ""))
+            A.True(G(M, "EspañolToolStripMenuItem").Checked)
+            Responder(DialogResult.No)
+            Clic(M, "InglésToolStripMenuItem")
+            A.Equal("en-US", M.Language)
+            A.True(G(M, "InglésToolStripMenuItem").Checked)
+        Finally
+            SaveSetting("CAPRASIG", "CONFIGURACION", "LENGUAJE", antes)
+        End Try
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ErrorReportIsSavedAndMailed()
+        M.showError(New Exception("boom"))
+        Dim reporte As Object = Forma("ReporteError")
+        Dim err As String = P(Dir, "r.err")
+        Responder(err)
+        Clic(reporte, "ButtonGuardar")
+        A.Contains("boom", IO.File.ReadAllText(err))
+        Dim mensaje As String = Nothing
+        Responder(New Action(Of Form)(Sub(f)
+                mensaje = G(f, "Mensaje").Text
+                f.Close()
+            End Sub))
+        Clic(reporte, "Button1")
+        A.StartsWith("boom", mensaje)
+        Clic(reporte, "ButtonContinuar")
+        A.False(reporte.Visible)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub SupportMailReachesTheServerOfTheSettings()
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start() : Dim puerto As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port : l.Stop()
+        Dim ajustes As Object = GetType(VHAST.Main).Assembly.GetType("VHAST.My.MySettings").GetProperty("Default", Flags).GetValue(Nothing)
+        ajustes("SmtpHost") = "127.0.0.1" : ajustes("SmtpPort") = puerto
+        Dim smtp As Process = Process.Start(New ProcessStartInfo(P(App, "SmtpStub.exe"), puerto & " """ & Dir & """ 2") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Try
+            smtp.StandardOutput.ReadLine()
+            Dim malo As Boolean = True, estado As String = Nothing
+            Responder(New Action(Of Form)(Sub(correo)
+                G(correo, "TextBoxUsuario").Text = "Ana"
+                G(correo, "TextBoxMailContacto").Text = "not an address"
+                malo = G(correo, "GroupBox1").Enabled
+                G(correo, "TextBoxMailContacto").Text = "ana@example.org"
+                G(correo, "Asunto").Text = "Lava run"
+                G(correo, "Mensaje").Text = "The run stops."
+                G(correo, "Copia").Text = "copia@example.org"
+                G(correo, "Enviar").PerformClick()
+                estado = G(correo, "LabelStatus").Text
+                correo.Close()
+            End Sub))
+            Clic(M, "SoporteToolStripMenuItem")
+            A.False(malo)
+            A.Equal(Texto("MailSent"), estado)
+            A.True(smtp.WaitForExit(20000))
+            Dim emls = IO.Directory.GetFiles(Dir, "*.eml").OrderBy(Function(x) x).Select(AddressOf IO.File.ReadAllText).ToArray()
+            A.Contains("X-Receiver: support@helpdesk.example", emls(0))
+            A.Contains("Ana <ana@example.org>", emls(0))
+            A.Contains("X-Receiver: copia@example.org", emls(1))
+        Finally
+            If Not smtp.HasExited Then smtp.Kill()
+            ajustes("SmtpHost") = "mail.helpdesk.example" : ajustes("SmtpPort") = 25
+        End Try
+    End Sub
+End Class
