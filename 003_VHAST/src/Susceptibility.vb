@@ -105,9 +105,7 @@ Public Class Susceptibility
                 If Maxi < temp Then Maxi = temp
 
                 ' enviar 1-er^{-a lambda}
-                sgrid.SetZValue(
-                     VMath.VInt(sgrid.Nx - (sgrid.Xhi - x) * sgrid.Nx / (sgrid.Xhi - sgrid.Xlo)),
-                     VMath.VInt(sgrid.Ny - (sgrid.Yhi - y) * sgrid.Ny / (sgrid.Yhi - sgrid.Ylo)), temp)
+                sgrid.SetZValue(CInt((x - sgrid.Xlo) / sgrid.Dx) + 1, CInt((y - sgrid.Ylo) / sgrid.Dy) + 1, temp)
 
             Next
 

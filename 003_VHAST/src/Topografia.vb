@@ -58,7 +58,7 @@ Public Class Topografia
         Dim Big As New ModGRN(Enumeraciones.TipoVariable.Altura, CShort(Int(topo.Nx / StepX)), CShort(Int(topo.Ny / StepY)), topo.Xlo, topo.Xhi, topo.Ylo, topo.Yhi, topo.Zlo, topo.Zhi)
         For i As Integer = 0 To Big.Nx
             For j As Integer = 0 To Big.Ny
-                Dim p As New PointType(i * Big.Dx + Big.Xlo, j * Big.Dy + Big.Ylo, 0)
+                Dim p As New PointType((i - 1) * Big.Dx + Big.Xlo, (j - 1) * Big.Dy + Big.Ylo, 0)
                 Big.SetZValue(i, j, topo.GetZValue(p, TipoInterpolacion.Bilinear))
             Next
         Next
