@@ -21,6 +21,9 @@ Public Class HazardJobsTests
             GetType(SELDATIX.SELDATIXView).GetField(evento, BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
         Next
         If Not Principal.Created Then Formularios.GetType().GetProperty("Main").SetValue(Formularios, Nothing)
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(v) v.Text = Texto("MDIntro") & "VHAST").ToList()
+            f.Close()
+        Next
     End Sub
 
     Private Shared ReadOnly Property Principal As Main
@@ -28,6 +31,49 @@ Public Class HazardJobsTests
             Return CType(Formularios.GetType().GetProperty("Main").GetValue(Formularios), Main)
         End Get
     End Property
+
+    Private Shared Function Texto(nombre As String) As String
+        Return New Resources.ResourceManager("VHAST.Resources", GetType(Evaluador).Assembly).GetString(nombre)
+    End Function
+
+    Private Shared Function Miembro(obj As Object, nombre As String) As Object
+        Return obj.GetType().GetProperty(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(obj)
+    End Function
+
+    Private Shared Sub Llama(obj As Object, nombre As String)
+        obj.GetType().GetMethod(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(obj, {Nothing, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A probabilistic lava run from vents (3000, 2000) and (3000, 4000) on a westward slope, VEI 1 and 2
+    ''' at 0.08 and 0.02 a year, 1 m thick paths; the .ame is Main's first result and Main.weltezo the evaluator.</summary>
+    Private Shared Function AmeProbabilista() As String
+        Dim e As New Evaluador
+        PanelTopografia.UTM = True
+        e.cargarTopografia(Grilla(Function(x, y) 0.2 * x), False)
+        Principal.weltezo = e
+        e.TipoVentosa = Evaluador.MULTIPLES_VENTOSAS
+        e.agregarVentosa(New PointType(3000, 2000, 0))
+        e.agregarVentosa(New PointType(3000, 4000, 0))
+        Dim tasas As New ZedGraph.PointPairList
+        tasas.Add(2, 0.02)
+        tasas.Add(1, 0.1)
+        e.setTasaVEI(tasas, Evaluador.FLUJOS_LAVA)
+        Dim intensidades As New ZedGraph.PointPairList
+        intensidades.Add(1, 500, 100)
+        intensidades.Add(2, 1500, 100)
+        e.setIntensidades(intensidades)
+        Dim m As New Modelo
+        For Each p As String() In {({"Espesor de flujo", "1"}), ({"Número de direcciones", "8"}), ({"Ángulo entre ejes de dirección", "45"}), ({"Número de iteraciones", "0"})}
+            m.agregarParametro(p(0), p(1))
+        Next
+        Dim err As String = ""
+        Dim archivo As String = e.analizar(Evaluador.FLUJOS_LAVA, m, 4, err)
+        Assert.Equal("", err)
+        Dim destino As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName() & ".ame")
+        IO.File.Copy(archivo, destino)
+        Principal.outAmeName(0) = destino
+        Return destino
+    End Function
 
     ''' <summary>A 41 x 41 UTM grid file over (1000..hi, 1000..hi) with height z(x, y).</summary>
     Private Shared Function Grilla(z As Func(Of Double, Double, Double), Optional hi As Double = 5000) As String
@@ -76,5 +122,82 @@ Public Class HazardJobsTests
         Dim maximos As List(Of PointType) = e.darSusceptibilidad().getMaximos()
         Assert.Equal({"1010,1010", "1020,1030", "1030,1010"}, maximos.Select(Function(p) p.x & "," & p.y).OrderBy(Function(s) s).ToArray())
         Assert.Equal(3, e.darSusceptibilidad().NumeroMaximos)
+    End Sub
+
+    <Fact>
+    Public Sub PyroclasticRecurrenceRangesFillThePyroclasticRates()
+        Principal.weltezo = New Evaluador
+        Dim panel As New PanelTasaVEI
+        Dim rangos As DataGridView = CType(Miembro(panel, "DataGridViewRangosPiro"), DataGridView)
+        For Each fila As String() In {({"0", "10"}), ({"1", "20"}), ({"2", "50"}), ({"3", "100"}), ({"4", "500"}), ({"5", "1000"}), ({"6", "0"}), ({"7", "0"})}
+            rangos.Rows.Add(fila)
+        Next
+        ' Typing a 1000-year window draws the ranges: 100, 50, 20, 10, 2 and 1 events, summed from each VEI up.
+        CType(Miembro(panel, "ToolStripTextBoxVentanaPiro"), ToolStripTextBox).Text = "1000"
+        Dim tasas As DataGridView = CType(Miembro(panel, "DataGridViewTasaPiro"), DataGridView)
+        Assert.Equal({0.183, 0.083, 0.033, 0.013, 0.003, 0.001, 0, 0}, tasas.Rows.Cast(Of DataGridViewRow)().Select(Function(r) Math.Round(CDbl(r.Cells(1).Value), 6)).ToArray())
+        Assert.Equal(0, CType(Miembro(panel, "DataGridViewTasaLava"), DataGridView).Rows.Count)
+        Dim campo = Function(n As String) CType(GetType(Evaluador).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Principal.weltezo), ZedGraph.PointPairList)
+        Assert.Equal(0.183, campo("veiPDC")(0).Y, 6)
+        Assert.Null(campo("veiLava"))
+    End Sub
+
+    <Fact>
+    Public Sub ChosenScenarioIsDrawnOnTheMapFromVTemp()
+        IO.Directory.CreateDirectory("C:/VTemp")
+        Dim archivo As String = AmeProbabilista()
+        ' As the result list's handler does; the list itself is left empty, since Mono unselects an item when cargarAMESalida
+        ' sets a text that is not one of them, and that reselection closes the file.
+        CType(GetType(Main).GetField("outAme", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Principal), AMENormal).OpenRead(Principal.outAmeName(0))
+        GetType(Main).GetMethod("cargarAMESalida", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Principal, Nothing)
+        Dim escenarios As ToolStripComboBox = CType(Miembro(Principal, "ToolStripComboBoxEsc"), ToolStripComboBox)
+        Assert.Equal(4, escenarios.Items.Count)
+        escenarios.SelectedIndex = 3
+        Assert.Equal(Format(0.01, "0.00 E+00"), CType(Miembro(Principal, "ToolStripTextBoxFreq"), ToolStripTextBox).Text)
+        Principal.UpdateMap()
+        Dim ame As New AMENormal
+        ame.OpenRead(archivo)
+        ame.ReadScenario(4)
+        Dim dibujada As New ModGRN(Enumeraciones.TipoVariable.Float)
+        dibujada.ReadGRNFromFile("C:/VTemp/mVar1.grd")
+        Dim vent As New PointType(3000, 4000, 0)
+        Assert.True(dibujada.GetZValue(vent, TipoInterpolacion.Bilineal) > 0)
+        Assert.Equal(ame.CurrentScenario.mvarGrids(1, 1).GetZValue(vent, TipoInterpolacion.Bilineal), dibujada.GetZValue(vent, TipoInterpolacion.Bilineal), 5)
+        Dim capa As SELDATIX.SELDATIXView.Grilla = CType(GetType(Main).GetField("GriTmpEsc", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Principal), SELDATIX.SELDATIXView.Grilla)
+        Assert.True(SELDATIX.SELDATIXView.Grillas.Contains(capa))
+        SELDATIX.SELDATIXView.Grillas.Remove(capa)
+        ame.Close()
+    End Sub
+
+    <Fact>
+    Public Sub HazardMapsPerReturnPeriodAndTheSingleScenarioAreExported()
+        Dim archivo As String = AmeProbabilista()
+        Dim ame As AMENormal = CType(GetType(Main).GetField("outAme", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Principal), AMENormal)
+        ame.OpenRead(archivo)
+        ame.ReadScenario(2)
+        Dim dialogo As New DialogHazardMap
+        GetType(Main).GetField("DialogHazardMaps", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Principal, dialogo)
+        CType(Miembro(dialogo, "RadioButtonHaz"), RadioButton).Checked = True
+        Dim periodos As CheckedListBox = CType(Miembro(dialogo, "CheckedListBoxTret"), CheckedListBox)
+        periodos.SetItemChecked(0, True)
+        periodos.SetItemChecked(2, True)
+        dialogo.Nint = 10
+        Llama(dialogo, "OK_Button_Click")
+        Dim base As String = IO.Path.ChangeExtension(archivo, Nothing)
+        Dim mapa = Function(tr As String)
+                       Dim g As New ModGRN(Enumeraciones.TipoVariable.Float)
+                       g.ReadGRNFromFile(base & "_" & tr & ".grd")
+                       Return g.GetZValue(New PointType(3000, 2000, 0), TipoInterpolacion.Bilineal)
+                   End Function
+        ' At the first vent 1 m is exceeded 0.05 times a year: nothing in 10 years, some in 100.
+        Assert.Equal(0.0, mapa("10"))
+        Assert.True(mapa("100") > 0)
+        ' The scenario mode writes the current scenario's grid.
+        CType(Miembro(dialogo, "RadioButtonEsc"), RadioButton).Checked = True
+        Llama(dialogo, "OK_Button_Click")
+        Dim escenario As New ModGRN(Enumeraciones.TipoVariable.Float)
+        escenario.ReadGRNFromFile(base & "_ESC 2.grd")
+        Assert.Equal(ame.CurrentScenario.mvarGrids(1, 1).GetZ(21, 11), escenario.GetZ(21, 11))
+        ame.Close()
     End Sub
 End Class

@@ -22,10 +22,8 @@ Public Class DialogHazardMap
         Else
             If IsNothing(Nint) Then DialogResult = Windows.Forms.DialogResult.Cancel
             If NothingSelected() Then DialogResult = Windows.Forms.DialogResult.Cancel
-
-
-            Main.BuildHazardMaps()
         End If
+        Main.BuildHazardMaps()
 
     End Sub
 

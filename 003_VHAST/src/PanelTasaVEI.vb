@@ -351,9 +351,12 @@ Public Class PanelTasaVEI
     End Sub
 
     Public Sub actualizarGraficaRangos(ByVal prod As String)
+        Dim rangos As DataGridView = DataGridViewRangosLava, grafica As ZedGraphControl = ZedGraphControlRangos
+        If prod = Evaluador.FLUJOS_PIROCLASTICOS Then rangos = DataGridViewRangosPiro : grafica = ZedGraphControlRangosPiro
+        If prod = Evaluador.CAIDA_CENIZAS Then rangos = DataGridViewRangosTefra : grafica = ZedGraphControlRangosTefra
         ' AllowUserToAddRows is off, so Rows.Count is the number of loaded rows. Fewer than two
         ' rows means nothing is drawn or sent.
-        If DataGridViewRangosLava.Rows.Count <= 1 Then
+        If rangos.Rows.Count <= 1 Then
             Exit Sub
         End If
 
@@ -367,30 +370,30 @@ Public Class PanelTasaVEI
         For i As Integer = 0 To 7
 
 
-            s.Add(New PointPair(DataGridViewRangosLava.Rows.Item(i).Cells(0).Value, DataGridViewRangosLava.Rows.Item(i).Cells(1).Value))
+            s.Add(New PointPair(rangos.Rows.Item(i).Cells(0).Value, rangos.Rows.Item(i).Cells(1).Value))
 
             ReDim Preserve VEIx(i), VEIy(i)
 
 
-            VEIx(i) = DataGridViewRangosLava.Rows.Item(i).Cells(0).Value
-            VEIy(i) = DataGridViewRangosLava.Rows.Item(i).Cells(1).Value
+            VEIx(i) = rangos.Rows.Item(i).Cells(0).Value
+            VEIy(i) = rangos.Rows.Item(i).Cells(1).Value
 
         Next
 
-        With Me.ZedGraphControlRangos.GraphPane
+        With grafica.GraphPane
             .CurveList.Clear()
             .AddBar("1", VEIx, VEIy, System.Drawing.Color.Blue)
         End With
 
-        Me.ZedGraphControlRangos.GraphPane.XAxis.Title.IsVisible = True
-        Me.ZedGraphControlRangos.GraphPane.YAxis.Title.IsVisible = True
+        grafica.GraphPane.XAxis.Title.IsVisible = True
+        grafica.GraphPane.YAxis.Title.IsVisible = True
 
 
         ' SetVEIRateFromRange changes s in place, so it has to run after VEIx and VEIy are filled
         ' above.
         Main.setTasaVEI(SetVEIRateFromRange(s, prod), prod)
-        Me.ZedGraphControlRangos.AxisChange()
-        Me.ZedGraphControlRangos.Refresh()
+        grafica.AxisChange()
+        grafica.Refresh()
 
     End Sub
 
@@ -402,12 +405,15 @@ Public Class PanelTasaVEI
     ''' </summary>
     Public Function SetVEIRateFromRange(ByVal range As PointPairList, ByVal prod As String) As PointPairList
         Dim delT As Double
+        Dim ventana As ToolStripTextBox = ToolStripTextBoxVentanaLava, tasas As DataGridView = DataGridViewTasaLava
+        If prod = Evaluador.FLUJOS_PIROCLASTICOS Then ventana = ToolStripTextBoxVentanaPiro : tasas = DataGridViewTasaPiro
+        If prod = Evaluador.CAIDA_CENIZAS Then ventana = ToolStripTextBoxVentanaTefra : tasas = DataGridViewTasaTefra
         ' An empty or non-numeric window falls back to 1. A window of 0 passes this check, and
         ' every positive row then ends as 0/0, which is NaN.
-        If ToolStripTextBoxVentanaLava.Text = "" Or Not IsNumeric(ToolStripTextBoxVentanaLava.Text) Then
+        If ventana.Text = "" Or Not IsNumeric(ventana.Text) Then
             delT = 1
         Else
-            delT = ToolStripTextBoxVentanaLava.Text
+            delT = ventana.Text
         End If
 
 
@@ -429,12 +435,12 @@ Public Class PanelTasaVEI
 
         ' The rate grid is rebuilt with one row per range point, so any earlier rate rows are
         ' lost.
-        DataGridViewTasaLava.Rows.Clear()
-        DataGridViewTasaLava.Rows.Add(range.Count)
+        tasas.Rows.Clear()
+        tasas.Rows.Add(range.Count)
 
         For i = 0 To range.Count - 1
-            DataGridViewTasaLava.Item(0, i).Value = range(i).X
-            DataGridViewTasaLava.Item(1, i).Value = range(i).Y
+            tasas.Item(0, i).Value = range(i).X
+            tasas.Item(1, i).Value = range(i).Y
         Next
 
         ' Redraws the rate chart from the grid just filled and passes those values to
