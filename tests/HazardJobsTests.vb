@@ -5,15 +5,16 @@ Imports Crisis.Geometry
 Imports VHAST
 Imports System.Reflection
 
-''' <summary>Issue 5's topography, vent grid, VEI table and result jobs, through the classes as Main joins them.</summary>
+''' <summary>Topography, vent grid, VEI table and result jobs, through the classes as Main joins them.</summary>
 Public Class HazardJobsTests
     Implements IDisposable
 
+    Private Const Ni As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
     Private Shared ReadOnly Formularios As Object = GetType(Evaluador).Assembly.GetType("VHAST.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
 
-    ''' <summary>The default Main's map does not redraw; its shared mouse handlers go and it is dropped when never shown (as in AnalysisTests).</summary>
+    ''' <summary>Main's map does not redraw; as in AnalysisTests.</summary>
     Public Sub New()
-        CType(GetType(Main).GetProperty("SELDATIXView1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Principal), SELDATIX.SELDATIXView).HabilitarRedibujado = False
+        CType(GetType(Main).GetProperty("SELDATIXView1", Ni).GetValue(Principal), SELDATIX.SELDATIXView).HabilitarRedibujado = False
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -37,15 +38,19 @@ Public Class HazardJobsTests
     End Function
 
     Private Shared Function Miembro(obj As Object, nombre As String) As Object
-        Return obj.GetType().GetProperty(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(obj)
+        Return obj.GetType().GetProperty(nombre, Ni).GetValue(obj)
+    End Function
+
+    Private Shared Function Campo(nombre As String) As Object
+        Return GetType(Main).GetField(nombre, Ni).GetValue(Principal)
     End Function
 
     Private Shared Sub Llama(obj As Object, nombre As String)
-        obj.GetType().GetMethod(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(obj, {Nothing, EventArgs.Empty})
+        obj.GetType().GetMethod(nombre, Ni).Invoke(obj, {Nothing, EventArgs.Empty})
     End Sub
 
-    ''' <summary>A probabilistic lava run from vents (3000, 2000) and (3000, 4000) on a westward slope, VEI 1 and 2
-    ''' at 0.08 and 0.02 a year, 1 m thick paths; the .ame is Main's first result and Main.weltezo the evaluator.</summary>
+    ''' <summary>A probabilistic 1 m lava run from vents (3000, 2000) and (3000, 4000) down a slope, VEI 1 and 2 at 0.08
+    ''' and 0.02 a year: Main's first result, run by Main.weltezo.</summary>
     Private Shared Function AmeProbabilista() As String
         Dim e As New Evaluador
         PanelTopografia.UTM = True
@@ -114,7 +119,7 @@ Public Class HazardJobsTests
     Public Sub SusceptibilityFromThreePointsPeaksAtThePoints()
         Dim e As New Evaluador
         PanelTopografia.UTM = True
-        ' 1 m cells, so that the chance of a vent per cell stays well below 1.
+        ' 1 m cells: the chance of a vent per cell stays well below 1.
         e.cargarTopografia(Grilla(Function(x, y) 100, 1040), False)
         Dim puntos As String = IO.Path.GetTempFileName()
         IO.File.WriteAllLines(puntos, {"3", "1010,1010", "1030,1010", "1020,1030"})
@@ -137,19 +142,18 @@ Public Class HazardJobsTests
         Dim tasas As DataGridView = CType(Miembro(panel, "DataGridViewTasaPiro"), DataGridView)
         Assert.Equal({0.183, 0.083, 0.033, 0.013, 0.003, 0.001, 0, 0}, tasas.Rows.Cast(Of DataGridViewRow)().Select(Function(r) Math.Round(CDbl(r.Cells(1).Value), 6)).ToArray())
         Assert.Equal(0, CType(Miembro(panel, "DataGridViewTasaLava"), DataGridView).Rows.Count)
-        Dim campo = Function(n As String) CType(GetType(Evaluador).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Principal.weltezo), ZedGraph.PointPairList)
-        Assert.Equal(0.183, campo("veiPDC")(0).Y, 6)
-        Assert.Null(campo("veiLava"))
+        Dim tasa = Function(n As String) CType(GetType(Evaluador).GetField(n, Ni).GetValue(Principal.weltezo), ZedGraph.PointPairList)
+        Assert.Equal(0.183, tasa("veiPDC")(0).Y, 6)
+        Assert.Null(tasa("veiLava"))
     End Sub
 
     <Fact>
     Public Sub ChosenScenarioIsDrawnOnTheMapFromVTemp()
         IO.Directory.CreateDirectory("C:/VTemp")
         Dim archivo As String = AmeProbabilista()
-        ' As the result list's handler does; the list itself is left empty, since Mono unselects an item when cargarAMESalida
-        ' sets a text that is not one of them, and that reselection closes the file.
-        CType(GetType(Main).GetField("outAme", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Principal), AMENormal).OpenRead(Principal.outAmeName(0))
-        GetType(Main).GetMethod("cargarAMESalida", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Principal, Nothing)
+        ' As the result list's handler does; the list stays empty, as Mono unselects (and so closes) on cargarAMESalida's text.
+        CType(Campo("outAme"), AMENormal).OpenRead(Principal.outAmeName(0))
+        GetType(Main).GetMethod("cargarAMESalida", Ni).Invoke(Principal, Nothing)
         Dim escenarios As ToolStripComboBox = CType(Miembro(Principal, "ToolStripComboBoxEsc"), ToolStripComboBox)
         Assert.Equal(4, escenarios.Items.Count)
         escenarios.SelectedIndex = 3
@@ -163,7 +167,7 @@ Public Class HazardJobsTests
         Dim vent As New PointType(3000, 4000, 0)
         Assert.True(dibujada.GetZValue(vent, TipoInterpolacion.Bilineal) > 0)
         Assert.Equal(ame.CurrentScenario.mvarGrids(1, 1).GetZValue(vent, TipoInterpolacion.Bilineal), dibujada.GetZValue(vent, TipoInterpolacion.Bilineal), 5)
-        Dim capa As SELDATIX.SELDATIXView.Grilla = CType(GetType(Main).GetField("GriTmpEsc", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Principal), SELDATIX.SELDATIXView.Grilla)
+        Dim capa As SELDATIX.SELDATIXView.Grilla = CType(Campo("GriTmpEsc"), SELDATIX.SELDATIXView.Grilla)
         Assert.True(SELDATIX.SELDATIXView.Grillas.Contains(capa))
         SELDATIX.SELDATIXView.Grillas.Remove(capa)
         ame.Close()
@@ -172,11 +176,11 @@ Public Class HazardJobsTests
     <Fact>
     Public Sub HazardMapsPerReturnPeriodAndTheSingleScenarioAreExported()
         Dim archivo As String = AmeProbabilista()
-        Dim ame As AMENormal = CType(GetType(Main).GetField("outAme", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Principal), AMENormal)
+        Dim ame As AMENormal = CType(Campo("outAme"), AMENormal)
         ame.OpenRead(archivo)
         ame.ReadScenario(2)
         Dim dialogo As New DialogHazardMap
-        GetType(Main).GetField("DialogHazardMaps", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Principal, dialogo)
+        GetType(Main).GetField("DialogHazardMaps", Ni).SetValue(Principal, dialogo)
         CType(Miembro(dialogo, "RadioButtonHaz"), RadioButton).Checked = True
         Dim periodos As CheckedListBox = CType(Miembro(dialogo, "CheckedListBoxTret"), CheckedListBox)
         periodos.SetItemChecked(0, True)
@@ -199,5 +203,28 @@ Public Class HazardJobsTests
         escenario.ReadGRNFromFile(base & "_ESC 2.grd")
         Assert.Equal(ame.CurrentScenario.mvarGrids(1, 1).GetZ(21, 11), escenario.GetZ(21, 11))
         ame.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SurferExportWritesGridsConfigAndBatchIntoVTemp()
+        IO.Directory.CreateDirectory("C:/VTemp")
+        AmeProbabilista()
+        Principal.panelTopografia = New PanelTopografia
+        CType(Miembro(Principal.panelTopografia, "TextFileTopo"), TextBox).Text = Principal.weltezo.darTopografia().FileName
+        Dim surfer As New ExportSurfer
+        surfer.SetForm()
+        CType(Miembro(surfer, "ComboBoxLavaMom"), ComboBox).Text = "1"
+        ' The .bat's Shell can't run here.
+        Try
+            GetType(ExportSurfer).GetMethod("SurferMap", Ni).Invoke(surfer, {"C:\VTemp\mapa.srf"})
+        Catch ex As TargetInvocationException
+        End Try
+        Assert.Equal(IO.File.ReadAllBytes(Principal.weltezo.darTopografia().FileName), IO.File.ReadAllBytes("C:/VTemp/3DSurfaceTopo.grd"))
+        Dim lava As New ModGRN(Enumeraciones.TipoVariable.Float)
+        lava.ReadGRNFromFile("C:/VTemp/ContourL.grd")
+        Assert.True(lava.GetZValue(New PointType(3000, 2000, 0), TipoInterpolacion.Bilineal) > 0)
+        Assert.Equal({"True", "False", "False", "C:\VTemp\mapa.srf"}, IO.File.ReadAllLines("C:/VTemp/MapConfig.dat"))
+        Assert.Equal("""Scripter.exe"" -x C:\VTemp\SurferMap.bas", IO.File.ReadAllLines("C:/VTemp/3DSurfaceTopo.bat")(2))
+        Assert.True(IO.File.Exists("C:/VTemp/SurferMap.bas"))
     End Sub
 End Class
