@@ -10,27 +10,12 @@ Imports System.Reflection
 Public Class AnalysisTests
     Implements IDisposable
 
-    Private Shared ReadOnly Formularios As Object = GetType(Evaluador).Assembly.GetType("VHAST.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-
-    ''' <summary>
-    ''' analizar's status and cancel polls use the program's Main form: its map does not redraw, its
-    ''' handlers of the map's shared mouse events are taken off after each test and it is thrown away
-    ''' when never shown, so that other tests' maps and this one's message pumping don't reach each other.
-    ''' </summary>
     Public Sub New()
-        Dim principal As Form = CType(Formularios.GetType().GetProperty("Main").GetValue(Formularios), Form)
-        CType(GetType(Main).GetProperty("SELDATIXView1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(principal), SELDATIX.SELDATIXView).HabilitarRedibujado = False
+        SinRedibujar()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each evento As String In {"ChangeMouseEvent", "ClickMouseEvent"}
-            GetType(SELDATIX.SELDATIXView).GetField(evento, BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
-        Next
-        If Not CType(Formularios.GetType().GetProperty("Main").GetValue(Formularios), Form).Created Then Formularios.GetType().GetProperty("Main").SetValue(Formularios, Nothing)
-        ' Each run shows the metadata of the file it wrote.
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(v) v.Text = Texto("MDIntro") & "VHAST").ToList()
-            f.Close()
-        Next
+        Libera()
     End Sub
 
     ''' <summary>An evaluator on a 41 x 41 UTM topography over (1000..5000, 1000..5000) with height z(x, y).</summary>
@@ -58,11 +43,6 @@ Public Class AnalysisTests
         m.agregarParametro("Ángulo entre ejes de dirección", "45")
         m.agregarParametro("Número de iteraciones", iteraciones)
         Return m
-    End Function
-
-    ''' <summary>A string of VHAST's resources.</summary>
-    Private Shared Function Texto(nombre As String) As String
-        Return New Resources.ResourceManager("VHAST.Resources", GetType(Evaluador).Assembly).GetString(nombre)
     End Function
 
     Private Shared Function Abre(archivo As String, err As String) As AMENormal

@@ -9,37 +9,14 @@ Imports System.Reflection
 Public Class HazardJobsTests
     Implements IDisposable
 
-    Private Const Ni As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-    Private Shared ReadOnly Formularios As Object = GetType(Evaluador).Assembly.GetType("VHAST.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-
     ''' <summary>Main's map does not redraw; as in AnalysisTests.</summary>
     Public Sub New()
-        CType(GetType(Main).GetProperty("SELDATIXView1", Ni).GetValue(Principal), SELDATIX.SELDATIXView).HabilitarRedibujado = False
+        SinRedibujar()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each evento As String In {"ChangeMouseEvent", "ClickMouseEvent"}
-            GetType(SELDATIX.SELDATIXView).GetField(evento, BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
-        Next
-        If Not Principal.Created Then Formularios.GetType().GetProperty("Main").SetValue(Formularios, Nothing)
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(v) v.Text = Texto("MDIntro") & "VHAST").ToList()
-            f.Close()
-        Next
+        Libera()
     End Sub
-
-    Private Shared ReadOnly Property Principal As Main
-        Get
-            Return CType(Formularios.GetType().GetProperty("Main").GetValue(Formularios), Main)
-        End Get
-    End Property
-
-    Private Shared Function Texto(nombre As String) As String
-        Return New Resources.ResourceManager("VHAST.Resources", GetType(Evaluador).Assembly).GetString(nombre)
-    End Function
-
-    Private Shared Function Miembro(obj As Object, nombre As String) As Object
-        Return obj.GetType().GetProperty(nombre, Ni).GetValue(obj)
-    End Function
 
     Private Shared Function Campo(nombre As String) As Object
         Return GetType(Main).GetField(nombre, Ni).GetValue(Principal)

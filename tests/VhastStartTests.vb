@@ -8,15 +8,9 @@ Imports Xunit
 Public Class VhastStartTests
 
     Private Shared Function FormaPrincipal() As VHAST.Main
-        Dim myProject As Type = GetType(VHAST.Main).Assembly.GetType("VHAST.My.MyProject")
-        Dim forms As Object = myProject.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
         ' A Main left by another test is disposed, so that Load runs on a new one as at the program's start.
-        forms.GetType().GetProperty("Main").SetValue(forms, Nothing)
-        Return CType(forms.GetType().GetProperty("Main").GetValue(forms), VHAST.Main)
-    End Function
-
-    Private Shared Function Miembro(ByVal obj As Object, ByVal nombre As String) As Object
-        Return obj.GetType().GetProperty(nombre, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(obj)
+        Principal = Nothing
+        Return Principal
     End Function
 
     <Fact>
