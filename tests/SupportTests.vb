@@ -120,12 +120,14 @@ Public Class SupportTests
     Public Sub NewProjectLeavesNothingOfThePreviousOne()
         AbrirMuestra()
         M.outAmeName(0) = P(Dir, "lava.ame")
+        G(M, "ToolStripComboBoxAME").Items(0) = "Lava: lava.ame"
         A.True(M.ProjectHasData)
         Responder(DialogResult.No)
         Clic(M, "NuevoProyectoToolStripMenuItem")
         A.False(M.ProjectHasData)
         A.Null(M.CurrentProject)
         A.Null(M.outAmeName(0))
+        A.Equal("Lava: Empty", G(M, "ToolStripComboBoxAME").Items(0))
         A.Equal(0, G(M, "panelTasaVei.DataGridViewTasaTefra").Rows.Count)
     End Sub
 
@@ -152,6 +154,28 @@ Public Class SupportTests
         Dim v() As Crisis.Geometry.PointType = M.weltezo.darVentosas()
         A.Equal({-86.17, -86.15}, v.Select(Function(p) p.x))
         A.Equal(IO.File.ReadAllText(uno), IO.File.ReadAllText(Guardado("dos.vpr")).Replace("dos.vpr", "uno.vpr"))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ProjectNamedOnTheCommandLineOpensAtTheStart()
+        Dim lista As String = P(App, "RecentProjects.dat")
+        Dim antes() As String = If(IO.File.Exists(lista), IO.File.ReadAllLines(lista), {})
+        Dim f As String = P(Dir, "linea.vpr")
+        IO.File.Copy(Muestra, f)
+        IO.File.Copy(P(App, "Samples", Volcan & ".grd"), P(Dir, Volcan & ".grd"))
+        IO.Directory.CreateDirectory(P(Dir, "C:", "VTemp"))
+        Dim vhast As Process = Process.Start(New ProcessStartInfo("mono", """" & P(App, "VHAST.exe") & """ """ & f & """") With {.UseShellExecute = False, .WorkingDirectory = Dir})
+        Try
+            Dim fin As Date = Now.AddSeconds(60)
+            Do Until (IO.File.Exists(lista) AndAlso IO.File.ReadAllLines(lista).FirstOrDefault() = f) OrElse vhast.HasExited OrElse Now > fin
+                Threading.Thread.Sleep(200)
+            Loop
+            A.Equal(f, IO.File.ReadAllLines(lista).FirstOrDefault())
+        Finally
+            If Not vhast.HasExited Then vhast.Kill()
+            vhast.WaitForExit()
+            IO.File.WriteAllLines(lista, antes)
+        End Try
     End Sub
 
     <Xunit.Fact>

@@ -100,6 +100,9 @@ Partial Public Class Main
 
         ' This is cleared after the panels and map have been reset.
         ReDim outAmeName(2)
+        Dim resources As New System.ComponentModel.ComponentResourceManager(GetType(Main))
+        ToolStripComboBoxAME.Items.Clear()
+        ToolStripComboBoxAME.Items.AddRange(New Object() {resources.GetString("ToolStripComboBoxAME.Items"), resources.GetString("ToolStripComboBoxAME.Items1"), resources.GetString("ToolStripComboBoxAME.Items2")})
         panelTopografia.HasTopo = False
         CurrentProject = Nothing
 
