@@ -71,6 +71,7 @@ Public Class SupportTests
     ''' folder dialog, an Action(Of Form) works the form (a nested dialog it opens must be posted).</summary>
     Private Sub Responder(ParamArray respuestas() As Object)
         For Each x In respuestas : Pasos.Enqueue(x) : Next
+        Hechos.RemoveWhere(Function(x) Not x.Visible)
         Reloj.Start()
     End Sub
 
@@ -326,6 +327,12 @@ Public Class SupportTests
             A.Equal(n + 1, doc.Descendants("Volcan").Count)
             A.Equal(Xml.Linq.XDocument.Parse(antes).Descendants("Volcan").First.ToString, doc.Descendants("Volcan").First.ToString)
             A.Contains("Testlandia", IO.File.ReadAllLines(vpva))
+            ' Closed from the title bar, the dialog adds nothing (no second photo copy, no error report).
+            Responder(New Action(Of Form)(Sub(d) d.Close()), DialogResult.Abort)
+            Clic(pv, "ButtonAddVol")
+            A.Equal(1, Pasos.Count)
+            Pasos.Clear()
+            A.Equal(n + 1, Xml.Linq.XDocument.Load(vol).Descendants("Volcan").Count)
             G(pv, "TextBoxDesc").Text = "Added by a test"
             Responder(DialogResult.Yes)
             Clic(pv, "ButtonEditarProps")
