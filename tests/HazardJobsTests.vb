@@ -151,6 +151,21 @@ Public Class HazardJobsTests
     End Sub
 
     <Fact>
+    Public Sub MetadataOfTheOpenResultIsShownFromItsFile()
+        Dim archivo As String = AmeProbabilista()
+        Dim titulo As String = Texto("MDIntro") & "VHAST"
+        Dim delRun As List(Of Form) = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = titulo).ToList()
+        CType(Campo("outAme"), AMENormal).OpenRead(archivo)
+        CType(Miembro(Principal, "ToolStripButtonMetadata"), ToolStripButton).PerformClick()
+        Dim ventana As Form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Text = titulo AndAlso Not delRun.Contains(f))
+        Dim tabla As Control = ventana.Controls(0)
+        Dim valor = Function(campo As String) tabla.Controls(tabla.Controls.IndexOf(tabla.Controls.OfType(Of Label)().Single(Function(l) l.Text = campo)) + 1)
+        Assert.Contains(IO.Path.GetFileName(Principal.weltezo.darTopografia().FileName), valor("Abstract").Text)
+        Assert.Equal("5000", valor("NorthBound").Text)
+        Assert.False(CType(valor("Title"), TextBox).ReadOnly)
+    End Sub
+
+    <Fact>
     Public Sub HazardMapsPerReturnPeriodAndTheSingleScenarioAreExported()
         Dim archivo As String = AmeProbabilista()
         Dim ame As AMENormal = CType(Campo("outAme"), AMENormal)

@@ -1,4 +1,4 @@
-''' <summary>VHAST's project, volcano, tool, help and support jobs run from its main form (My.Forms.Main, started once).</summary>
+''' <summary>VHAST's project, volcano, tool, help and support jobs, and the input dialogs, run from its main form (My.Forms.Main, started once).</summary>
 Public Class SupportTests
     Implements IDisposable
 
@@ -11,6 +11,7 @@ Public Class SupportTests
     Private WithEvents Reloj As New Timer With {.Interval = 100}
     Private ReadOnly Pasos As New Queue(Of Object)
     Private ReadOnly Hechos As New HashSet(Of Form)
+    Private Fallo As Exception
 
     Private Class A
         Inherits Xunit.Assert
@@ -19,6 +20,7 @@ Public Class SupportTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Reloj.Stop()
         Try : IO.Directory.Delete(Dir, True) : Catch : End Try
+        If Fallo IsNot Nothing Then Throw New Exception("A dialog step failed", Fallo)
     End Sub
 
     ''' <summary>The main form, shown once (Main_Load runs the start).</summary>
@@ -93,7 +95,15 @@ Public Class SupportTests
         ElseIf TypeOf paso Is DialogResult Then
             f.DialogResult = CType(paso, DialogResult)
         Else
-            f.BeginInvoke(paso, f)
+            ' A failing step closes its window, and the test fails on Dispose.
+            f.BeginInvoke(New MethodInvoker(Sub()
+                    Try
+                        CType(paso, Action(Of Form))(f)
+                    Catch ex As Exception
+                        Fallo = ex
+                        f.Close()
+                    End Try
+                End Sub))
         End If
     End Sub
 
@@ -423,6 +433,67 @@ Public Class SupportTests
         Finally
             SaveSetting("CAPRASIG", "CONFIGURACION", "LENGUAJE", antes)
         End Try
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub AshShapeFactorAndGrainSizesAreChosenOnTheirPlots()
+        Dim cenizas As Object = M.panelCenizas
+        G(cenizas, "TextBoxShapeFactor").Text = "1"
+        Dim perfil As ZedGraph.IPointList = Nothing, volumen As ZedGraph.IPointList = Nothing
+        Responder(New Action(Of Form)(Sub(d)
+                G(d, "TextBoxA").Text = "3"
+                G(d, "ComboBoxPhi").SelectedIndex = 2
+                perfil = G(d, "ZedGraphControlA").GraphPane.CurveList(0).Points
+                G(d, "OK_Button").PerformClick()
+            End Sub))
+        Clic(cenizas, "ButtonA")
+        A.Equal("3", G(cenizas, "TextBoxShapeFactor").Text)
+        ' Release profile over the column: volume (x) peaks at 100 % below the top (y = 100 %), where it is 0.
+        A.Equal(100, Enumerable.Range(0, perfil.Count).Max(Function(i) perfil(i).X), 6)
+        A.Equal(0, perfil(perfil.Count - 1).X, 6)
+        A.Equal(100, perfil(perfil.Count - 1).Y, 6)
+        Responder(New Action(Of Form)(Sub(d)
+                G(d, "TextBoxmPhi").Text = "2"
+                G(d, "TextBoxsPhi").Text = "1"
+                G(d, "TextBoxFhiInf").Text = "0"
+                G(d, "TextBoxPhiSup").Text = "4"
+                volumen = G(d, "ZedGraphControlA").GraphPane.CurveList(0).Points
+                G(d, "OK_Button").PerformClick()
+            End Sub))
+        Clic(cenizas, "ButtonVolumen")
+        A.Equal({"2", "1", "0", "4"}, {"TextBoxmPhi", "TextBoxsPhi", "TextBoxFhiInf", "TextBoxPhiSup"}.Select(Function(c) G(cenizas, c).Text))
+        ' Normal grain sizes truncated to 0..4 phi and rescaled: 100 % in all, highest at the mean.
+        A.Equal(100, Enumerable.Range(0, volumen.Count).Sum(Function(i) volumen(i).Y * 0.04), 0)
+        A.Equal(2, volumen(Enumerable.Range(0, volumen.Count).OrderBy(Function(i) -volumen(i).Y).First()).X, 6)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub VariableWindSetInItsDialogReachesTheAshModel()
+        AbrirMuestra()
+        M.setProbabilista()
+        Clic(M, "CaidaDeCenizasToolStripMenuItem")
+        Dim viento As VHAST.VientoConfig = M.panelCenizas.VientoProb
+        Responder(New Action(Of Form)(Sub(d)
+                ' Mono's DataGridView raises CellValueChanged for the values a new row is added with (.NET does not).
+                viento.LoadingApplication = True
+                G(viento, "NumericUpDownDir").Value = 2
+                viento.LoadingApplication = False
+                G(viento, "DataGridViewDir").Item(1, 1).Value = 90
+                G(viento, "DataGridViewDir").Item(2, 0).Value = 0.25
+                G(viento, "DataGridViewDir").Item(2, 1).Value = 0.75
+                G(viento, "TreeViewAltura").SelectedNode = G(viento, "TreeViewAltura").Nodes(2)
+                G(viento, "TextBoxAltura").Text = "3000"
+                G(viento, "DataGridViewVel").Item(1, 1).Value = 12
+                Clic(viento, "ToolStripButtonGuardar")
+            End Sub))
+        Clic(M.panelCenizas, "ButtonConfigViento")
+        Dim modelo As New VHAST.Modelo
+        M.panelCenizas.getModelo(modelo)
+        Dim campos As List(Of VHAST.WindField) = modelo.darParametroCompuesto("Características del viento")
+        A.Equal({0.25, 0.75}, campos.Select(Function(c) c.Frequency))
+        A.Equal(Math.PI / 2, campos(1).Direction, 6)
+        A.Equal(12, campos(1)(2))
+        A.Equal(3000, viento.Altura(2))
     End Sub
 
     <Xunit.Fact>

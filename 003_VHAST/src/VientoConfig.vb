@@ -74,10 +74,6 @@ Public Class VientoConfig
         Me.ZedGraphControlRosa.GraphPane.YAxis.Title.FontSpec.Size = 12
         Me.ZedGraphControlRosa.GraphPane.YAxis.Title.FontSpec.Family = "Verdana"
         Me.ZedGraphControlRosa.GraphPane.YAxis.Title.FontSpec.IsBold = True
-
-        ' Load resets the mode flag to deterministic, so an IsProbabilistic value set before the
-        ' control first loads is overwritten.
-        Me._probabilista = False
     End Sub
     Public Sub New()
 
@@ -208,9 +204,9 @@ Public Class VientoConfig
         End If
     End Sub
     Public Sub SetFixed()
-        ' Collapsing one panel of a SplitContainer expands the other, so this alone switches to
-        ' the fixed-wind grid.
+        ' The other panel is expanded too: .NET does it when one collapses, Mono does not.
         Me.SplitContainer1.Panel2Collapsed = True
+        Me.SplitContainer1.Panel1Collapsed = False
         VientoDialog.Width = 420
         VientoDialog.Height = 200
         Me.IsProbabilistic = False
@@ -220,6 +216,7 @@ Public Class VientoConfig
     Public Sub SetUnfixed()
         ' Shows the directions and speeds panel and hides the fixed grid.
         Me.SplitContainer1.Panel1Collapsed = True
+        Me.SplitContainer1.Panel2Collapsed = False
         VientoDialog.Width = 850
         VientoDialog.Height = 500
         Me.IsProbabilistic = True
