@@ -391,6 +391,8 @@ Public Class SupportTests
         A.True(G(M, "SplitContainerMain").Panel1Collapsed)
         Clic(M, "ÁrbolDeConfiguraciónToolStripMenuItem")
         A.False(G(M, "SplitContainerMain").Panel1Collapsed)
+        Clic(M, "PánelToolStripMenuItem")
+        A.False(G(M, "SplitContainerTools").Panel2Collapsed)
     End Sub
 
     <Xunit.Fact>
@@ -433,6 +435,61 @@ Public Class SupportTests
         Finally
             SaveSetting("CAPRASIG", "CONFIGURACION", "LENGUAJE", antes)
         End Try
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub MultipleVentsComeFromAFileAndFromMapPicks()
+        AbrirMuestra()
+        Clic(M, "MultiplesVentosasToolStripMenuItem")
+        Dim panel As Object = G(M, "panelMultiplesVentosas")
+        Dim dat As String = P(Dir, "ventosas.dat")
+        IO.File.WriteAllLines(dat, {"2", "-86.17,11.98", "-86.15,11.99"})
+        Responder(dat)
+        Clic(panel, "ButtonVents")
+        A.Equal(2, G(panel, "DataGridViewVents").Rows.Count)
+        ' Right-clicks on the map, as SELDATIX raises them, add vents while the pick box is checked.
+        G(panel, "CheckBoxSelVents").Checked = True
+        Llama(M, "SeldatixView1_ClickMouse", -86.16F, 11.985F, MouseButtons.Right)
+        Llama(M, "SeldatixView1_ClickMouse", -86.1F, 11.9F, MouseButtons.Left)
+        A.Equal({-86.17, -86.15, -86.16}, CType(M.weltezo.darVentosas(), Crisis.Geometry.PointType()).Select(Function(v) Math.Round(v.x, 4)))
+        A.Equal(3, G(panel, "DataGridViewVents").Rows.Count)
+        ' Cleared, the list takes new picks from the start.
+        Clic(panel, "ButtonLimpiar")
+        Llama(M, "SeldatixView1_ClickMouse", -86.2F, 12.0F, MouseButtons.Right)
+        G(panel, "CheckBoxSelVents").Checked = False
+        A.Equal({-86.2}, CType(M.weltezo.darVentosas(), Crisis.Geometry.PointType()).Select(Function(v) Math.Round(v.x, 4)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub CancelledRunWritesNothingAndTheNextRunCompletes()
+        AbrirMuestra()
+        Clic(M, "FlujosDeLavaToolStripMenuItem")
+        G(M, "panelFlujosLava.TextBoxIteracionesDet").Text = "20"
+        Dim cancelado As String = P(Dir, "cancelado.ame"), completo As String = P(Dir, "completo.ame")
+        ' When the run starts, its details window's cancel button is pressed and the question answered Yes.
+        Dim estado As ToolStripItem = G(M, "ToolStripStatusLabel2")
+        Dim cancelar As EventHandler = Nothing
+        cancelar = Sub()
+                       If estado.Text <> Texto("RunningHazard") Then Return
+                       RemoveHandler estado.TextChanged, cancelar
+                       M.BeginInvoke(New MethodInvoker(Sub()
+                                                           Responder(DialogResult.Yes)
+                                                           G(Forma("RunDetails"), "ButtonCancel").PerformClick()
+                                                       End Sub))
+                   End Sub
+        AddHandler estado.TextChanged, cancelar
+        Responder(cancelado)
+        Clic(M, "CalcularAmenazaToolStripMenuItem")
+        A.False(IO.File.Exists(cancelado))
+        A.Equal(Texto("ProcessCancelledByUser"), G(M, "ToolStripStatusLabel2").Text)
+        A.True(G(M, "MenuStrip1").Enabled)
+        Responder(completo)
+        Clic(M, "CalcularAmenazaToolStripMenuItem")
+        A.Equal(completo, M.outAmeName(0))
+        Dim ame As New WELTEZO.HazardGrid.AMENormal
+        A.True(ame.OpenRead(completo))
+        A.Equal(1, ame.NumScenarios)
+        ame.Close()
     End Sub
 
     <Xunit.Fact>

@@ -399,9 +399,8 @@ Public Class Evaluador
     End Function
 
     Public Sub cleanVentosas()
-        ' Leaves one default-valued slot, not Nothing. agregarVentosa then appends after it, and
-        ' verificarMultiplesVentosas checks it as well.
-        ReDim vent(0)
+        ' No vents, and not Nothing: agregarVentosa appends to it.
+        vent = New PointType() {}
     End Sub
 
 #End Region
