@@ -198,6 +198,26 @@ Public Class HazardJobsTests
     End Sub
 
     <Fact>
+    Public Sub HazardMapsWithNoPeriodOrNoIntervalsExportNothing()
+        Dim archivo As String = AmeProbabilista()
+        CType(Campo("outAme"), AMENormal).OpenRead(archivo)
+        Dim dialogo As New DialogHazardMap
+        GetType(Main).GetField("DialogHazardMaps", Ni).SetValue(Principal, dialogo)
+        CType(Miembro(dialogo, "RadioButtonHaz"), RadioButton).Checked = True
+        Dim periodos As CheckedListBox = CType(Miembro(dialogo, "CheckedListBoxTret"), CheckedListBox)
+        Dim estado As ToolStripItem = CType(Miembro(Principal, "ToolStripStatusLabel2"), ToolStripItem)
+        estado.Text = ""
+        dialogo.Nint = 10
+        Llama(dialogo, "OK_Button_Click")
+        periodos.SetItemChecked(0, True)
+        dialogo.Nint = 0
+        Llama(dialogo, "OK_Button_Click")
+        Assert.Empty(IO.Directory.GetFiles(IO.Path.GetDirectoryName(archivo), IO.Path.GetFileNameWithoutExtension(archivo) & "_*.grd"))
+        Assert.Equal("", estado.Text)
+        CType(Campo("outAme"), AMENormal).Close()
+    End Sub
+
+    <Fact>
     Public Sub SurferExportWritesGridsConfigAndBatchIntoVTemp()
         IO.Directory.CreateDirectory("C:/VTemp")
         AmeProbabilista()

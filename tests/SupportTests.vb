@@ -438,6 +438,18 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub SingleVentIsPickedOnceOnTheMap()
+        AbrirMuestra()
+        Clic(M, "UnicaVentosaToolStripMenuItem")
+        Clic(G(M, "panelUnicaVentosa"), "ButtonUbicar")
+        Llama(M, "SeldatixView1_ClickMouse", -86.15F, 11.99F, MouseButtons.Right)
+        Llama(M, "SeldatixView1_ClickMouse", -86.2F, 12.0F, MouseButtons.Right)
+        Dim punto As Crisis.Geometry.PointType = Crisis.Geometry.PointType.PuntoNulo()
+        G(M, "panelUnicaVentosa").darVentosa(punto)
+        A.Equal({-86.15, 11.99}, {Math.Round(punto.x, 4), Math.Round(punto.y, 4)})
+    End Sub
+
+    <Xunit.Fact>
     Public Sub MultipleVentsComeFromAFileAndFromMapPicks()
         AbrirMuestra()
         Clic(M, "MultiplesVentosasToolStripMenuItem")

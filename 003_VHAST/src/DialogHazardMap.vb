@@ -20,7 +20,7 @@ Public Class DialogHazardMap
         ' Single-scenario mode always returns OK.
         If SingleScenario Then
         Else
-            If IsNothing(Nint) Then DialogResult = Windows.Forms.DialogResult.Cancel
+            If Nint = 0 Then DialogResult = Windows.Forms.DialogResult.Cancel
             If NothingSelected() Then DialogResult = Windows.Forms.DialogResult.Cancel
         End If
         Main.BuildHazardMaps()

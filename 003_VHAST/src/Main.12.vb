@@ -238,9 +238,9 @@ Partial Public Class Main
                                               Path.GetFileNameWithoutExtension(outAme.FileName) & "_" & rate(n).ToString & ".grd")
                     Next
                 End If
+                ToolStripStatusLabel2.Text = My.Resources.GridExportCorrect
 
             End If
-            ToolStripStatusLabel2.Text = My.Resources.GridExportCorrect
             EnableEnvironment(True)
         Catch ex As Exception
             showError(ex)
