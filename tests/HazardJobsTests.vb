@@ -238,5 +238,12 @@ Public Class HazardJobsTests
         Assert.Equal({"True", "False", "False", "C:\VTemp\mapa.srf"}, IO.File.ReadAllLines("C:/VTemp/MapConfig.dat"))
         Assert.Equal("""Scripter.exe"" -x C:\VTemp\SurferMap.bas", IO.File.ReadAllLines("C:/VTemp/3DSurfaceTopo.bat")(2))
         Assert.True(IO.File.Exists("C:/VTemp/SurferMap.bas"))
+        ' The Scripter stand-in runs the .bat's command (Mono reads a backslash in the arguments as an escape) and
+        ' writes the plot file of MapConfig.dat.
+        Dim orden As String = IO.File.ReadAllLines("C:/VTemp/3DSurfaceTopo.bat")(2)
+        Dim scripter As Process = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Main).Assembly.Location), "Scripter.exe") & """" & orden.Substring(orden.IndexOf(" "c)).Replace("\", "\\")) With {.UseShellExecute = False, .RedirectStandardError = True})
+        Dim errores As String = scripter.StandardError.ReadToEnd()
+        Assert.True(scripter.WaitForExit(30000) AndAlso scripter.ExitCode = 0, errores)
+        Assert.Contains("contours: C:\VTemp\ContourL.grd (41 x 41 nodes", IO.File.ReadAllText("C:/VTemp/mapa.srf"))
     End Sub
 End Class
