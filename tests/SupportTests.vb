@@ -241,6 +241,15 @@ Public Class SupportTests
         A.Equal({IO.Path.GetFullPath(Muestra), f}, CType(G(siguiente, "Projects"), List(Of String)).Take(2))
         siguiente.OpenRecentProject(1)
         A.Equal(f, M.CurrentProject)
+        ' The manager dialog removes the selected entry (the project just opened) from the list and the menu.
+        Responder(New Action(Of Form)(Sub(d)
+                G(d, "ListBoxProjects").SelectedIndex = 0
+                G(d, "ButtonRemove").PerformClick()
+                d.Close()
+            End Sub))
+        Clic(M, "AdministradorDeProyectosRecientesToolStripMenuItem")
+        A.Equal(IO.Path.GetFullPath(Muestra), IO.File.ReadAllLines(P(App, "RecentProjects.dat"))(0))
+        A.Equal(IO.Path.GetFullPath(Muestra), G(M, "ProyectosRecientesToolStripMenuItem").DropDownItems(0).Text)
     End Sub
 
     <Xunit.Fact>
