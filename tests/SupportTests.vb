@@ -474,6 +474,10 @@ Public Class SupportTests
         Llama(M, "SeldatixView1_ClickMouse", -86.1F, 11.9F, MouseButtons.Left)
         A.Equal({-86.17, -86.15, -86.16}, CType(M.weltezo.darVentosas(), Crisis.Geometry.PointType()).Select(Function(v) Math.Round(v.x, 4)))
         A.Equal(3, G(panel, "DataGridViewVents").Rows.Count)
+        ' A coordinate typed over a row's moves that vent.
+        G(panel, "DataGridViewVents").Item(0, 0).Value = -86.18
+        Llama(panel, "DataGridViewVents_CellEndEdit", G(panel, "DataGridViewVents"), New DataGridViewCellEventArgs(0, 0))
+        A.Equal({-86.18, -86.15, -86.16}, CType(M.weltezo.darVentosas(), Crisis.Geometry.PointType()).Select(Function(v) Math.Round(v.x, 4)))
         ' Cleared, the list takes new picks from the start.
         Clic(panel, "ButtonLimpiar")
         Llama(M, "SeldatixView1_ClickMouse", -86.2F, 12.0F, MouseButtons.Right)

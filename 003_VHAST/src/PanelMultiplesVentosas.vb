@@ -90,7 +90,11 @@ Public Class PanelMultiplesVentosas
         If IsNumeric(DataGridViewVents.Item(0, e.RowIndex).Value) AndAlso IsNumeric(DataGridViewVents.Item(1, e.RowIndex).Value) Then
             'Vaya registrando las ventosas.
             If Main.VerificarUnicaVentosa(DataGridViewVents.Item(0, e.RowIndex).Value, DataGridViewVents.Item(1, e.RowIndex).Value) = True Then
-                Main.agregarVentosa(DataGridViewVents.Item(0, e.RowIndex).Value, DataGridViewVents.Item(1, e.RowIndex).Value)
+                ' The vents are taken again from the table, so an edited row replaces its old vent.
+                Main.cleanVentosas()
+                For Each fila As DataGridViewRow In DataGridViewVents.Rows
+                    If IsNumeric(fila.Cells(0).Value) AndAlso IsNumeric(fila.Cells(1).Value) Then Main.agregarVentosa(fila.Cells(0).Value, fila.Cells(1).Value)
+                Next
             End If
         End If
     End Sub
