@@ -168,6 +168,30 @@ Public Class AnalysisTests
     End Sub
 
     <Fact>
+    Public Sub GridVentsShareTheFrequencyBySusceptibility()
+        Dim e As Evaluador = EnTopografia(Function(x, y) 0.2 * x)
+        ' A susceptibility grid peaking at (2000, 2000) three times as high as at (2000, 4000).
+        Dim s As New ModGRN(Enumeraciones.TipoVariable.Float, 41, 41, 1000, 5000, 1000, 5000, 0, 0)
+        For i As Integer = 1 To 41
+            For j As Integer = 1 To 41
+                Dim p As PointType = s.GetCoordinates(i, j)
+                s.SetZValue(i, j, 0.3 * Math.Exp(-((p.x - 2000) ^ 2 + (p.y - 2000) ^ 2) / 200000.0) + 0.1 * Math.Exp(-((p.x - 2000) ^ 2 + (p.y - 4000) ^ 2) / 200000.0))
+            Next
+        Next
+        Dim archivo As String = IO.Path.GetTempFileName()
+        s.WriteGRNToFile(archivo)
+        e.abrirSusceptibilidad(archivo)
+        e.TipoVentosa = Evaluador.GRILLA_SUSCEPTIBILIDAD
+        Dim err As String = ""
+        Dim ame As AMENormal = Abre(e.analizar(Evaluador.FLUJOS_LAVA, ModeloLava("5"), 1000.0, err), err)
+        ' One scenario per maximum of the grid, its frequency the maximum's share of the susceptibility.
+        Assert.Equal(2, ame.NumScenarios)
+        Assert.EndsWith("(2000, 2000)", ame.ScenarioName(1))
+        Assert.EndsWith("(2000, 4000)", ame.ScenarioName(2))
+        Assert.Equal({0.75, 0.25}, {Math.Round(ame.Frequency(1), 3), Math.Round(ame.Frequency(2), 3)})
+    End Sub
+
+    <Fact>
     Public Sub VentsOutsideTheTopographyAreReportedAndNothingIsWritten()
         Dim e As Evaluador = EnTopografia(Function(x, y) 0.2 * x)
         Dim err As String = ""
