@@ -447,6 +447,16 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub OpenedTopographyIsTheMapLayerInView()
+        AbrirMuestra()
+        ' The layer is read from the C:\VTemp copy, and the map zooms to it.
+        Dim capa As SELDATIX.SELDATIXView.Grilla = SELDATIX.SELDATIXView.Grillas(0)
+        A.Equal({-86.261, -86.061, 11.884, 12.084}, {capa.LMinX, capa.LMaxX, capa.LMinY, capa.LMaxY}.Select(Function(v) Math.Round(CDbl(v), 3)))
+        Dim mapa As Object = G(M, "SELDATIXView1")
+        A.True(mapa.MinX <= capa.LMinX AndAlso mapa.MaxX >= capa.LMaxX AndAlso mapa.MinY <= capa.LMinY + 0.001 AndAlso mapa.MaxY >= capa.LMaxY - 0.001)
+    End Sub
+
+    <Xunit.Fact>
     Public Sub SingleVentIsPickedOnceOnTheMap()
         AbrirMuestra()
         Clic(M, "UnicaVentosaToolStripMenuItem")

@@ -69,7 +69,7 @@ Public Class PanelTopografia
             ' palette switch to BipolarColAlt.
             novagrilla3.Paleta.AutoColor = ColDist.BipolarColAlt
             novagrilla3.Paleta.Expandir_Rango = TipoPaleta.Lineal_Máximo_Mínimo
-            Main.SELDATIXView1.Herramienta = Comandos.ZoomVentana
+            Main.SELDATIXView1.Herramienta = Comandos.ZoomExtender
         End If
 
         HasTopo = True

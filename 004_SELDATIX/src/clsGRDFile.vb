@@ -506,7 +506,8 @@ Public Class clsGRDFile
             If Archivo = "" Then
                 ArchivoExiste = False
             Else
-                ArchivoExiste = My.Computer.FileSystem.FileExists(Archivo)
+                ' Mono opens "C:\VTemp\x" as C:/VTemp/x but looks it up with the backslashes.
+                ArchivoExiste = My.Computer.FileSystem.FileExists(Archivo.Replace("\"c, IO.Path.DirectorySeparatorChar))
             End If
         Catch ex As Exception
             ArchivoExiste = False
