@@ -412,7 +412,8 @@ Partial Public Class SELDATIXView
         ' A Bitmap cannot have a zero width or height, so drawing is only set up for a non-empty
         ' area.
         If AltoGraf > 0 And AnchoGraf > 0 Then
-            PicBoxTemp.Image = New Bitmap(AnchoGraf, AltoGraf, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+            ' 32 bits: Mono's picture box shows a 24-bit image that Graficos keeps drawing on as it first was.
+            PicBoxTemp.Image = New Bitmap(AnchoGraf, AltoGraf, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
             Graficos = Graphics.FromImage(PicBoxTemp.Image)
             Graficos.Clear(PicBoxTemp.BackColor)
         End If

@@ -574,7 +574,8 @@ FiltraSiguiente:
             ' VentVal is still set in that case.
             If AltoGraf > 0 And AnchoGraf > 0 Then
                 ' Each call creates a new bitmap, and Graficos is rebound to it.
-                .Image = New Bitmap(AnchoGraf, AltoGraf, PixelFormat.Format24bppRgb)
+                ' 32 bits: Mono's picture box shows a 24-bit image that Graficos keeps drawing on as it first was.
+                .Image = New Bitmap(AnchoGraf, AltoGraf, PixelFormat.Format32bppRgb)
                 Graficos = Drawing.Graphics.FromImage(.Image)
                 Graficos.Clear(.BackColor)
             End If
