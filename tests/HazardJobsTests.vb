@@ -146,6 +146,8 @@ Public Class HazardJobsTests
         Assert.Equal(ame.CurrentScenario.mvarGrids(1, 1).GetZValue(vent, TipoInterpolacion.Bilineal), dibujada.GetZValue(vent, TipoInterpolacion.Bilineal), 5)
         Dim capa As SELDATIX.SELDATIXView.Grilla = CType(Campo("GriTmpEsc"), SELDATIX.SELDATIXView.Grilla)
         Assert.True(SELDATIX.SELDATIXView.Grillas.Contains(capa))
+        ' Transparent below, red at the top: the topography stays visible under the scenario.
+        Assert.Equal({0, Color.Red.ToArgb()}, {capa.Paleta.Brocha(0).Color.A, capa.Paleta.Brocha(capa.Paleta.TotalRangos - 1).Color.ToArgb()})
         SELDATIX.SELDATIXView.Grillas.Remove(capa)
         ame.Close()
     End Sub

@@ -723,7 +723,7 @@ Partial Public Class Main
         GriTmpEsc.Paleta.Brocha((GriTmpEsc.Paleta.TotalRangos - 1) / 2).Color = Color.Yellow
         ' Range 0 is transparent, so the lowest class does not paint over the map underneath.
         GriTmpEsc.Paleta.Brocha(0).Color = Color.Transparent
-        GriTmpEsc.Paleta.AutoColor = -2
+        GriTmpEsc.Paleta.AutoColor = SELDATIX.SELDATIXView.ColDist.BipolarColAlt
         GriTmpEsc.Paleta.RedibPaleta()
         GriTmpEsc.Recalcular()
     End Sub
