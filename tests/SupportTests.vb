@@ -26,7 +26,7 @@ Public Class SupportTests
     ''' <summary>The main form, shown once (Main_Load runs the start).</summary>
     Private Shared ReadOnly Property M As Object
         Get
-            If _m Is Nothing Then
+            If _m Is Nothing OrElse _m.IsDisposed Then
                 _m = Forma("Main")
                 _m.Show()
                 Application.DoEvents()

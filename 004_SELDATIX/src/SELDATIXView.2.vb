@@ -413,6 +413,7 @@ Partial Public Class SELDATIXView
         ' area.
         If AltoGraf > 0 And AnchoGraf > 0 Then
             ' 32 bits: Mono's picture box shows a 24-bit image that Graficos keeps drawing on as it first was.
+            If Graficos IsNot Nothing Then Graficos.Dispose() ' released while its image is alive; Mono frees them in any order
             PicBoxTemp.Image = New Bitmap(AnchoGraf, AltoGraf, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
             Graficos = Graphics.FromImage(PicBoxTemp.Image)
             Graficos.Clear(PicBoxTemp.BackColor)

@@ -575,6 +575,7 @@ FiltraSiguiente:
             If AltoGraf > 0 And AnchoGraf > 0 Then
                 ' Each call creates a new bitmap, and Graficos is rebound to it.
                 ' 32 bits: Mono's picture box shows a 24-bit image that Graficos keeps drawing on as it first was.
+                If Graficos IsNot Nothing Then Graficos.Dispose() ' released while its image is alive; Mono frees them in any order
                 .Image = New Bitmap(AnchoGraf, AltoGraf, PixelFormat.Format32bppRgb)
                 Graficos = Drawing.Graphics.FromImage(.Image)
                 Graficos.Clear(.BackColor)

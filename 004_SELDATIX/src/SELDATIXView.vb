@@ -102,6 +102,7 @@ Partial Public Class SELDATIXView
 
         ' The backing bitmap takes the control's size at load; a zero Width or Height makes the
         ' Bitmap constructor throw.
+        If GrafCon IsNot Nothing Then GrafCon.Dispose() ' released while its image is alive; Mono frees them in any order
         Me.BackgroundImage = New System.Drawing.Bitmap(Me.Width, Me.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
         ' GrafCon is Shared, so the last control to load replaces the drawing surface for every
         ' instance.
