@@ -359,14 +359,13 @@ Partial Public Class SELDATIXView
 
         TexSE2 = "0." & New String("0"c, CInt(EjeOrd))
 
+        If GrafCon IsNot Nothing Then GrafCon.Dispose() ' released while its image is alive; Mono frees them in any order
         If CreGraCon Then
-            If GrafCon IsNot Nothing Then GrafCon.Dispose() ' released while its image is alive; Mono frees them in any order
             Me.BackgroundImage = New Bitmap(Me.Width, Me.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
             ImaRed = Me.BackgroundImage
             GrafCon = Graphics.FromImage(ImaRed)
             GrafCon.Clear(Me.BackColor)
         Else
-            If GrafCon IsNot Nothing Then GrafCon.Dispose() ' released while its image is alive; Mono frees them in any order
             ImaRed = New Bitmap(Me.Width, Me.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
             GrafCon = Graphics.FromImage(ImaRed)
             GrafCon.Clear(pbAreaGraf.BackColor)
