@@ -8,30 +8,13 @@ Imports System.Reflection
 
 ''' <summary>Hazard runs through Evaluador.analizar, as Main.Ejecutar calls it, read back from the .ame written.</summary>
 Public Class AnalysisTests
-    Implements IDisposable
-
-    Public Sub New()
-        SinRedibujar()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Libera()
-    End Sub
+    Inherits ConMainDePrueba
 
     ''' <summary>An evaluator on a 41 x 41 UTM topography over (1000..5000, 1000..5000) with height z(x, y).</summary>
     Private Shared Function EnTopografia(z As Func(Of Double, Double, Double)) As Evaluador
-        Dim g As New ModGRN(Enumeraciones.TipoVariable.Altura, 41, 41, 1000, 5000, 1000, 5000, 0, 0)
-        For i As Integer = 1 To 41
-            For j As Integer = 1 To 41
-                Dim p As PointType = g.GetCoordinates(i, j)
-                g.SetZValue(i, j, z(p.x, p.y))
-            Next
-        Next
-        Dim archivo As String = IO.Path.GetTempFileName()
-        g.WriteGRNToFile(archivo)
         PanelTopografia.UTM = True
         Dim e As New Evaluador
-        e.cargarTopografia(archivo, False)
+        e.cargarTopografia(GrillaUtm(z), False)
         Return e
     End Function
 
@@ -171,16 +154,7 @@ Public Class AnalysisTests
     Public Sub GridVentsShareTheFrequencyBySusceptibility()
         Dim e As Evaluador = EnTopografia(Function(x, y) 0.2 * x)
         ' A susceptibility grid peaking at (2000, 2000) three times as high as at (2000, 4000).
-        Dim s As New ModGRN(Enumeraciones.TipoVariable.Float, 41, 41, 1000, 5000, 1000, 5000, 0, 0)
-        For i As Integer = 1 To 41
-            For j As Integer = 1 To 41
-                Dim p As PointType = s.GetCoordinates(i, j)
-                s.SetZValue(i, j, 0.3 * Math.Exp(-((p.x - 2000) ^ 2 + (p.y - 2000) ^ 2) / 200000.0) + 0.1 * Math.Exp(-((p.x - 2000) ^ 2 + (p.y - 4000) ^ 2) / 200000.0))
-            Next
-        Next
-        Dim archivo As String = IO.Path.GetTempFileName()
-        s.WriteGRNToFile(archivo)
-        e.abrirSusceptibilidad(archivo)
+        e.abrirSusceptibilidad(GrillaUtm(Function(x, y) 0.3 * Math.Exp(-((x - 2000) ^ 2 + (y - 2000) ^ 2) / 200000.0) + 0.1 * Math.Exp(-((x - 2000) ^ 2 + (y - 4000) ^ 2) / 200000.0)))
         e.TipoVentosa = Evaluador.GRILLA_SUSCEPTIBILIDAD
         Dim err As String = ""
         Dim ame As AMENormal = Abre(e.analizar(Evaluador.FLUJOS_LAVA, ModeloLava("5"), 1000.0, err), err)

@@ -7,16 +7,7 @@ Imports System.Reflection
 
 ''' <summary>Topography, vent grid, VEI table and result jobs, through the classes as Main joins them.</summary>
 Public Class HazardJobsTests
-    Implements IDisposable
-
-    ''' <summary>Main's map does not redraw; as in AnalysisTests.</summary>
-    Public Sub New()
-        SinRedibujar()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Libera()
-    End Sub
+    Inherits ConMainDePrueba
 
     Private Shared Function Campo(nombre As String) As Object
         Return GetType(Main).GetField(nombre, Ni).GetValue(Principal)
@@ -31,7 +22,7 @@ Public Class HazardJobsTests
     Private Shared Function AmeProbabilista() As String
         Dim e As New Evaluador
         PanelTopografia.UTM = True
-        e.cargarTopografia(Grilla(Function(x, y) 0.2 * x), False)
+        e.cargarTopografia(GrillaUtm(Function(x, y) 0.2 * x), False)
         Principal.weltezo = e
         e.TipoVentosa = Evaluador.MULTIPLES_VENTOSAS
         e.agregarVentosa(New PointType(3000, 2000, 0))
@@ -57,24 +48,10 @@ Public Class HazardJobsTests
         Return destino
     End Function
 
-    ''' <summary>A 41 x 41 UTM grid file over (1000..hi, 1000..hi) with height z(x, y).</summary>
-    Private Shared Function Grilla(z As Func(Of Double, Double, Double), Optional hi As Double = 5000) As String
-        Dim g As New ModGRN(Enumeraciones.TipoVariable.Altura, 41, 41, 1000, hi, 1000, hi, 0, 0)
-        For i As Integer = 1 To 41
-            For j As Integer = 1 To 41
-                Dim p As PointType = g.GetCoordinates(i, j)
-                g.SetZValue(i, j, z(p.x, p.y))
-            Next
-        Next
-        Dim archivo As String = IO.Path.GetTempFileName()
-        g.WriteGRNToFile(archivo)
-        Return archivo
-    End Function
-
     <Fact>
     Public Sub TopographyIsReducedOnItsOwnPlacesSavedAndRestored()
         Dim e As New Evaluador
-        e.cargarTopografia(Grilla(Function(x, y) 0.2 * x + 0.1 * y), False)
+        e.cargarTopografia(GrillaUtm(Function(x, y) 0.2 * x + 0.1 * y), False)
         e.ReduceTopography(2, 2)
         Dim t As ModGRN = e.darTopografia().darTopografia()
         Assert.Equal(20, t.Nx)
@@ -97,7 +74,7 @@ Public Class HazardJobsTests
         Dim e As New Evaluador
         PanelTopografia.UTM = True
         ' 1 m cells: the chance of a vent per cell stays well below 1.
-        e.cargarTopografia(Grilla(Function(x, y) 100, 1040), False)
+        e.cargarTopografia(GrillaUtm(Function(x, y) 100, 1040), False)
         Dim puntos As String = IO.Path.GetTempFileName()
         IO.File.WriteAllLines(puntos, {"3", "1010,1010", "1030,1010", "1020,1030"})
         e.crearSusceptibilidad(puntos, "3")

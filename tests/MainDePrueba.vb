@@ -30,6 +30,20 @@ Module MainDePrueba
         Return New Resources.ResourceManager("VHAST.Resources", GetType(Evaluador).Assembly).GetString(nombre)
     End Function
 
+    ''' <summary>A 41 x 41 UTM grid file over (1000..hi, 1000..hi) with value z(x, y).</summary>
+    Public Function GrillaUtm(z As Func(Of Double, Double, Double), Optional hi As Double = 5000) As String
+        Dim g As New WELTEZO.FileTypes.ModGRN(WELTEZO.FileTypes.Enumeraciones.TipoVariable.Altura, 41, 41, 1000, hi, 1000, hi, 0, 0)
+        For i As Integer = 1 To 41
+            For j As Integer = 1 To 41
+                Dim p As Crisis.Geometry.PointType = g.GetCoordinates(i, j)
+                g.SetZValue(i, j, z(p.x, p.y))
+            Next
+        Next
+        Dim archivo As String = IO.Path.GetTempFileName()
+        g.WriteGRNToFile(archivo)
+        Return archivo
+    End Function
+
     Public Sub SinRedibujar()
         CType(Miembro(Principal, "SELDATIXView1"), SELDATIX.SELDATIXView).HabilitarRedibujado = False
     End Sub
@@ -45,3 +59,16 @@ Module MainDePrueba
         Next
     End Sub
 End Module
+
+''' <summary>A test class whose tests reach My.Forms.Main: its map does not redraw, and it is let go after each test.</summary>
+Public MustInherit Class ConMainDePrueba
+    Implements IDisposable
+
+    Public Sub New()
+        SinRedibujar()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Libera()
+    End Sub
+End Class
