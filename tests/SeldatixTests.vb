@@ -324,6 +324,8 @@ Public Class SeldatixTests
     <Fact>
     Public Sub ViewProjectSavesAndReopens()
         SELDATIXView.Capas.Add(New SELDATIXView.Capa(HacerShp()))
+        SELDATIXView.Capas.Add(New SELDATIXView.Capa(HacerShp("b")))
+        SELDATIXView.Grillas.Add(New SELDATIXView.Grilla(HacerGrd()))
         SELDATIXView.Grillas.Add(New SELDATIXView.Grilla(HacerGrd()))
         SELDATIXView.Capas(0).Nombre = "Lotes"
         Vista.Herramienta = SELDATIXView.Comandos.ZoomExtender
@@ -333,11 +335,11 @@ Public Class SeldatixTests
         Vista.Close()
         Assert.Equal(-1, SELDATIXView.Capas.Count)
         Assert.True(Vista.Open(f, 1, 1))
-        Assert.Equal(0, SELDATIXView.Capas.Count) : Assert.Equal(0, SELDATIXView.Grillas.Count)
+        Assert.Equal(1, SELDATIXView.Capas.Count) : Assert.Equal(1, SELDATIXView.Grillas.Count)
         Assert.Equal("Lotes", SELDATIXView.Capas(0).Nombre)
         Assert.Equal(Ventana, {Vista.MinX, Vista.MaxX, Vista.MinY, Vista.MaxY})
         Vista.Regenerar()
         Assert.Equal(11.0, SELDATIXView.Grillas(0)(11.2F, 21.1F))
-        Assert.Equal({0}, Seleccion(2, 2))
+        Assert.Equal({0, 0}, Seleccion(2, 2))
     End Sub
 End Class

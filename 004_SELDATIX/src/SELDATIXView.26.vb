@@ -24,8 +24,10 @@ Partial Public Class SELDATIXView
                     If ACapas(I - 1).PosFinArc = 0 Then Exit For
                     If Seek(Archivo) <> Tope Then Seek(Archivo, Tope)
                 End If
-                If Not ACapas(I).Open(Archivo) Then _
-                    PosArchivos(TipoDato.Capa, I, ACapas(I).PosIniArc, ACapas(I).PosFinArc)
+                ' The layer's positions come from the index at the end of the file: those in the
+                ' record are misread when Version leaves out fields the record holds.
+                ACapas(I).Open(Archivo)
+                PosArchivos(TipoDato.Capa, I, ACapas(I).PosIniArc, ACapas(I).PosFinArc)
                 ACapas(I).VarCapaId = I
                 EnviarAvance(1)
             Next
@@ -249,10 +251,10 @@ fin:        ControlBase.Cursor = System.Windows.Forms.Cursors.Default
                     Tope = CInt(AGrillas(I - 1).PosFinArc + 8)
                     If Seek(Archivo) <> Tope Then Seek(Archivo, Tope)
                 End If
-                ' A grid that fails to read reports its kind, index and file positions through
+                ' As for the layers, the grid's file positions come from the index through
                 ' PosArchivos, and loading goes on with the next one.
-                If Not AGrillas(I).Open(Archivo) Then _
-                    PosArchivos(TipoDato.Grilla, I, AGrillas(I).PosIniArc, AGrillas(I).PosFinArc)
+                AGrillas(I).Open(Archivo)
+                PosArchivos(TipoDato.Grilla, I, AGrillas(I).PosIniArc, AGrillas(I).PosFinArc)
                 AGrillas(I).VarGrillaId = I
                 EnviarAvance(1)
             Next
