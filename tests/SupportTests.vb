@@ -266,14 +266,19 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub ReferenceShapeIsAddedAndRemoved()
+    Public Sub ReferenceShapeWithItsTableIsAddedRemovedAndTheMapZooms()
         AbrirMuestra()
         Dim n As Integer = SELDATIX.SELDATIXView.Capas.Count
+        ' ref.dbf beside it: Mono has no OleDb to read it.
         Responder(P(AppContext.BaseDirectory, "data", "support", "ref.shp"))
         Clic(M, "CargarShapeDeReferenciaToolStripMenuItem")
         A.Equal(n + 1, SELDATIX.SELDATIXView.Capas.Count)
         Clic(M, "EliminarShapeDeReferenciaToolStripMenuItem")
         A.Equal(n, SELDATIX.SELDATIXView.Capas.Count)
+        A.False(G(M, "EliminarShapeDeReferenciaToolStripMenuItem").Enabled)
+        Dim mapa As Object = G(M, "SELDATIXView1"), ancho As Single = mapa.MaxX - mapa.MinX
+        Clic(M, "ToolStripButtonAcercar")
+        A.True(CSng(mapa.MaxX - mapa.MinX) < ancho)
     End Sub
 
     <Xunit.Fact>

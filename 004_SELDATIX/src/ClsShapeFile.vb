@@ -953,10 +953,12 @@ DejarActivo:
             nombre = DirNomDBF
             DirNomDBF = NombreDIR(nombre)
             NomDBF = NombreRAIZ(NombreFILE(nombre))
-            ' Without a dBASE driver (Jet) the layer is opened without its attribute table.
+            ' Without a dBASE driver (Jet) the layer is opened without its attribute table, and
+            ' with no command either where the connection cannot be made (Mono), as Close could
+            ' not dispose it.
             Try
-            SQLComan = New OleDb.OleDbCommand
             BaseCon = New OleDb.OleDbConnection
+            SQLComan = New OleDb.OleDbCommand
             nombre = """" & DirNomDBF & """"
             nombre = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
                                 "Data Source=" & nombre & _
