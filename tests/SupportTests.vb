@@ -447,6 +447,18 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub SecondSurferExportWritesTheSecondChoice()
+        AbrirMuestra()
+        Dim surfer As Object = G(M, "panelExportSurfer")
+        ' A surface cropped to the view, then the whole grid; the .bat's Shell can't run here.
+        For Each entera In {False, True}
+            G(surfer, "CheckBoxLimites").Checked = entera
+            Try : Llama(surfer, "SurferMap", P(Dir, "mapa.srf")) : Catch ex As Reflection.TargetInvocationException : End Try
+        Next
+        A.Equal(IO.File.ReadAllBytes(P(App, "Samples", Volcan & ".grd")), IO.File.ReadAllBytes("C:/VTemp/3DSurfaceTopo.grd"))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub OpenedTopographyIsTheMapLayerInView()
         AbrirMuestra()
         ' The layer is read from the C:\VTemp copy, and the map zooms to it.

@@ -168,14 +168,14 @@ Public Class ExportSurfer
         Dim LFN As Integer
         Try
             ' The script template is copied fresh on every export. A failure is shown and the
-            ' export carries on.
-            If IO.File.Exists("C:\VTemp\SurferMap.bas") Then IO.File.Delete("C:\VTemp\SurferMap.bas")
+            ' export carries on. Mono writes "C:\VTemp\x" as C:/VTemp/x but looks it up and deletes it with the backslashes.
+            If IO.File.Exists("C:\VTemp\SurferMap.bas".Replace("\"c, IO.Path.DirectorySeparatorChar)) Then IO.File.Delete("C:\VTemp\SurferMap.bas".Replace("\"c, IO.Path.DirectorySeparatorChar))
             IO.File.Copy(My.Application.Info.DirectoryPath + "\scr\SurferMap.bas", "C:\VTemp\SurferMap.bas")
         Catch ex As Exception
             My.Forms.Main.showError(ex)
         End Try
         Try
-            If IO.File.Exists("C:\VTemp\3DSurfaceTopo.grd") Then IO.File.Delete("C:\VTemp\3DSurfaceTopo.grd")
+            If IO.File.Exists("C:\VTemp\3DSurfaceTopo.grd".Replace("\"c, IO.Path.DirectorySeparatorChar)) Then IO.File.Delete("C:\VTemp\3DSurfaceTopo.grd".Replace("\"c, IO.Path.DirectorySeparatorChar))
             ' CutGrid is true only while CheckBoxLimites is unchecked. It starts checked, so by
             ' default the whole grid is copied.
             If CutGrid Then
@@ -192,7 +192,7 @@ Public Class ExportSurfer
         End Try
         Try
             If CheckBoxLava.Checked And TextBoxLavaAme.Text <> "" Then
-                If IO.File.Exists("C:\VTemp\ContourL.grd") Then IO.File.Delete("C:\VTemp\ContourL.grd")
+                If IO.File.Exists("C:\VTemp\ContourL.grd".Replace("\"c, IO.Path.DirectorySeparatorChar)) Then IO.File.Delete("C:\VTemp\ContourL.grd".Replace("\"c, IO.Path.DirectorySeparatorChar))
                 ' In probability mode the exported grid is computed from the threshold instead of
                 ' being taken from the selected scenario and moment.
                 If isLavaProb Then
@@ -213,7 +213,7 @@ Public Class ExportSurfer
                 End If
             End If
             If CheckBoxPiro.Checked And TextBoxPiroAme.Text <> "" Then
-                If IO.File.Exists("C:\VTemp\ContourP.grd") Then IO.File.Delete("C:\VTemp\ContourP.grd")
+                If IO.File.Exists("C:\VTemp\ContourP.grd".Replace("\"c, IO.Path.DirectorySeparatorChar)) Then IO.File.Delete("C:\VTemp\ContourP.grd".Replace("\"c, IO.Path.DirectorySeparatorChar))
                 If isPyroProb Then
                     FillPyroProbGrid()
                     If CutGrid Then
@@ -230,7 +230,7 @@ Public Class ExportSurfer
                 End If
             End If
             If CheckBoxCeniza.Checked And TextBoxCenizaAme.Text <> "" Then
-                If IO.File.Exists("C:\VTemp\ContourC.grd") Then IO.File.Delete("C:\VTemp\ContourC.grd")
+                If IO.File.Exists("C:\VTemp\ContourC.grd".Replace("\"c, IO.Path.DirectorySeparatorChar)) Then IO.File.Delete("C:\VTemp\ContourC.grd".Replace("\"c, IO.Path.DirectorySeparatorChar))
                 If isAshProb Then
                     FillAshProbGrid()
                     If CutGrid Then
