@@ -168,6 +168,19 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub ProjectWithFullPathsReopensWithItsTopographyAndResult()
+        AbrirMuestra()
+        Dim topo As String = P(IO.Directory.CreateDirectory(P(Dir, "datos")).FullName, "cono.grd"), ame As String = P(Dir, "datos", "lava.ame")
+        IO.File.Copy(P(App, "Samples", Volcan & ".grd"), topo)
+        Responder(topo)
+        Clic(M, "CargarTopografíaToolStripMenuItem")
+        M.outAmeName(0) = ame
+        M.AbrirProyecto(Guardado("lleno.vpr"))
+        A.Equal(topo, M.weltezo.darTopografia().FileName)
+        A.Equal(ame, M.outAmeName(0))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub ProjectNamedOnTheCommandLineOpensAtTheStart()
         Dim lista As String = P(App, "RecentProjects.dat")
         Dim antes() As String = If(IO.File.Exists(lista), IO.File.ReadAllLines(lista), {})

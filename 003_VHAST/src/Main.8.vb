@@ -62,7 +62,7 @@ Partial Public Class Main
         ' Esta subrutina combina el path relativo del vpr con el nombre relativo de los
         ' archivos para crear un nombre absoluto.
 
-        If (InStr(archivo, "\", CompareMethod.Text) = 0) Then
+        If (InStr(archivo, "\", CompareMethod.Text) = 0) And Not System.IO.Path.IsPathRooted(archivo) Then
             ' Revisa si el archivo no existe: ejemplo "Empty"
             If (archivo = "Empty") Then
                 Return archivo
