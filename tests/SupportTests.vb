@@ -266,6 +266,19 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub RecentProjectWhoseGridIsGoneIsReported()
+        Dim f As String = P(Dir, "movido.vpr")
+        IO.File.Copy(Muestra, f)
+        IO.File.Copy(P(App, "Samples", Volcan & ".grd"), P(Dir, Volcan & ".grd"))
+        M.AbrirProyecto(f)
+        IO.File.Delete(P(Dir, Volcan & ".grd"))
+        G(M, "ProyectosRecientesToolStripMenuItem").DropDownItems(0).PerformClick()
+        A.Equal(Texto("StatusErrorOpen"), G(M, "ToolStripStatusLabel2").Text)
+        A.True(G(Forma("ReporteError"), "TextBoxError").Text.Contains(Volcan & ".grd"))
+        Forma("ReporteError").Close()
+    End Sub
+
+    <Xunit.Fact>
     Public Sub MetadataEditedIsWrittenOnSave()
         AbrirMuestra()
         Dim f As String = Guardado("meta.vpr")

@@ -52,7 +52,12 @@ Public Class RecentProjects
         If index < 0 OrElse index >= Projects.Count Then Exit Sub
         Dim archivo As String = Projects(index)
         If IO.File.Exists(archivo) Then
-            Main.AbrirProyecto(archivo)
+            Try
+                Main.AbrirProyecto(archivo)
+            Catch ex As Exception
+                Main.showError(ex)
+                Main.ToolStripStatusLabel2.Text = My.Resources.StatusErrorOpen
+            End Try
         Else
             MsgBox(My.Resources.VPRProjectMissing & vbCrLf & archivo, MsgBoxStyle.Exclamation)
             Projects.RemoveAt(index)
