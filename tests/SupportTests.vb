@@ -168,6 +168,19 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub ProjectWithFullPathsReopensWithItsTopographyAndResult()
+        AbrirMuestra()
+        Dim topo As String = P(IO.Directory.CreateDirectory(P(Dir, "datos")).FullName, "cono.grd"), ame As String = P(Dir, "datos", "lava.ame")
+        IO.File.Copy(P(App, "Samples", Volcan & ".grd"), topo)
+        Responder(topo)
+        Clic(M, "CargarTopografíaToolStripMenuItem")
+        M.outAmeName(0) = ame
+        M.AbrirProyecto(Guardado("lleno.vpr"))
+        A.Equal(topo, M.weltezo.darTopografia().FileName)
+        A.Equal(ame, M.outAmeName(0))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub ProjectNamedOnTheCommandLineOpensAtTheStart()
         Dim lista As String = P(App, "RecentProjects.dat")
         Dim antes() As String = If(IO.File.Exists(lista), IO.File.ReadAllLines(lista), {})
@@ -250,6 +263,19 @@ Public Class SupportTests
         Clic(M, "AdministradorDeProyectosRecientesToolStripMenuItem")
         A.Equal(IO.Path.GetFullPath(Muestra), IO.File.ReadAllLines(P(App, "RecentProjects.dat"))(0))
         A.Equal(IO.Path.GetFullPath(Muestra), G(M, "ProyectosRecientesToolStripMenuItem").DropDownItems(0).Text)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub RecentProjectWhoseGridIsGoneIsReported()
+        Dim f As String = P(Dir, "movido.vpr")
+        IO.File.Copy(Muestra, f)
+        IO.File.Copy(P(App, "Samples", Volcan & ".grd"), P(Dir, Volcan & ".grd"))
+        M.AbrirProyecto(f)
+        IO.File.Delete(P(Dir, Volcan & ".grd"))
+        G(M, "ProyectosRecientesToolStripMenuItem").DropDownItems(0).PerformClick()
+        A.Equal(Texto("StatusErrorOpen"), G(M, "ToolStripStatusLabel2").Text)
+        A.True(G(Forma("ReporteError"), "TextBoxError").Text.Contains(Volcan & ".grd"))
+        Forma("ReporteError").Close()
     End Sub
 
     <Xunit.Fact>
@@ -449,6 +475,18 @@ Public Class SupportTests
         Finally
             SaveSetting("CAPRASIG", "CONFIGURACION", "LENGUAJE", antes)
         End Try
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub SecondSurferExportWritesTheSecondChoice()
+        AbrirMuestra()
+        Dim surfer As Object = G(M, "panelExportSurfer")
+        ' A surface cropped to the view, then the whole grid; the .bat's Shell can't run here.
+        For Each entera In {False, True}
+            G(surfer, "CheckBoxLimites").Checked = entera
+            Try : Llama(surfer, "SurferMap", P(Dir, "mapa.srf")) : Catch ex As Reflection.TargetInvocationException : End Try
+        Next
+        A.Equal(IO.File.ReadAllBytes(P(App, "Samples", Volcan & ".grd")), IO.File.ReadAllBytes("C:/VTemp/3DSurfaceTopo.grd"))
     End Sub
 
     <Xunit.Fact>
