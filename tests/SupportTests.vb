@@ -432,19 +432,42 @@ Public Class SupportTests
     <Xunit.Fact>
     Public Sub LanguageChoiceIsStoredAndMarked()
         Dim antes As String = GetSetting("CAPRASIG", "CONFIGURACION", "LENGUAJE", "")
+        Dim hilo As Threading.Thread = Threading.Thread.CurrentThread
+        Dim cultura As Globalization.CultureInfo = hilo.CurrentCulture, culturaUI As Globalization.CultureInfo = hilo.CurrentUICulture
         Try
             Responder(DialogResult.No)
             Clic(M, "EspañolToolStripMenuItem")
             A.Equal("es-MX", GetSetting("CAPRASIG", "CONFIGURACION", "LENGUAJE", ""))
             A.True(G(M, "EspañolToolStripMenuItem").Checked)
+            ' At the next start the main window and the messages are Spanish.
+            A.Equal({"&Archivo", "Topografía", "Flujos de lava"}, Iniciado())
             Responder(DialogResult.No)
             Clic(M, "InglésToolStripMenuItem")
             A.Equal("en-US", M.Language)
             A.True(G(M, "InglésToolStripMenuItem").Checked)
+            A.Equal({"&File", "Topography", "Lava flows"}, Iniciado())
         Finally
             SaveSetting("CAPRASIG", "CONFIGURACION", "LENGUAJE", antes)
+            hilo.CurrentCulture = cultura
+            hilo.CurrentUICulture = culturaUI
         End Try
     End Sub
+
+    ''' <summary>The program's start (MyApplication's Startup handler) under the stored language, then its main
+    ''' window made anew (and let go, with its map's handlers): the File menu, the tree caption of the topography
+    ''' and the lava product key. The texts compared with the items of the PDC panel's combos, which keep their
+    ''' neutral texts, still meet them.</summary>
+    Private Shared Function Iniciado() As String()
+        Llama(GetType(VHAST.Main).Assembly.GetType("VHAST.My.MyProject").GetProperty("Application", Flags).GetValue(Nothing), "Inicio", Nothing, Nothing)
+        Using piro As New VHAST.PanelFlujosPiro
+            A.Equal(Texto("Yes"), G(piro, "ComboBoxA").Items(0))
+            A.Contains(Texto("DynamicPressure"), CType(G(piro, "ComboBoxSalida"), ComboBox).Items.Cast(Of String))
+        End Using
+        Principal = Nothing
+        Dim archivo As String = G(Principal, "ArchivoToolStripMenuItem").Text
+        Libera()
+        Return {archivo, Texto("NodeTextTopography"), Texto("LavaFlow")}
+    End Function
 
     <Xunit.Fact>
     Public Sub OpenedTopographyIsTheMapLayerInView()
