@@ -420,13 +420,25 @@ Public Class SupportTests
         A.True(IO.File.Exists(P(App, "help", "VHAST.chm")))
         M.helpindex = 12
         Clic(M, "AyudaToolStripMenuItem1")
-        Dim titulo As String = Nothing
+        Dim titulo As String = Nothing, datos As String = Nothing
         Responder(New Action(Of Form)(Sub(f)
                 titulo = f.Text
+                datos = f.Controls.OfType(Of Label)().Single().Text
                 f.Close()
             End Sub))
         Clic(M, "AcercaDeWELTEZOVolcánToolStripMenuItem")
-        A.Equal(M.Text.ToString.Split(" "c)(0), titulo)
+        A.Equal("VHAST", titulo)
+        A.Equal(titulo, M.Text.ToString.Split(" "c)(0))
+        A.EndsWith("Volcanic hazard simulation tool", datos)
+        ' The version shown is the one a project saved by this VHAST carries: the sample and the template
+        ' open without the previous-version warning.
+        For Each vpr In {Muestra, P(App, "BlankProject.vpr")}
+            Dim x As New Xml.XmlDocument
+            x.Load(vpr)
+            Dim version As String = x.GetElementsByTagName("VHASTVersion")(0).InnerText
+            A.NotEqual("0.0.0.0", version)
+            A.Contains(vbCrLf & Texto("Version") & " " & version & vbCrLf, datos)
+        Next
     End Sub
 
     <Xunit.Fact>
