@@ -7,7 +7,7 @@ Public Class AboutBox1
 
     Public Sub New()
         Dim info = My.Application.Info
-        Dim LabelInfo As New Label With {.Dock = DockStyle.Top, .Height = 70, .Padding = New Padding(8),
+        Dim LabelInfo As New Label With {.Dock = DockStyle.Top, .Height = 80, .Padding = New Padding(8),
             .Text = info.Title & vbCrLf & My.Resources.Version & " " & info.Version.ToString & vbCrLf & info.Copyright & vbCrLf & info.Description}
         Dim TextBoxDisclaimer As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ReadOnly = True,
             .ScrollBars = ScrollBars.Vertical, .Text = My.Resources.Disclaimer}
