@@ -119,35 +119,39 @@ Public Class AnalysisTests
     End Sub
 
     <Fact>
-    Public Sub AshFallsDownwindOnly()
+    Public Sub AshDepositIsThickestJustDownwindOfTheVentAndThinsAway()
         Dim e As Evaluador = EnTopografia(Function(x, y) 100)
-        ' The fixed wind table of PanelCenizas: five heights in km, 10 m/s towards the east.
+        ' The fixed wind table of PanelCenizas: five heights in km, 2 m/s towards the east.
         Dim viento As New WindField(4, 1) With {.Frequency = 1}
         For i As Integer = 0 To 4
-            viento(i) = 10
+            viento(i) = 2
         Next
         viento.FillUTable({0, 3, 6, 9, 12}, {0, 0, 0, 0, 0})
         Dim m As New Modelo
         m.agregarParametroCompuesto("Características del viento", New List(Of WindField) From {viento})
-        For Each p As String() In {({"Número de capas de la columna eruptiva", "10"}), ({"Coeficiente de difusión", "3000"}),
-                                   ({"Factor de forma de la distribución de partículas", "3"}), ({"Volument total de material expulsado", "1E7"}),
-                                   ({"Valor Esperado(Distribución de partículas)", "1"}), ({"Desviación Estandar(Distribución de partículas)", "1.5"}),
-                                   ({"Límite inferior de truncamiento de la distribución", "-3"}), ({"Límite superior de truncamiento de la distribución", "5"}),
-                                   ({"Step X", "4"}), ({"Step Y", "4"}), ({"Radio de la columna eruptiva", "500"})}
+        ' A VEI 1 volume: no single grain class and layer lays 1E-5 m anywhere, yet their sum does.
+        For Each p As String() In {({"Número de capas de la columna eruptiva", "4"}), ({"Coeficiente de difusión", "100"}),
+                                   ({"Factor de forma de la distribución de partículas", "3"}), ({"Volument total de material expulsado", "1E4"}),
+                                   ({"Valor Esperado(Distribución de partículas)", "0"}), ({"Desviación Estandar(Distribución de partículas)", "1"}),
+                                   ({"Límite inferior de truncamiento de la distribución", "-3"}), ({"Límite superior de truncamiento de la distribución", "3"}),
+                                   ({"Step X", "2"}), ({"Step Y", "2"}), ({"Radio de la columna eruptiva", "100"})}
             m.agregarParametro(p(0), p(1))
         Next
         Dim err As String = ""
-        Dim ame As AMENormal = Abre(e.analizar(Evaluador.CAIDA_CENIZAS, m, New PointType(3500, 3000, 0), 10.0, err), err)
+        ' A 2 km column from node (20, 20).
+        Dim ame As AMENormal = Abre(e.analizar(Evaluador.CAIDA_CENIZAS, m, New PointType(2900, 2900, 0), 2.0, err), err)
         Assert.Equal(TipoAmenaza.CaidaCeniza, ame.HazardType)
         ame.ReadScenario(1)
         Dim g As ModGRN = ame.CurrentScenario.mvarGrids(1, 1)
-        ' A 10 km column: the deposit lies east of the vent, reaches 500 m upwind and not 1.5 km, past the
-        ' radius where it thins out.
-        Assert.True(g.GetZValue(New PointType(4500, 3000, 0), TipoInterpolacion.Bilineal) > 0)
-        Assert.True(g.GetZValue(New PointType(3000, 3000, 0), TipoInterpolacion.Bilineal) > 0)
-        For j As Integer = 1 To g.Ny
-            Assert.Equal(0.0, g.GetZValue(New PointType(2000, g.GetCoordinates(1, j).y, 0), TipoInterpolacion.Bilineal))
+        ' The grains land 200 m to 3 km downwind: the thickest node is on the vent's row a few cells east,
+        ' the deposit thins along the wind past it and 500 m upwind is below a thousandth of the peak.
+        Dim pico As Integer() = (From i In Enumerable.Range(1, 41) From j In Enumerable.Range(1, 41) Order By g.GetZ(i, j) Descending Select {i, j}).First()
+        Assert.Equal(20, pico(1))
+        Assert.InRange(pico(0), 21, 28)
+        For i As Integer = pico(0) + 4 To 40 Step 4
+            Assert.True(g.GetZ(i, 20) < g.GetZ(i - 4, 20), "no thinning at column " & i)
         Next
+        Assert.True(g.GetZ(15, 20) < 0.001 * g.GetZ(pico(0), 20))
     End Sub
 
     <Fact>

@@ -28,7 +28,7 @@ Public Class TephraFallHazard
     Public Const ra0 As Double = 1.225            '===Densidad del aire para Z=Zmar=0)
     Public Const Ta0 As Double = 288  '=== Temperatura en K
     ''' <summary>
-    ''' Thickness below this counts as no deposit when setRMax looks for the radius.
+    ''' Share of a class's thickness at its centre below which setRMax counts no deposit.
     ''' </summary>
     Public Const Tol As Double = 0.00001
     ''' <summary>
@@ -411,13 +411,17 @@ Public Class TephraFallHazard
         Dim Hasta As Double = _Dx
         Dim DeltaR As Double = _Dx / 100
 
+        ' A deposit still above the tolerance at the end of the search reaches that far.
+        setRMax = Hasta
+        Dim V0 As Double
         For desdeR = 0 To Hasta Step DeltaR
             ' Same expression as Thick, with the distance from the deposit centre set to desdeR.
             Dim V As Double = (Vol(phi, j) / (2 * Math.PI * r0(j) ^ 2)) * (VMath.erf((r0(j) + desdeR) / (2 * Math.Sqrt(ke * tfall(phi, j)))) + VMath.erf((r0(j) - desdeR) / (2 * Math.Sqrt(ke * tfall(phi, j))))) * VMath.erf((r0(j)) / (2 * Math.Sqrt(ke * tfall(phi, j))))
+            If desdeR = 0 Then V0 = V
 
-            ' First radius where thickness drops below Tol. If no step gets there, setRMax stays
-            ' 0.
-            If V < Tol Then
+            ' First radius where thickness drops to Tol of the class's thickness at its centre
+            ' (0 for a class that deposits nothing).
+            If V <= Tol * V0 Then
                 setRMax = desdeR
                 Exit For
             End If
