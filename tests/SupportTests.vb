@@ -560,16 +560,13 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub VariableWindSetInItsDialogReachesTheAshModel()
+    Public Sub VariableWindSetInItsDialogReachesTheAshRun()
         AbrirMuestra()
         M.setProbabilista()
         Clic(M, "CaidaDeCenizasToolStripMenuItem")
         Dim viento As VHAST.VientoConfig = M.panelCenizas.VientoProb
         Responder(New Action(Of Form)(Sub(d)
-                ' Mono's DataGridView raises CellValueChanged for the values a new row is added with (.NET does not).
-                viento.LoadingApplication = True
                 G(viento, "NumericUpDownDir").Value = 2
-                viento.LoadingApplication = False
                 G(viento, "DataGridViewDir").Item(1, 1).Value = 90
                 G(viento, "DataGridViewDir").Item(2, 0).Value = 0.25
                 G(viento, "DataGridViewDir").Item(2, 1).Value = 0.75
@@ -579,13 +576,29 @@ Public Class SupportTests
                 Clic(viento, "ToolStripButtonGuardar")
             End Sub))
         Clic(M.panelCenizas, "ButtonConfigViento")
-        Dim modelo As New VHAST.Modelo
-        M.panelCenizas.getModelo(modelo)
-        Dim campos As List(Of VHAST.WindField) = modelo.darParametroCompuesto("Características del viento")
-        A.Equal({0.25, 0.75}, campos.Select(Function(c) c.Frequency))
-        A.Equal(Math.PI / 2, campos(1).Direction, 6)
-        A.Equal(12, campos(1)(2))
+        A.Equal(Math.PI / 2, viento.WindFields(1).Direction, 6)
+        A.Equal(12, viento.WindFields(1)(2))
         A.Equal(3000, viento.Altura(2))
+        ' One run each of VEI 1 (0.08 a year) and VEI 2 (0.02 a year), 2 and 3 km columns, on a coarse grid.
+        For Each c As String() In {({"TextBoxNz", "2"}), ({"TextBoxke", "100"}), ({"TextBoxShapeFactor", "3"}), ({"TextBoxmPhi", "0"}), ({"TextBoxsPhi", "1"}),
+                                   ({"TextBoxFhiInf", "-3"}), ({"TextBoxPhiSup", "3"}), ({"TextBoxSX", "4"}), ({"TextBoxSY", "4"}), ({"TextBoxR", "100"}), ({"TextBoxIteraciones", "1"})}
+            G(M.panelCenizas, c(0)).Text = c(1)
+        Next
+        G(M.panelCenizas, "DataGridViewIntensidad").Rows.Add(1, 2, 0)
+        G(M.panelCenizas, "DataGridViewIntensidad").Rows.Add(2, 3, 0)
+        Dim tasas As New ZedGraph.PointPairList From {{1, 0.1}, {2, 0.02}}
+        M.setTasaVEI(tasas, VHAST.Evaluador.CAIDA_CENIZAS)
+        Dim ame As String = P(Dir, "ceniza.ame")
+        Responder(ame)
+        Clic(M, "CalcularAmenazaToolStripMenuItem")
+        ' A scenario per VEI and direction, the direction's frequency sharing the VEI's rate.
+        Dim r As New WELTEZO.HazardGrid.AMENormal
+        A.True(r.OpenRead(ame))
+        A.Equal(4, r.NumScenarios)
+        A.Equal({"VEI 1", "VEI 1", "VEI 2", "VEI 2"}, Enumerable.Range(1, 4).Select(Function(i) r.ScenarioName(i).Split(","c)(0)))
+        A.EndsWith(" 2", r.ScenarioName(4))
+        A.Equal({0.02, 0.06, 0.005, 0.015}, Enumerable.Range(1, 4).Select(Function(i) Math.Round(r.Frequency(i), 10)))
+        r.Close()
     End Sub
 
     <Xunit.Fact>

@@ -219,6 +219,13 @@ Public Class VientoConfig
         Me.SplitContainer1.Panel2Collapsed = False
         VientoDialog.Width = 850
         VientoDialog.Height = 500
+        ' Pane sizes in pixels (the layout gives none, and each first pane was left at 50 px):
+        ' entry | graph, directions and heights over speeds, directions | heights, height list
+        ' over its box.
+        Me.SplitContainer2.SplitterDistance = 520
+        Me.SplitContainer3.SplitterDistance = 250
+        Me.SplitContainer4.SplitterDistance = 280
+        Me.SplitContainer5.SplitterDistance = 110
         Me.IsProbabilistic = True
         Me.ToolStripComboBoxTipo.Text = My.Resources.WindConditionVariable
     End Sub
@@ -274,12 +281,12 @@ Public Class VientoConfig
                 ' Count + 1 is read before the row is added, so the first cell holds the new row's
                 ' 1-based position.
                 Dim row() As Object = {Me.DataGridViewDir.Rows.Count + 1, Nothing, Nothing}
-                Me.DataGridViewDir.Rows.Add(row)
-                ' The field is built after the row is added, so its second argument equals that
-                ' same 1-based number. WindFields, DataGridViewDir rows and ToolStripComboBoxDir
-                ' items must stay aligned by index.
-                Dim wf As New WindField(VientoConfig.NH, Me.DataGridViewDir.Rows.Count)
+                ' The field is added before its row, named by that same 1-based number: Mono raises
+                ' the cell handler below for the values a row is added with. WindFields,
+                ' DataGridViewDir rows and ToolStripComboBoxDir items must stay aligned by index.
+                Dim wf As New WindField(VientoConfig.NH, Me.DataGridViewDir.Rows.Count + 1)
                 Me.WindFields.Add(wf)
+                Me.DataGridViewDir.Rows.Add(row)
                 Me.ToolStripComboBoxDir.Items.Add(wf.Name)
             Next
         ElseIf n < 0 Then
