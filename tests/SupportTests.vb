@@ -528,6 +528,39 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub RunWindowClosesAfterACancelledAndAfterAFailedRun()
+        AbrirMuestra()
+        Clic(M, "FlujosDeLavaToolStripMenuItem")
+        Dim abierta = Function() Application.OpenForms.OfType(Of VHAST.RunDetails)().Any(Function(f) f.Visible)
+        ' A run cancelled from the status bar's button.
+        Dim estado As ToolStripItem = G(M, "ToolStripStatusLabel2")
+        Dim cancelar As EventHandler = Nothing
+        cancelar = Sub()
+                       If estado.Text <> Texto("RunningHazard") Then Return
+                       RemoveHandler estado.TextChanged, cancelar
+                       M.BeginInvoke(New MethodInvoker(Sub()
+                                                           Responder(DialogResult.Yes)
+                                                           Clic(M, "ToolStripButtonCancelRun")
+                                                       End Sub))
+                   End Sub
+        AddHandler estado.TextChanged, cancelar
+        Responder(P(Dir, "cancelado.ame"))
+        Clic(M, "CalcularAmenazaToolStripMenuItem")
+        A.Equal(Texto("ProcessCancelledByUser"), estado.Text)
+        A.False(abierta())
+        A.Equal(FormWindowState.Normal, M.WindowState)
+        ' An empty flow thickness ends the run in an error message; the window then closes without asking to cancel.
+        G(M, "panelFlujosLava.TextBoxhc").Text = ""
+        Responder(P(Dir, "error.ame"), DialogResult.OK, DialogResult.No)
+        Clic(M, "CalcularAmenazaToolStripMenuItem")
+        A.Equal(1, Pasos.Count)
+        Pasos.Clear()
+        A.Equal(Texto("RunError"), estado.Text)
+        A.False(abierta())
+        A.Equal(FormWindowState.Normal, M.WindowState)
+    End Sub
+
+    <Xunit.Fact>
     Public Sub AshShapeFactorAndGrainSizesAreChosenOnTheirPlots()
         Dim cenizas As Object = M.panelCenizas
         G(cenizas, "TextBoxShapeFactor").Text = "1"

@@ -477,7 +477,6 @@ Partial Public Class Main
                         Application.DoEvents()
                         If cancelled Then
                             ToolStripStatusLabel2.Text = My.Resources.ProcessCancelledByUser
-                            Exit Sub
                         Else
                             MsgBox(errMessage, MsgBoxStyle.Critical, "VHAST")
                             ToolStripStatusLabel2.Text = My.Resources.RunError
@@ -492,7 +491,6 @@ Partial Public Class Main
                         Application.DoEvents()
                         If cancelled Then
                             ToolStripStatusLabel2.Text = My.Resources.ProcessCancelledByUser
-                            Exit Sub
                         Else
                             MsgBox(errMessage, MsgBoxStyle.Critical, "VHAST")
                             ToolStripStatusLabel2.Text = My.Resources.RunError
@@ -505,7 +503,6 @@ Partial Public Class Main
                         Application.DoEvents()
                         If cancelled Then
                             ToolStripStatusLabel2.Text = My.Resources.ProcessCancelledByUser
-                            Exit Sub
                         Else
                             MsgBox(errMessage, MsgBoxStyle.Critical, "VHAST")
                             ToolStripStatusLabel2.Text = My.Resources.RunError
@@ -540,7 +537,6 @@ Partial Public Class Main
                         Application.DoEvents()
                         If cancelled Then
                             ToolStripStatusLabel2.Text = My.Resources.ProcessCancelledByUser
-                            Exit Sub
                         Else
                             MsgBox(errMessage, MsgBoxStyle.Critical, "VHAST")
                             ToolStripStatusLabel2.Text = My.Resources.RunError
@@ -552,7 +548,6 @@ Partial Public Class Main
                         Application.DoEvents()
                         If cancelled Then
                             ToolStripStatusLabel2.Text = My.Resources.ProcessCancelledByUser
-                            Exit Sub
                         Else
                             MsgBox(errMessage, MsgBoxStyle.Critical, "VHAST")
                             ToolStripStatusLabel2.Text = My.Resources.RunError
@@ -564,7 +559,6 @@ Partial Public Class Main
                         Application.DoEvents()
                         If cancelled Then
                             ToolStripStatusLabel2.Text = My.Resources.ProcessCancelledByUser
-                            Exit Sub
                         Else
                             MsgBox(errMessage, MsgBoxStyle.Critical, "VHAST")
                             ToolStripStatusLabel2.Text = My.Resources.RunError
@@ -575,6 +569,7 @@ Partial Public Class Main
             End If
 
             If IsNothing(AMEName) Then
+                Done = True
                 RunDetails.Close()
                 Me.WindowState = FormWindowState.Normal
                 EnableEnvironment(True)
