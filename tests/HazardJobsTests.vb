@@ -111,7 +111,10 @@ Public Class HazardJobsTests
         Dim escenarios As ToolStripComboBox = CType(Miembro(Principal, "ToolStripComboBoxEsc"), ToolStripComboBox)
         Assert.Equal(4, escenarios.Items.Count)
         escenarios.SelectedIndex = 3
-        Assert.Equal(Format(0.01, "0.00 E+00"), CType(Miembro(Principal, "ToolStripTextBoxFreq"), ToolStripTextBox).Text)
+        Dim frecuencia As ToolStripTextBox = CType(Miembro(Principal, "ToolStripTextBoxFreq"), ToolStripTextBox)
+        Assert.Equal(Format(0.01, "0.00 E+00"), frecuencia.Text)
+        ' The tool strip lays the box out wide enough for the value.
+        Assert.True(frecuencia.Bounds.Width >= TextRenderer.MeasureText(frecuencia.Text, frecuencia.Font).Width, frecuencia.Bounds.ToString())
         Principal.UpdateMap()
         Dim ame As New AMENormal
         ame.OpenRead(archivo)

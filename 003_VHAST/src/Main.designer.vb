@@ -1146,6 +1146,8 @@ Partial Class Main
         '
         resources.ApplyResources(Me.ToolStripTextBoxFreq, "ToolStripTextBoxFreq")
         Me.ToolStripTextBoxFreq.Name = "ToolStripTextBoxFreq"
+        ' Mono lays a tool-strip text box out as wide as its text (none while empty): the set width is kept as the least.
+        Me.ToolStripTextBoxFreq.TextBox.MinimumSize = New System.Drawing.Size(Me.ToolStripTextBoxFreq.Width, 0)
         '
         'ToolStripSeparator24
         '
