@@ -84,6 +84,16 @@ Public Class HazardJobsTests
     End Sub
 
     <Fact>
+    Public Sub GridLimitTablesHoldTheMaximaUnderMaxAndTheMinimaUnderMin()
+        For Each tabla As TableLayoutPanel In {Miembro(New PanelTopografia, "TableLayoutPanel1"), Miembro(New PanelGrillaParcial, "TableLayoutPanel1")}
+            Dim columna = Function(titulo As String) tabla.GetColumn(tabla.Controls.OfType(Of Label)().Single(Function(l) l.Text = titulo))
+            ' Rows X, Y and Z.
+            Assert.Equal({"TextBoxXhi", "TextBoxYhi", "TextBoxZhi"}, {1, 2, 3}.Select(Function(f) tabla.GetControlFromPosition(columna("Max"), f).Name))
+            Assert.Equal({"TextBoxXlo", "TextBoxYlo", "TextBoxZlo"}, {1, 2, 3}.Select(Function(f) tabla.GetControlFromPosition(columna("Min"), f).Name))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub PyroclasticRecurrenceRangesFillThePyroclasticRates()
         Principal.weltezo = New Evaluador
         Dim panel As New PanelTasaVEI
