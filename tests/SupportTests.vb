@@ -416,6 +416,17 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub LavaPanelStartsWithTheAngleOfItsDirectionsAndKeepsTheDeterministicCount()
+        Dim nuevo As New VHAST.PanelFlujosLava
+        A.Equal(Math.Round(360 / CDbl(G(nuevo, "TextBoxN").Text), 1).ToString(), G(nuevo, "TextBoxAlpha").Text)
+        AbrirMuestra()
+        G(M, "panelFlujosLava.TextBoxIteracionesDet").Text = "20"
+        Clic(M, "FlujosDeLavaToolStripMenuItem")
+        A.Equal("20", G(M, "panelFlujosLava.TextBoxIteracionesDet").Text)
+        A.Contains("<DetLavaSimulations>20</DetLavaSimulations>", IO.File.ReadAllText(Guardado("lava.vpr")))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub HelpAndAboutOpen()
         A.True(IO.File.Exists(P(App, "help", "VHAST.chm")))
         M.helpindex = 12

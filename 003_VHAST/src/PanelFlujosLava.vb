@@ -167,7 +167,6 @@ Public Class PanelFlujosLava
         GroupBoxIntensidad.Visible = False
         TextBoxIteraciones.Visible = False
         TextBoxIteracionesDet.Visible = True
-        TextBoxIteracionesDet.Text = ""
         TextBoxintensidadLava.Visible = True
         Label5.Visible = True
     End Sub
