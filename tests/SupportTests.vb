@@ -572,6 +572,29 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub SampleRunsItsDeterministicPyroclasticAndAshProducts()
+        AbrirMuestra()
+        For Each producto As String() In {({"FlujosPiroclasticosToolStripMenuItem", "1"}), ({"CaidaDeCenizasToolStripMenuItem", "2"})}
+            Dim ame As String = P(Dir, producto(1) & ".ame")
+            ' An error message would take the OK.
+            Responder(ame, DialogResult.OK)
+            Clic(M, producto(0))
+            Clic(M, "CalcularAmenazaToolStripMenuItem")
+            A.Equal(1, Pasos.Count)
+            Pasos.Clear()
+            A.Equal(ame, M.outAmeName(CInt(producto(1))))
+            Dim r As New WELTEZO.HazardGrid.AMENormal
+            A.True(r.OpenRead(ame))
+            r.ReadScenario(1)
+            Dim g As WELTEZO.FileTypes.ModGRN = r.CurrentScenario.mvarGrids(1, 1)
+            r.Close()
+            ' Reached at the vent, not over the whole grid.
+            A.True(g.GetZValue(New Crisis.Geometry.PointType(-86.161, 11.984, 0), WELTEZO.FileTypes.TipoInterpolacion.Bilineal) > 0)
+            A.Contains(0.0, Enumerable.Range(1, g.Nx).Select(Function(i) g.GetZ(i, 1)))
+        Next
+    End Sub
+
+    <Xunit.Fact>
     Public Sub AshShapeFactorAndGrainSizesAreChosenOnTheirPlots()
         Dim cenizas As Object = M.panelCenizas
         G(cenizas, "TextBoxShapeFactor").Text = "1"
