@@ -84,6 +84,16 @@ Public Class HazardJobsTests
     End Sub
 
     <Fact>
+    Public Sub GridLimitTablesHoldTheMaximaUnderMaxAndTheMinimaUnderMin()
+        For Each tabla As TableLayoutPanel In {Miembro(New PanelTopografia, "TableLayoutPanel1"), Miembro(New PanelGrillaParcial, "TableLayoutPanel1")}
+            Dim columna = Function(titulo As String) tabla.GetColumn(tabla.Controls.OfType(Of Label)().Single(Function(l) l.Text = titulo))
+            ' Rows X, Y and Z.
+            Assert.Equal({"TextBoxXhi", "TextBoxYhi", "TextBoxZhi"}, {1, 2, 3}.Select(Function(f) tabla.GetControlFromPosition(columna("Max"), f).Name))
+            Assert.Equal({"TextBoxXlo", "TextBoxYlo", "TextBoxZlo"}, {1, 2, 3}.Select(Function(f) tabla.GetControlFromPosition(columna("Min"), f).Name))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub PyroclasticRecurrenceRangesFillThePyroclasticRates()
         Principal.weltezo = New Evaluador
         Dim panel As New PanelTasaVEI
@@ -111,7 +121,10 @@ Public Class HazardJobsTests
         Dim escenarios As ToolStripComboBox = CType(Miembro(Principal, "ToolStripComboBoxEsc"), ToolStripComboBox)
         Assert.Equal(4, escenarios.Items.Count)
         escenarios.SelectedIndex = 3
-        Assert.Equal(Format(0.01, "0.00 E+00"), CType(Miembro(Principal, "ToolStripTextBoxFreq"), ToolStripTextBox).Text)
+        Dim frecuencia As ToolStripTextBox = CType(Miembro(Principal, "ToolStripTextBoxFreq"), ToolStripTextBox)
+        Assert.Equal(Format(0.01, "0.00 E+00"), frecuencia.Text)
+        ' The tool strip lays the box out wide enough for the value.
+        Assert.True(frecuencia.Bounds.Width >= TextRenderer.MeasureText(frecuencia.Text, frecuencia.Font).Width, frecuencia.Bounds.ToString())
         Principal.UpdateMap()
         Dim ame As New AMENormal
         ame.OpenRead(archivo)

@@ -447,6 +447,17 @@ Public Class SupportTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub LavaPanelStartsWithTheAngleOfItsDirectionsAndKeepsTheDeterministicCount()
+        Dim nuevo As New VHAST.PanelFlujosLava
+        A.Equal(Math.Round(360 / CDbl(G(nuevo, "TextBoxN").Text), 1).ToString(), G(nuevo, "TextBoxAlpha").Text)
+        AbrirMuestra()
+        G(M, "panelFlujosLava.TextBoxIteracionesDet").Text = "20"
+        Clic(M, "FlujosDeLavaToolStripMenuItem")
+        A.Equal("20", G(M, "panelFlujosLava.TextBoxIteracionesDet").Text)
+        A.Contains("<DetLavaSimulations>20</DetLavaSimulations>", IO.File.ReadAllText(Guardado("lava.vpr")))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub HelpAndAboutOpen()
         A.True(IO.File.Exists(P(App, "help", "VHAST.chm")))
         M.helpindex = 12
@@ -603,6 +614,62 @@ Public Class SupportTests
         A.True(ame.OpenRead(completo))
         A.Equal(1, ame.NumScenarios)
         ame.Close()
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub RunWindowClosesAfterACancelledAndAfterAFailedRun()
+        AbrirMuestra()
+        Clic(M, "FlujosDeLavaToolStripMenuItem")
+        Dim abierta = Function() Application.OpenForms.OfType(Of VHAST.RunDetails)().Any(Function(f) f.Visible)
+        ' A run cancelled from the status bar's button.
+        Dim estado As ToolStripItem = G(M, "ToolStripStatusLabel2")
+        Dim cancelar As EventHandler = Nothing
+        cancelar = Sub()
+                       If estado.Text <> Texto("RunningHazard") Then Return
+                       RemoveHandler estado.TextChanged, cancelar
+                       M.BeginInvoke(New MethodInvoker(Sub()
+                                                           Responder(DialogResult.Yes)
+                                                           Clic(M, "ToolStripButtonCancelRun")
+                                                       End Sub))
+                   End Sub
+        AddHandler estado.TextChanged, cancelar
+        Responder(P(Dir, "cancelado.ame"))
+        Clic(M, "CalcularAmenazaToolStripMenuItem")
+        A.Equal(Texto("ProcessCancelledByUser"), estado.Text)
+        A.False(abierta())
+        A.Equal(FormWindowState.Normal, M.WindowState)
+        ' An empty flow thickness ends the run in an error message; the window then closes without asking to cancel.
+        G(M, "panelFlujosLava.TextBoxhc").Text = ""
+        Responder(P(Dir, "error.ame"), DialogResult.OK, DialogResult.No)
+        Clic(M, "CalcularAmenazaToolStripMenuItem")
+        A.Equal(1, Pasos.Count)
+        Pasos.Clear()
+        A.Equal(Texto("RunError"), estado.Text)
+        A.False(abierta())
+        A.Equal(FormWindowState.Normal, M.WindowState)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub SampleRunsItsDeterministicPyroclasticAndAshProducts()
+        AbrirMuestra()
+        For Each producto As String() In {({"FlujosPiroclasticosToolStripMenuItem", "1"}), ({"CaidaDeCenizasToolStripMenuItem", "2"})}
+            Dim ame As String = P(Dir, producto(1) & ".ame")
+            ' An error message would take the OK.
+            Responder(ame, DialogResult.OK)
+            Clic(M, producto(0))
+            Clic(M, "CalcularAmenazaToolStripMenuItem")
+            A.Equal(1, Pasos.Count)
+            Pasos.Clear()
+            A.Equal(ame, M.outAmeName(CInt(producto(1))))
+            Dim r As New WELTEZO.HazardGrid.AMENormal
+            A.True(r.OpenRead(ame))
+            r.ReadScenario(1)
+            Dim g As WELTEZO.FileTypes.ModGRN = r.CurrentScenario.mvarGrids(1, 1)
+            r.Close()
+            ' Reached at the vent, not over the whole grid.
+            A.True(g.GetZValue(New Crisis.Geometry.PointType(-86.161, 11.984, 0), WELTEZO.FileTypes.TipoInterpolacion.Bilineal) > 0)
+            A.Contains(0.0, Enumerable.Range(1, g.Nx).Select(Function(i) g.GetZ(i, 1)))
+        Next
     End Sub
 
     <Xunit.Fact>
