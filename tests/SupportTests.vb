@@ -584,13 +584,8 @@ Public Class SupportTests
         A.Equal({-86.2}, CType(M.weltezo.darVentosas(), Crisis.Geometry.PointType()).Select(Function(v) Math.Round(v.x, 4)))
     End Sub
 
-    <Xunit.Fact>
-    Public Sub CancelledRunWritesNothingAndTheNextRunCompletes()
-        AbrirMuestra()
-        Clic(M, "FlujosDeLavaToolStripMenuItem")
-        G(M, "panelFlujosLava.TextBoxIteracionesDet").Text = "20"
-        Dim cancelado As String = P(Dir, "cancelado.ame"), completo As String = P(Dir, "completo.ame")
-        ' When the run starts, its details window's cancel button is pressed and the question answered Yes.
+    ''' <summary>When the next run starts, cancela is done and the question to cancel is answered Yes.</summary>
+    Private Sub CancelaAlEmpezar(cancela As Action)
         Dim estado As ToolStripItem = G(M, "ToolStripStatusLabel2")
         Dim cancelar As EventHandler = Nothing
         cancelar = Sub()
@@ -598,10 +593,20 @@ Public Class SupportTests
                        RemoveHandler estado.TextChanged, cancelar
                        M.BeginInvoke(New MethodInvoker(Sub()
                                                            Responder(DialogResult.Yes)
-                                                           G(Forma("RunDetails"), "ButtonCancel").PerformClick()
+                                                           cancela()
                                                        End Sub))
                    End Sub
         AddHandler estado.TextChanged, cancelar
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub CancelledRunWritesNothingAndTheNextRunCompletes()
+        AbrirMuestra()
+        Clic(M, "FlujosDeLavaToolStripMenuItem")
+        G(M, "panelFlujosLava.TextBoxIteracionesDet").Text = "20"
+        Dim cancelado As String = P(Dir, "cancelado.ame"), completo As String = P(Dir, "completo.ame")
+        ' When the run starts, its details window's cancel button is pressed.
+        CancelaAlEmpezar(Sub() G(Forma("RunDetails"), "ButtonCancel").PerformClick())
         Responder(cancelado)
         Clic(M, "CalcularAmenazaToolStripMenuItem")
         A.False(IO.File.Exists(cancelado))
@@ -623,16 +628,7 @@ Public Class SupportTests
         Dim abierta = Function() Application.OpenForms.OfType(Of VHAST.RunDetails)().Any(Function(f) f.Visible)
         ' A run cancelled from the status bar's button.
         Dim estado As ToolStripItem = G(M, "ToolStripStatusLabel2")
-        Dim cancelar As EventHandler = Nothing
-        cancelar = Sub()
-                       If estado.Text <> Texto("RunningHazard") Then Return
-                       RemoveHandler estado.TextChanged, cancelar
-                       M.BeginInvoke(New MethodInvoker(Sub()
-                                                           Responder(DialogResult.Yes)
-                                                           Clic(M, "ToolStripButtonCancelRun")
-                                                       End Sub))
-                   End Sub
-        AddHandler estado.TextChanged, cancelar
+        CancelaAlEmpezar(Sub() Clic(M, "ToolStripButtonCancelRun"))
         Responder(P(Dir, "cancelado.ame"))
         Clic(M, "CalcularAmenazaToolStripMenuItem")
         A.Equal(Texto("ProcessCancelledByUser"), estado.Text)
