@@ -662,10 +662,19 @@ Public Class SupportTests
             r.ReadScenario(1)
             Dim g As WELTEZO.FileTypes.ModGRN = r.CurrentScenario.mvarGrids(1, 1)
             r.Close()
-            ' Reached at the vent, not over the whole grid.
+            ' Reached at the vent, not over the whole grid (the ash's far upwind edge is ~0).
             A.True(g.GetZValue(New Crisis.Geometry.PointType(-86.161, 11.984, 0), WELTEZO.FileTypes.TipoInterpolacion.Bilineal) > 0)
-            A.Contains(0.0, Enumerable.Range(1, g.Nx).Select(Function(i) g.GetZ(i, 1)))
+            A.Contains(0.0, Enumerable.Range(1, g.Nx).Select(Function(i) Math.Round(g.GetZ(i, 1), 6)))
         Next
+        ' The ash's thickest node lies downwind of the vent (the wind blows north), off the grid's edges.
+        Dim ceniza As New WELTEZO.HazardGrid.AMENormal
+        A.True(ceniza.OpenRead(M.outAmeName(2)))
+        ceniza.ReadScenario(1)
+        Dim c As WELTEZO.FileTypes.ModGRN = ceniza.CurrentScenario.mvarGrids(1, 1)
+        ceniza.Close()
+        Dim mayor As Integer() = (From i In Enumerable.Range(1, c.Nx) From j In Enumerable.Range(1, c.Ny) Order By c.GetZ(i, j) Descending Select {i, j}).First()
+        A.InRange(mayor(0), 2, c.Nx - 2)
+        A.InRange(mayor(1), 22, c.Ny - 2)
     End Sub
 
     <Xunit.Fact>
