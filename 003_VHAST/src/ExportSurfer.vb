@@ -161,6 +161,13 @@ Public Class ExportSurfer
 
     End Sub
 
+    ''' <summary>Deletes a file of C:\VTemp if it is there. Mono writes "C:\VTemp\x" as C:/VTemp/x but looks it
+    ''' up and deletes it with the backslashes.</summary>
+    Private Shared Sub BorrarDeVTemp(ByVal nombre As String)
+        Dim archivo As String = ("C:\VTemp\" & nombre).Replace("\"c, IO.Path.DirectorySeparatorChar)
+        If IO.File.Exists(archivo) Then IO.File.Delete(archivo)
+    End Sub
+
     Private Sub SurferMap(ByVal PlotFileName As String)
         ' The bounds boxes are reloaded from the map view here, so a crop always uses the extent
         ' visible at the moment of export.
@@ -168,14 +175,14 @@ Public Class ExportSurfer
         Dim LFN As Integer
         Try
             ' The script template is copied fresh on every export. A failure is shown and the
-            ' export carries on. Mono writes "C:\VTemp\x" as C:/VTemp/x but looks it up and deletes it with the backslashes.
-            If IO.File.Exists("C:\VTemp\SurferMap.bas".Replace("\"c, IO.Path.DirectorySeparatorChar)) Then IO.File.Delete("C:\VTemp\SurferMap.bas".Replace("\"c, IO.Path.DirectorySeparatorChar))
+            ' export carries on.
+            BorrarDeVTemp("SurferMap.bas")
             IO.File.Copy(My.Application.Info.DirectoryPath + "\scr\SurferMap.bas", "C:\VTemp\SurferMap.bas")
         Catch ex As Exception
             My.Forms.Main.showError(ex)
         End Try
         Try
-            If IO.File.Exists("C:\VTemp\3DSurfaceTopo.grd".Replace("\"c, IO.Path.DirectorySeparatorChar)) Then IO.File.Delete("C:\VTemp\3DSurfaceTopo.grd".Replace("\"c, IO.Path.DirectorySeparatorChar))
+            BorrarDeVTemp("3DSurfaceTopo.grd")
             ' CutGrid is true only while CheckBoxLimites is unchecked. It starts checked, so by
             ' default the whole grid is copied.
             If CutGrid Then
@@ -192,7 +199,7 @@ Public Class ExportSurfer
         End Try
         Try
             If CheckBoxLava.Checked And TextBoxLavaAme.Text <> "" Then
-                If IO.File.Exists("C:\VTemp\ContourL.grd".Replace("\"c, IO.Path.DirectorySeparatorChar)) Then IO.File.Delete("C:\VTemp\ContourL.grd".Replace("\"c, IO.Path.DirectorySeparatorChar))
+                BorrarDeVTemp("ContourL.grd")
                 ' In probability mode the exported grid is computed from the threshold instead of
                 ' being taken from the selected scenario and moment.
                 If isLavaProb Then
@@ -213,7 +220,7 @@ Public Class ExportSurfer
                 End If
             End If
             If CheckBoxPiro.Checked And TextBoxPiroAme.Text <> "" Then
-                If IO.File.Exists("C:\VTemp\ContourP.grd".Replace("\"c, IO.Path.DirectorySeparatorChar)) Then IO.File.Delete("C:\VTemp\ContourP.grd".Replace("\"c, IO.Path.DirectorySeparatorChar))
+                BorrarDeVTemp("ContourP.grd")
                 If isPyroProb Then
                     FillPyroProbGrid()
                     If CutGrid Then
@@ -230,7 +237,7 @@ Public Class ExportSurfer
                 End If
             End If
             If CheckBoxCeniza.Checked And TextBoxCenizaAme.Text <> "" Then
-                If IO.File.Exists("C:\VTemp\ContourC.grd".Replace("\"c, IO.Path.DirectorySeparatorChar)) Then IO.File.Delete("C:\VTemp\ContourC.grd".Replace("\"c, IO.Path.DirectorySeparatorChar))
+                BorrarDeVTemp("ContourC.grd")
                 If isAshProb Then
                     FillAshProbGrid()
                     If CutGrid Then
