@@ -648,6 +648,7 @@ Public Class SupportTests
     <Xunit.Fact>
     Public Sub SampleRunsItsDeterministicPyroclasticAndAshProducts()
         AbrirMuestra()
+        Dim g As WELTEZO.FileTypes.ModGRN = Nothing
         For Each producto As String() In {({"FlujosPiroclasticosToolStripMenuItem", "1"}), ({"CaidaDeCenizasToolStripMenuItem", "2"})}
             Dim ame As String = P(Dir, producto(1) & ".ame")
             ' An error message would take the OK.
@@ -660,21 +661,16 @@ Public Class SupportTests
             Dim r As New WELTEZO.HazardGrid.AMENormal
             A.True(r.OpenRead(ame))
             r.ReadScenario(1)
-            Dim g As WELTEZO.FileTypes.ModGRN = r.CurrentScenario.mvarGrids(1, 1)
+            g = r.CurrentScenario.mvarGrids(1, 1)
             r.Close()
             ' Reached at the vent, not over the whole grid (the ash's far upwind edge is ~0).
             A.True(g.GetZValue(New Crisis.Geometry.PointType(-86.161, 11.984, 0), WELTEZO.FileTypes.TipoInterpolacion.Bilineal) > 0)
             A.Contains(0.0, Enumerable.Range(1, g.Nx).Select(Function(i) Math.Round(g.GetZ(i, 1), 6)))
         Next
-        ' The ash's thickest node lies downwind of the vent (the wind blows north), off the grid's edges.
-        Dim ceniza As New WELTEZO.HazardGrid.AMENormal
-        A.True(ceniza.OpenRead(M.outAmeName(2)))
-        ceniza.ReadScenario(1)
-        Dim c As WELTEZO.FileTypes.ModGRN = ceniza.CurrentScenario.mvarGrids(1, 1)
-        ceniza.Close()
-        Dim mayor As Integer() = (From i In Enumerable.Range(1, c.Nx) From j In Enumerable.Range(1, c.Ny) Order By c.GetZ(i, j) Descending Select {i, j}).First()
-        A.InRange(mayor(0), 2, c.Nx - 2)
-        A.InRange(mayor(1), 22, c.Ny - 2)
+        ' The ash's thickest node (g, the last grid read) lies downwind of the vent (the wind blows north), off the grid's edges.
+        Dim mayor As Integer() = (From i In Enumerable.Range(1, g.Nx) From j In Enumerable.Range(1, g.Ny) Order By g.GetZ(i, j) Descending Select {i, j}).First()
+        A.InRange(mayor(0), 2, g.Nx - 2)
+        A.InRange(mayor(1), 22, g.Ny - 2)
     End Sub
 
     <Xunit.Fact>
