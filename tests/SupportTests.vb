@@ -751,17 +751,21 @@ Public Class SupportTests
     Public Sub ErrorReportIsSavedAndMailed()
         M.showError(New Exception("boom"))
         Dim reporte As Object = Forma("ReporteError")
+        Dim detalle As TextBox = G(reporte, "TextBoxError")
+        A.True(detalle.Multiline And detalle.Height > 3 * detalle.Font.Height)
         Dim err As String = P(Dir, "r.err")
         Responder(err)
         Clic(reporte, "ButtonGuardar")
         A.Contains("boom", IO.File.ReadAllText(err))
-        Dim mensaje As String = Nothing
+        Dim mensaje As String = Nothing, caja As TextBox = Nothing
         Responder(New Action(Of Form)(Sub(f)
-                mensaje = G(f, "Mensaje").Text
+                caja = G(f, "Mensaje")
+                mensaje = caja.Text
                 f.Close()
             End Sub))
         Clic(reporte, "Button1")
         A.StartsWith("boom", mensaje)
+        A.True(caja.Multiline And caja.Height > 3 * caja.Font.Height)
         Clic(reporte, "ButtonContinuar")
         A.False(reporte.Visible)
     End Sub
