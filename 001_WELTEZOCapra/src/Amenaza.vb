@@ -382,11 +382,12 @@ Public Class VulnerabilidadCAPRA
         FileName = newVC.FileName
         Elementos.Clear()
         Dim New_DE_OBJ As Object
-        ' Only references are copied, so both instances share the same ElementoVul objects
-        ' afterwards. Clear on either one then empties the functions the other still holds.
+        ' Each ElementoVul is copied, so the two instances hold separate functions afterwards
+        ' and Clear on either one leaves the other intact.
         For Each New_DE_OBJ In newVC.Elementos
             Dim New_DE As DictionaryEntry = New_DE_OBJ
-            Elementos.Add(New_DE.Key, New_DE.Value)
+            Dim New_E As ElementoVul = CType(New_DE.Value, ElementoVul)
+            Elementos.Add(New_DE.Key, New ElementoVul(New_E.FVFisica, New_E.FVHumana, New_E.TipoEstructural))
         Next
     End Sub
 
@@ -421,6 +422,7 @@ Public Class VulnerabilidadCAPRA
         Dim NumElementos As Integer
         Dim TipoEst As New TipoEstructural
         Dim Archivo_Vulnerabilidad As String = ""
+        Dim iFileVul As Integer = 0
         Try
             FileOpen(iFile, Archivo, OpenMode.Input, OpenAccess.Read)
 
@@ -448,13 +450,14 @@ Public Class VulnerabilidadCAPRA
                 End If
 
                 'lee el archivo de vulnerabilidad
-                Dim iFileVul As Integer = FreeFile()
+                iFileVul = FreeFile()
 
                 FileOpen(iFileVul, Archivo_Vulnerabilidad, OpenMode.Input, OpenAccess.Read)
                 TipoEst.Descripcion = LineInput(iFileVul)
                 FVF.Lee(iFileVul)
                 FVH.Lee(iFileVul)
                 FileClose(iFileVul)
+                iFileVul = 0
                 TipoEst.SetMedidaIntensidad(NumTipoEst)
                 ' ElementoVul copies the functions and the type with IgualaCon. That is why
                 ' FVF, FVH and TipoEst can be reused and overwritten on the next pass.
@@ -467,6 +470,7 @@ Public Class VulnerabilidadCAPRA
             ' On any failure FileName is emptied and False is returned. Elements read before
             ' the failure stay in the table.
             FileName = ""
+            If iFileVul <> 0 Then FileClose(iFileVul)
             FileClose(iFile)
             Return False
         End Try
