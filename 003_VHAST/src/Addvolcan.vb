@@ -16,7 +16,9 @@ Public Class Addvolcan
 
             TextBoxRuta.Text = openDialogImage.FileName
             Dim Imagen As Image = Image.FromFile(openDialogImage.FileName)
+            Dim ImagenAnterior As Image = PictureBox1.Image
             PictureBox1.Image = Imagen
+            If ImagenAnterior IsNot Nothing Then ImagenAnterior.Dispose()
         End If
 
     End Sub
