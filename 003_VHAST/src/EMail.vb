@@ -134,6 +134,8 @@ Public Class EMail
             ' Jumps past the copy so it is not sent and the sent status is not shown, while the
             ' form is still re-enabled.
             GoTo Finish
+        Finally
+            mailMsg.Dispose()
         End Try
 
         ' Send To Copy
@@ -149,11 +151,14 @@ Public Class EMail
                 ' still shown.
                 Main.showError(exNewException)
 
+            Finally
+                mailMsg.Dispose()
             End Try
         End If
 
 Finish:
 
+        Smtp_Server.Dispose()
         Cursor.Current = Cursors.Default
         Me.Enabled = True
         If bSent Then
