@@ -249,6 +249,7 @@ Public Class Evaluador
         End If
 
         FileOpen(numArchivo, fileName, OpenMode.Input)
+        Try
         nPuntos = CInt(Val(LineInput(numArchivo)))
         ReDim puntos(nPuntos - 1)
         For i = 0 To nPuntos - 1
@@ -260,8 +261,10 @@ Public Class Evaluador
             ' Every point gets the same z, parsed from the caller's string.
             puntos(i).z = CDbl(z)
         Next
+        Finally
         ' FileClose with no arguments closes every file opened with FileOpen, not just this one.
         FileClose()
+        End Try
 
         susceptibilidad.probmapper(puntos)
         susceptibilidad.findParametrosSusceptibilidad()
@@ -354,6 +357,7 @@ Public Class Evaluador
         Dim numArchivo As Integer = FreeFile()
 
         FileOpen(numArchivo, fileName, OpenMode.Input)
+        Try
         Dim nVentosas As Integer = CInt(Val(LineInput(numArchivo)))
         ' A count of 0 gives an empty array, and no vent lines are read.
         ReDim vent(nVentosas - 1)
@@ -365,7 +369,9 @@ Public Class Evaluador
             vent(i).y = CDbl(datos(1))
         Next
         SetVentCircles()
+        Finally
         FileClose()
+        End Try
     End Sub
 
     Public Sub agregarVentosa(ByVal ventPrm As PointType)
@@ -533,15 +539,15 @@ Public Class Evaluador
             Dim GridCero As New ModGRN(TipoVariable.NODATA)
             GridCero.IgualaGridHeaderCon(Int)
             GridCero.ResizeGrid()
-            Dim ZMax As Double = Math.Sqrt((Int2.GetZ(1, 1) - Int.GetZ(1, 1) ^ 2 / It) / It)
-            Dim ZMin As Double = Math.Sqrt((Int2.GetZ(1, 1) - Int.GetZ(1, 1) ^ 2 / It) / It)
+            Dim ZMax As Double = Math.Sqrt((Int2.GetZ(1, 1) - Int.GetZ(1, 1) ^ 2 / It) / (It - 1))
+            Dim ZMin As Double = Math.Sqrt((Int2.GetZ(1, 1) - Int.GetZ(1, 1) ^ 2 / It) / (It - 1))
 
             For j = 1 To Int.Nx
                 For i = 1 To Int.Ny
                     If It > 1 Then
                         GridCero.SetZValue(j, i, Math.Sqrt((Int2.GetZ(j, i) - Int.GetZ(j, i) ^ 2 / It) / (It - 1)))
                         If Math.Sqrt((Int2.GetZ(j, i) - Int.GetZ(j, i) ^ 2 / It) / (It - 1)) > ZMax Then ZMax = Math.Sqrt((Int2.GetZ(j, i) - Int.GetZ(j, i) ^ 2 / It) / (It - 1))
-                        If Math.Sqrt((Int2.GetZ(j, i) - Int.GetZ(j, i) ^ 2 / It) / (It - 1)) / Iteraciones < ZMin Then ZMin = Math.Sqrt((Int2.GetZ(j, i) - Int.GetZ(j, i) ^ 2 / It) / (It - 1))
+                        If Math.Sqrt((Int2.GetZ(j, i) - Int.GetZ(j, i) ^ 2 / It) / (It - 1)) < ZMin Then ZMin = Math.Sqrt((Int2.GetZ(j, i) - Int.GetZ(j, i) ^ 2 / It) / (It - 1))
                     Else
                         GridCero.SetZValue(j, i, 0)
                         ZMax = 0
