@@ -169,9 +169,9 @@ Public Class ExportSurfer
     End Sub
 
     Private Sub SurferMap(ByVal PlotFileName As String)
-        ' The bounds boxes are reloaded from the map view here, so a crop always uses the extent
-        ' visible at the moment of export.
-        EstablecerLimitesVizualizacion()
+        ' The bounds boxes are reloaded from the map view here unless custom bounds are in use, so
+        ' a crop uses either the typed bounds or the extent visible at the moment of export.
+        If Not CutGrid Then EstablecerLimitesVizualizacion()
         Dim LFN As Integer
         Try
             ' The script template is copied fresh on every export. A failure is shown and the
@@ -377,8 +377,8 @@ Public Class ExportSurfer
         ' even when a hazard grid is being cut.
         Dim newtopo As New ModGRN(TipoVariable.Topo, xtot, ytot, x0, xf, y0, yf, grd.Zlo, grd.Zhi)
         Dim i As Integer, j As Integer
-        For i = 0 To newtopo.Nx
-            For j = 0 To newtopo.Ny
+        For i = 1 To newtopo.Nx
+            For j = 1 To newtopo.Ny
                 Dim coordP As New Crisis.Geometry.PointType
                 coordP.x = Me.coorX(i, newtopo)
                 coordP.y = Me.coorY(j, newtopo)
