@@ -14,6 +14,7 @@ Partial Public Class Main
         ' Output mode creates the file or overwrites an existing one.
         Dim filenumber As Integer = FreeFile()
         FileOpen(filenumber, ponerext(archivo, ".vpr"), OpenMode.Output)
+        Try
 
         ' The header line carries the running application version.
         PrintLine(filenumber, "[VHAST 2010 v" + My.Application.Info.Version.ToString + " project file. Be careful when editing this file by hand]")
@@ -277,9 +278,11 @@ Partial Public Class Main
             End If
         End If
 
+        Finally
         ' The argument-less FileClose closes every file opened through FileOpen in this
         ' application, not only filenumber.
         FileClose()
+        End Try
 
         ' CurrentProject changes only after every line has been written and the file closed, so a
         ' save that throws part way leaves it unchanged.
