@@ -16,8 +16,8 @@ Partial Public Class Main
 #Region "Menu Arquivo"
 
     ''' <summary>
-    ''' The save prompt is advisory. Answering No, cancelling the save dialog or a failed save all
-    ''' still lead on to the open dialog below, so unsaved data can be replaced.
+    ''' Answering No leads on to the open dialog below, so unsaved data can be replaced. If the user
+    ''' chooses to save and the save dialog is cancelled or the save fails, the project is kept.
     ''' </summary>
     Private Sub AbrirToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AbrirToolStripMenuItem.Click
         'Verificar se o projeto possui dados
@@ -40,17 +40,20 @@ Partial Public Class Main
                     If (SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
                         GuardarProyecto(SaveFileDialog1.FileName, False)
                         ToolStripStatusLabel2.Text = My.Resources.StatusFileSave
+                    Else
+                        Exit Sub
                     End If
 
                 Catch ex As Exception
                     showError(ex)
                     ToolStripStatusLabel2.Text = My.Resources.StatusErrorSave
+                    Exit Sub
                 End Try
             End If
         End If
 
 
-        ' This runs whether or not the current project was saved above. A failure in AbrirProyecto
+        ' This runs after No or a save above. A failure in AbrirProyecto
         ' is caught here, so the status bar shows the open error rather than the save error.
         Dim OpenFileDialog1 As New OpenFileDialog()
 
@@ -100,8 +103,8 @@ Partial Public Class Main
     End Sub
 
     ''' <summary>
-    ''' As in the open handler, the save prompt never blocks the reset. NuevoProyecto runs after
-    ''' Yes, No, a cancelled dialog or a failed save.
+    ''' As in the open handler, NuevoProyecto runs after No or a save, and not after a cancelled
+    ''' save dialog or a failed save.
     ''' </summary>
     Private Sub NuevoProyectoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NuevoProyectoToolStripMenuItem.Click
         'Para el caso cuando existen datos en el proyecto
@@ -121,16 +124,18 @@ Partial Public Class Main
 
                         GuardarProyecto(SaveFileDialog1.FileName, False)
                         ToolStripStatusLabel2.Text = My.Resources.StatusFileSave
+                    Else
+                        Exit Sub
                     End If
 
                 Catch ex As Exception
                     showError(ex)
                     ToolStripStatusLabel2.Text = My.Resources.StatusErrorSave
+                    Exit Sub
                 End Try
             End If
         End If
 
-        ' This is reached on every path through the handler.
         NuevoProyecto()
     End Sub
 
@@ -304,6 +309,8 @@ Partial Public Class Main
                     'Agregar ventosa a la lista de multiples ventosas
                     weltezo.agregarVentosa(p)
                 Catch ex As Exception 'para el caso de error en la entrada de datos
+                    panelMultiplesVentosas.DataGridViewVents.Rows.RemoveAt(ultimo)
+                    showError(ex)
                 End Try
 
             ElseIf (addSingleVent) Then
@@ -314,12 +321,15 @@ Partial Public Class Main
                 panelUnicaVentosa.TextBoxVentY.Text = Y
 
                 Dim p As New PointType(X, Y, 0)
-                ' As in multiple mode, a rejected point is ignored silently while the text boxes
-                ' keep the clicked coordinates.
+                ' As in multiple mode, a rejected point is reported and the text boxes are
+                ' cleared.
                 Try
                     'Agregar ventosa al evaluador
                     weltezo.agregarVentosa(p)
                 Catch ex As Exception 'para el caso de error en la entrada de datos
+                    panelUnicaVentosa.TextBoxVentX.Text = String.Empty
+                    panelUnicaVentosa.TextBoxVentY.Text = String.Empty
+                    showError(ex)
                 End Try
 
                 'Desactiva la herramienta del visor
