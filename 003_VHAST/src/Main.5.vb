@@ -332,8 +332,8 @@ Partial Public Class Main
 
                 SELDATIXView1.Herramienta = CType(2, Comandos)
 
+                EliminarShapeDeReferenciaToolStripMenuItem.Enabled = True
             End If
-            EliminarShapeDeReferenciaToolStripMenuItem.Enabled = True
         Catch ex As Exception
             ' A failure to read the shape file is reported to the user rather than thrown.
             showError(ex)
@@ -503,8 +503,8 @@ Partial Public Class Main
 
 
     ''' <summary>
-    ''' If the project has data, the user may save it first. NuevoProyecto runs whatever the answer,
-    ''' even when the save dialog is cancelled or the save fails, so unsaved data is then lost.
+    ''' If the project has data, the user may save it first. If the user chooses to save and the
+    ''' save dialog is cancelled or the save fails, the project is kept and NuevoProyecto is not run.
     ''' </summary>
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonNew.Click
         If ProjectHasData Then
@@ -519,10 +519,13 @@ Partial Public Class Main
                         ' with the same second argument.
                         GuardarProyecto(savef1.FileName, False)
                         ToolStripStatusLabel2.Text = My.Resources.StatusFileSave
+                    Else
+                        Exit Sub
                     End If
                 Catch ex As Exception
                     showError(ex)
                     ToolStripStatusLabel2.Text = My.Resources.StatusErrorSave
+                    Exit Sub
                 End Try
             End If
         End If
@@ -530,8 +533,8 @@ Partial Public Class Main
     End Sub
 
     ''' <summary>
-    ''' The offer to save works as for New. The open dialog is shown in every case. The current
-    ''' project is replaced only if a file is chosen and AbrirProyecto is called.
+    ''' The offer to save works as for New. The current project is replaced only if a file is
+    ''' chosen and AbrirProyecto is called.
     ''' </summary>
     Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonOpen.Click
         If ProjectHasData Then
@@ -544,10 +547,13 @@ Partial Public Class Main
                     If savef1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                         GuardarProyecto(savef1.FileName, False)
                         ToolStripStatusLabel2.Text = My.Resources.StatusFileSave
+                    Else
+                        Exit Sub
                     End If
                 Catch ex As Exception
                     showError(ex)
                     ToolStripStatusLabel2.Text = My.Resources.StatusErrorSave
+                    Exit Sub
                 End Try
             End If
         End If
