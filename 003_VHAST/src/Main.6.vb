@@ -98,11 +98,11 @@ Partial Public Class Main
     Sub UpdateMap()
         Try
             ' The combo box is zero-based and scenarios are read one-based, so entry 0 loads
-            ' scenario 1. If the read fails, the error is swallowed and the scenario that was
-            ' already current is drawn.
+            ' scenario 1. If the read fails, the error is shown and nothing is drawn.
             outAme.ReadScenario(ToolStripComboBoxEsc.SelectedIndex + 1)
         Catch ex As Exception
-
+            showError(ex)
+            Exit Sub
         End Try
         DrawAmeScenario(outAme.CurrentScenario, ToolStripComboBoxMom.Text)
     End Sub
@@ -139,12 +139,15 @@ Partial Public Class Main
     ''' <summary>
     ''' This runs on SelectedIndexChanged, not on click. If closing the previous file fails, for
     ''' example because none is open, that failure is ignored. A failure to open the new file is
-    ''' also ignored, so the combo text and the loaded output stay as they were.
+    ''' reported and the previous file is opened again, so the combo text and the loaded output
+    ''' stay as they were.
     ''' </summary>
     Private Sub ToolStripComboBoxAME_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBoxAME.SelectedIndexChanged
         Dim i As Integer
+        Dim prevName As String = Nothing
         i = ToolStripComboBoxAME.SelectedIndex
         Try
+            prevName = outAme.FileName
             outAme.Close()
         Catch ex As Exception
 
@@ -154,7 +157,13 @@ Partial Public Class Main
             ToolStripComboBoxAME.Text = Path.GetFileName(outAme.FileName)
             cargarAMESalida()
         Catch ex As Exception
-
+            showError(ex)
+            If Not String.IsNullOrEmpty(prevName) Then
+                Try
+                    outAme.OpenRead(prevName)
+                Catch
+                End Try
+            End If
         End Try
 
     End Sub
