@@ -34,6 +34,7 @@ Partial Public Class Main
         ' FreeFile supplies a file number not in use by another open file.
         arch = FreeFile()
         FileOpen(arch, ponerext(archivo, ".vpr"), OpenMode.Input)
+        Try
         entrada = LineInput(arch) 'encabezado
         'cargar topografia
         entradatopografia = LineInput(arch)
@@ -305,6 +306,10 @@ Partial Public Class Main
             If outAmeName(i) = "Empty" Then outAmeName(i) = Nothing
         Next
      
+        Catch
+            FileClose(arch)
+            Throw
+        End Try
         ' FileClose with no arguments closes every file opened with FileOpen, not just this one.
         FileClose() 'Cerrar archivo
         ' The topography panel is shown again, whatever panel the loading steps left showing.
