@@ -35,8 +35,8 @@ Public Class Metadata
                 Exit Sub
             End If
 
-            ' For a non-XML project, only the Cancel answer leads to the save dialog and the read.
-            ' Yes and No do nothing further.
+            ' For a non-XML project, only the Yes answer leads to the save dialog and the read.
+            ' No and Cancel do nothing further.
             If Main.ProjectIsXml = False Then
 
                 Dim Resp As DialogResult, Save As SaveFileDialog
@@ -44,15 +44,15 @@ Public Class Metadata
                 Resp = MessageBox.Show(My.Resources.MetadataOpeningQuestion, _
                     "VHAST", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
 
-                If Resp = Windows.Forms.DialogResult.Cancel Then
+                If Resp = Windows.Forms.DialogResult.Yes Then
                     Save = New SaveFileDialog
                     Save.Filter = My.Resources.ProjectFileFilter + " (*.vpr)|*.vpr"
                     Save.RestoreDirectory = True
                     If Save.ShowDialog() = Windows.Forms.DialogResult.OK Then
                         Main.GuardarProyecto(Save.FileName, False)
                         Main.ToolStripStatusLabel2.Text = My.Resources.StatusFileSave
+                        ReadMetadataFormXML()
                     End If
-                    ReadMetadataFormXML()
                 End If
 
             Else
@@ -154,7 +154,7 @@ Public Class Metadata
             Coord = Split(xmldoc.GetElementsByTagName("Location")(0).InnerText, ",")
         End If
         If Coord IsNot Nothing Then
-            Location = New Crisis.Geometry.PointType(CDbl(Coord(0)), CDbl(Coord(1)), 0)
+            Location = New Crisis.Geometry.PointType(Double.Parse(CStr(Coord(0)), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(CStr(Coord(1)), System.Globalization.CultureInfo.InvariantCulture), 0)
         End If
 
         'Contact Information'
@@ -204,8 +204,8 @@ Public Class Metadata
         xmldoc.GetElementsByTagName("LastActivityDate")(0).InnerText = Volcano.FechaUltimaActividad
         xmldoc.GetElementsByTagName("Description")(0).InnerText = Volcano.Descripcion
         ' Joined with a comma to match the split in ReadMetadataFormXML. The numbers are formatted
-        ' with the current culture.
-        xmldoc.GetElementsByTagName("Location")(0).InnerText = Location.x & "," & Location.y
+        ' with the invariant culture.
+        xmldoc.GetElementsByTagName("Location")(0).InnerText = Convert.ToString(Location.x, System.Globalization.CultureInfo.InvariantCulture) & "," & Convert.ToString(Location.y, System.Globalization.CultureInfo.InvariantCulture)
 
         'Contact Information'
         xmldoc.GetElementsByTagName("IndividualName")(0).InnerText = Name
