@@ -25,8 +25,10 @@ Public Class MetadataEditor
         TextBoxRuta.Text = Main.CurrentProject
         ButtonAbrirCarpeta.Enabled = True
       End If
-      ' A date outside the picker's MinDate..MaxDate range throws and aborts the rest of the load.
-      DateTimePicker.Value = Main.Metadata.Creationdate
+      ' A date outside the picker's MinDate..MaxDate range is not shown, so the rest of the load still runs.
+      If Main.Metadata.Creationdate >= DateTimePicker.MinDate AndAlso Main.Metadata.Creationdate <= DateTimePicker.MaxDate Then
+        DateTimePicker.Value = Main.Metadata.Creationdate
+      End If
       TextBoxProjVersion.Text = Main.Metadata.ProjectVersion
       TextBoxAbstract.Text = Main.Metadata.Abstract
       TextBoxKeywords.Text = Main.Metadata.Keyword
@@ -48,9 +50,8 @@ Public Class MetadataEditor
       ComboBoxActType.Text = Main.Metadata.Volcano.TipoActividad
       ComboBoxStructureType.Text = Main.Metadata.Volcano.TipoEstructura
       ComboBoxErupStyle.Text = Main.Metadata.Volcano.TipoErupcion
-      ' A value outside 0..8 throws, and the single Try then skips every field below, leaving them
-      ' unfilled.
-      NumericUpDownVEI.Value = Main.Metadata.Volcano.MaximoVEI
+      ' A value outside the control's range is limited to it, so the fields below still load.
+      NumericUpDownVEI.Value = Math.Max(NumericUpDownVEI.Minimum, Math.Min(NumericUpDownVEI.Maximum, CDec(Main.Metadata.Volcano.MaximoVEI)))
       TextBoxDescription.Text = Main.Metadata.Volcano.Descripcion
       TextBoxIndName.Text = Main.Metadata.Name
       TextBoxOrganization.Text = Main.Metadata.Organization
@@ -112,6 +113,14 @@ Public Class MetadataEditor
   End Sub
 
   Private Sub ButtonCerrar_Click(sender As Object, e As EventArgs) Handles ButtonCerrar.Click
+    ' Coordinates are converted first, so unreadable ones keep the form open with nothing saved.
+    Try
+      Dim lon As Double = CDbl(TextBoxLong.Text)
+      Dim lat As Double = CDbl(TextBoxLat.Text)
+    Catch ex As Exception
+      Main.showError(ex)
+      Return
+    End Try
     ' SaveMetadata reports its own errors, so the form closes even after a failed save.
     SaveMetadata()
     Me.Close()
