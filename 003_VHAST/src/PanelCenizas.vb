@@ -113,6 +113,7 @@ Public Class PanelCenizas
         ' appending to it.
         DataGridViewIntensidad.Rows.Clear()
 
+        Try
         While Not EOF(I)
             line = LineInput(I)
             ' Fields are comma-separated and stay strings here. The grid converts them when rows
@@ -124,15 +125,17 @@ Public Class PanelCenizas
             fields(3) = VMath.vTephraCol(fields(1))
             DataGridViewIntensidad.Rows.Add(fields)
         End While
+        Finally
         ' FileClose with no argument closes every file opened through FileOpen, not only handle I.
         FileClose()
+        End Try
         actualizargrafica()
     End Sub
 
     Public Sub actualizargrafica() Implements IPanelProducto.actualizargrafica
-        ' Fewer than two rows leaves both the chart and Main's intensities unchanged.
+        ' No rows leaves both the chart and Main's intensities unchanged.
         ' AllowUserToAddRows is False, so there is no placeholder row to count.
-        If DataGridViewIntensidad.Rows.Count <= 1 Then Exit Sub
+        If DataGridViewIntensidad.Rows.Count < 1 Then Exit Sub
         Dim pointslistvei As New PointPairList
         For i = 0 To DataGridViewIntensidad.Rows.Count - 1
             ' Column 0 becomes X (VEI), column 1 becomes Y (column height) and column 2 becomes Z.
@@ -155,7 +158,11 @@ Public Class PanelCenizas
     End Sub
 
     Private Sub DataGridViewIntensidad_EndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewIntensidad.CellEndEdit
-        actualizargrafica()
+        Try
+            actualizargrafica()
+        Catch ex As Exception
+            Main.showError(ex)
+        End Try
     End Sub
 
     Public Sub setDeterminista() Implements IPanelProducto.setDeterminista
