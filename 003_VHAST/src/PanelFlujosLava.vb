@@ -69,6 +69,7 @@ Public Class PanelFlujosLava
         Dim value() As Object
 
         FileOpen(num, archivo, OpenMode.Input)
+        Try
 
         ' Rows are cleared only after FileOpen has succeeded, so a file that cannot be opened
         ' leaves the current table untouched.
@@ -85,8 +86,10 @@ Public Class PanelFlujosLava
 
         End While
 
+        Finally
         ' FileClose with no argument closes every file opened through FileOpen, not only this one.
         FileClose()
+        End Try
 
         actualizargrafica()
 
@@ -99,9 +102,9 @@ Public Class PanelFlujosLava
     '==========================================================================
     Public Sub actualizargrafica() Implements IPanelProducto.actualizargrafica
 
-        ' An empty grid or a grid with a single row returns here. The previous curve and the list
-        ' already passed to Main are then left as they were.
-        If DataGridViewIntensidad.Rows.Count <= 1 Then
+        ' An empty grid returns here. The previous curve and the list already passed to Main are
+        ' then left as they were.
+        If DataGridViewIntensidad.Rows.Count < 1 Then
             Return
         End If
 
@@ -135,7 +138,11 @@ Public Class PanelFlujosLava
 #Region "Grid edition"
 
     Private Sub DataGridViewIntensidad_EndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewIntensidad.CellEndEdit
-        actualizargrafica()
+        Try
+            actualizargrafica()
+        Catch ex As Exception
+            Main.showError(ex)
+        End Try
     End Sub
 
 #End Region
@@ -226,6 +233,7 @@ Public Class PanelFlujosLava
         With GraphIntensidad.GraphPane
             .CurveList.Clear()
         End With
+        GraphIntensidad.Refresh()
 
     End Sub
 
