@@ -54,6 +54,7 @@ Public Class PanelFlujosPiro
     Private Sub AbreVEIIntensidad(ByVal archivo As String)
         Dim archivo1 As Integer = FreeFile()
         FileOpen(archivo1, archivo, OpenMode.Input)
+        Try
 
         Dim linea As String
         ' Loading a file replaces the whole table rather than appending to it.
@@ -64,8 +65,10 @@ Public Class PanelFlujosPiro
             Dim elem As String() = (linea.Split(CChar(",")))
             DataGridViewIntensidad.Rows.Add(elem)
         Loop
+        Finally
         ' FileClose with no file number closes every file opened with FileOpen, not only archivo1.
         FileClose()
+        End Try
 
 
         actualizargrafica()
@@ -73,10 +76,9 @@ Public Class PanelFlujosPiro
 
 
     Public Sub actualizargrafica() Implements IPanelProducto.actualizargrafica
-        ' A table with zero or one row is neither charted nor passed to Main, so a single-row
-        ' table leaves the previous curve and intensities in place. Adding rows by hand is off, so
+        ' A table with no rows is neither charted nor passed to Main. Adding rows by hand is off, so
         ' every counted row holds data.
-        If DataGridViewIntensidad.Rows.Count <= 1 Then
+        If DataGridViewIntensidad.Rows.Count < 1 Then
             Exit Sub
         End If
         Dim Lst1 As New PointPairList
@@ -102,7 +104,11 @@ Public Class PanelFlujosPiro
 
 
     Private Sub DataGridViewIntensidad_EndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewIntensidad.CellEndEdit
-        actualizargrafica()
+        Try
+            actualizargrafica()
+        Catch ex As Exception
+            Main.showError(ex)
+        End Try
     End Sub
 
 
