@@ -126,12 +126,12 @@ Public Class PanelGrillaParcial
             If OpenFileDialogrs.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 newFile = OpenFileDialogrs.FileName
                 Main.abrirSusceptibilidad(newFile)
+                ButtonAdicionar.Enabled = True
                 revisarMaximos()
             End If
         Catch ex As Exception
             Main.showError(ex)
         End Try
-        ButtonAdicionar.Enabled = True
     End Sub
 
     Private Sub GuardarGrillaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GuardarGrillaToolStripMenuItem.Click
@@ -149,10 +149,10 @@ Public Class PanelGrillaParcial
         response = System.Windows.Forms.MessageBox.Show(My.Resources.SuscGridDeleteWarning, "", System.Windows.Forms.MessageBoxButtons.OKCancel, System.Windows.Forms.MessageBoxIcon.Question)
         If response = System.Windows.Forms.DialogResult.OK Then
             Main.borrarSusceptibilidad()
+            ButtonAdicionar.Enabled = False
+            TextBoxVentosas.Enabled = False
+            TextBoxVentosas.Text = ""
         End If
-        ButtonAdicionar.Enabled = False
-        TextBoxVentosas.Enabled = False
-        TextBoxVentosas.Text = ""
     End Sub
 
     Private Sub ToolStripButtonGrilla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonGrilla.Click
@@ -170,12 +170,13 @@ Public Class PanelGrillaParcial
                 ' Processes pending window messages so the map can repaint before the button is
                 ' enabled.
                 System.Windows.Forms.Application.DoEvents()
+                ButtonAdicionar.Enabled = True
             End If
         Else
             Main.crearSusceptibilidad(Parent, ToolStripTextBoxDesv.Text)
             System.Windows.Forms.Application.DoEvents()
+            ButtonAdicionar.Enabled = True
         End If
-        ButtonAdicionar.Enabled = True
     End Sub
 
 
