@@ -74,7 +74,7 @@ Public Class PanelVentosasProbabilistico
         DataGridViewVents.Rows.Clear()
         ' Adds empty rows ahead of the grid's new-row placeholder, so indices 0 to Length-1 are
         ' the vent rows.
-        DataGridViewVents.Rows.Add(valores.Length)
+        If valores.Length > 0 Then DataGridViewVents.Rows.Add(valores.Length)
         For index As Integer = 0 To valores.Length - 1
             ' Column 0 is Este (x) and column 1 is Norte (y).
             DataGridViewVents.Rows(index).Cells(0).Value = valores(index).x
