@@ -51,9 +51,13 @@ Public Class PanelVolcanes
                 TextBoxMaxVEI.Text = vol.MaximoVEI
                 TextBoxFechaUlt.Text = vol.FechaUltimaActividad
 
-                ' Image.FromFile keeps the photo file open while the image is in use. If loading
+                ' The photo is copied from a stream so the file is not kept open. If loading
                 ' fails, the steps below do not run for this volcano.
-                PictureBoxFotos.Image = Drawing.Image.FromFile(vol.RutaFoto)
+                Dim fotoAnterior As Drawing.Image = PictureBoxFotos.Image
+                Using fs As New IO.FileStream(vol.RutaFoto, IO.FileMode.Open, IO.FileAccess.Read), img As Drawing.Image = Drawing.Image.FromStream(fs)
+                    PictureBoxFotos.Image = New Drawing.Bitmap(img)
+                End Using
+                If fotoAnterior IsNot Nothing Then fotoAnterior.Dispose()
 
                 TextBoxDesc.Text = vol.Descripcion
 
@@ -297,6 +301,7 @@ Public Class PanelVolcanes
     Private Sub ButtonDelVol_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDelVol.Click
 
         Dim volrem As Volcan = CType(ListVolcanes.SelectedItem, Volcan)
+        If volrem Is Nothing Then Exit Sub
         Dim resultad As DialogResult
 
         Dim nodoobjetivo As Xml.XmlElement
@@ -354,6 +359,7 @@ Public Class PanelVolcanes
 
     Private Sub ButtonEditarProps_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonEditarProps.Click
         Dim volact As Volcan = CType(ListVolcanes.SelectedItem, Volcan)
+        If volact Is Nothing Then Exit Sub
         Dim resultad As DialogResult
 
         Dim nodoobjetivo As Xml.XmlElement
