@@ -81,8 +81,8 @@ Public Class Susceptibility
         ' not show until the end.
         Main.StatusStrip1.Refresh()
 
-        For x = sgrid.Xlo To sgrid.Xhi Step sgrid.Dx
-            For y = sgrid.Ylo To sgrid.Yhi Step sgrid.Dy
+        For x = sgrid.Xlo To sgrid.Xhi + sgrid.Dx / 2 Step sgrid.Dx
+            For y = sgrid.Ylo To sgrid.Yhi + sgrid.Dy / 2 Step sgrid.Dy
 
                 r = 0.0
                 ' An empty vent array skips this loop and leaves every cell at 0.
@@ -140,9 +140,9 @@ Public Class Susceptibility
         For j = 1 To sgrid.Nx
             For i = 1 To sgrid.Ny
                 ' Dividing by the grid total makes the scanned cells sum to one. If every cell is
-                ' zero the total is 0 and each cell becomes NaN (0/0), which happens when the vent
+                ' zero the total is 0 and the cells are left at zero, which happens when the vent
                 ' array is empty.
-                sgrid.SetZValue(j, i, sgrid.GetZ(j, i) / sum)
+                If sum <> 0 Then sgrid.SetZValue(j, i, sgrid.GetZ(j, i) / sum)
                 If (sgrid.GetZ(j, i) > max) Then
                     max = CDbl(sgrid.GetZ(j, i))
                 End If
@@ -278,10 +278,10 @@ Public Class Susceptibility
 
         For x = CInt(limite.Xmin) To CInt(limite.Xmax)
             For y = CInt(limite.Ymin) To CInt(limite.Ymax - 1)
-                ' Rounding to 4 decimals makes neighbours that differ only past that point compare
-                ' as equal (flat). Normalized values are small, so many neighbours may tie.
-                s1 = CDbl(FormatNumber(sgrid.GetZ(x, y), 4))
-                sh = CDbl(FormatNumber(sgrid.GetZ(x, y + 1), 4))
+                ' Neighbours are compared at full precision, so only equal values compare as
+                ' equal (flat). Normalized values are small, so rounding would make many tie.
+                s1 = CDbl(sgrid.GetZ(x, y))
+                sh = CDbl(sgrid.GetZ(x, y + 1))
 
                 '************************************************************ SUBIENDO ******************************************************
                 If s1 < sh Then
@@ -315,8 +315,8 @@ Public Class Susceptibility
 
         For x = CInt(limite.Xmin) To CInt(limite.Xmax)
             For y = CInt(limite.Ymax) To CInt(limite.Ymin + 1) Step -1
-                s1 = CDbl(FormatNumber(sgrid.GetZ(x, y), 4))
-                sh = CDbl(FormatNumber(sgrid.GetZ(x, y - 1), 4))
+                s1 = CDbl(sgrid.GetZ(x, y))
+                sh = CDbl(sgrid.GetZ(x, y - 1))
 
                 If s1 < sh Then
                     heightxd(CInt(x - limite.Xmin), CInt(y - limite.Ymin)) = -1
@@ -347,8 +347,8 @@ Public Class Susceptibility
 
         For y = CInt(limite.Ymin) To CInt(limite.Ymax)
             For x = CInt(limite.Xmin) To CInt(limite.Xmax - 1)
-                s1 = CDbl(FormatNumber(sgrid.GetZ(x, y), 4))
-                sh = CDbl(FormatNumber(sgrid.GetZ(x + 1, y), 4))
+                s1 = CDbl(sgrid.GetZ(x, y))
+                sh = CDbl(sgrid.GetZ(x + 1, y))
 
                 If s1 < sh Then
                     heighty(CInt(x - limite.Xmin), CInt(y - limite.Ymin)) = -1
@@ -380,8 +380,8 @@ Public Class Susceptibility
 
         For y = CInt(limite.Ymin) To CInt(limite.Ymax)
             For x = CInt(limite.Xmax) To CInt(limite.Xmin + 1) Step -1
-                s1 = CDbl(FormatNumber(sgrid.GetZ(x, y), 4))
-                sh = CDbl(FormatNumber(sgrid.GetZ(x - 1, y), 4))
+                s1 = CDbl(sgrid.GetZ(x, y))
+                sh = CDbl(sgrid.GetZ(x - 1, y))
 
                 If s1 < sh Then
                     heightyd(CInt(x - limite.Xmin), CInt(y - limite.Ymin)) = -1
