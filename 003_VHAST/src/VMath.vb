@@ -29,7 +29,8 @@ Public Class VMath
         Dim ret As Double = 0
         Dim h, i As Double
         h = x / 1000
-        For i = h To x Step h
+        For k As Integer = 1 To 1000
+            i = k * h
             ret += h * (Math.Exp(-1 * i ^ 2) + Math.Exp(-1 * (i - h) ^ 2)) / 2
         Next
         ret = ret * 2 / Math.Sqrt(Math.PI)
