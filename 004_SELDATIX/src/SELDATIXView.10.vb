@@ -124,8 +124,8 @@ Partial Public Class SELDATIXView
                     Case ColDist.Libre
 
                     Case ColDist.BipolarAlt
-                        Brochas(0) = New SolidBrush(PrA)
-                        Brochas(NumRan) = New SolidBrush(PrC)
+                        Brochas(0).Color = PrA
+                        Brochas(NumRan).Color = PrC
 
                         Content(NumRan) = True
                         Content(0) = True
@@ -133,9 +133,9 @@ Partial Public Class SELDATIXView
                         ' Libre after setting anchors, so later calls keep the resulting colors.
                         Exp = ColDist.Libre
                     Case ColDist.BipolarColAlt
-                        Brochas(0) = New SolidBrush(PrA)
-                        Brochas(NumRan / 2) = New SolidBrush(PrB)
-                        Brochas(NumRan) = New SolidBrush(PrC)
+                        Brochas(0).Color = PrA
+                        Brochas(NumRan / 2).Color = PrB
+                        Brochas(NumRan).Color = PrC
 
                         Content(NumRan) = True
                         Content(0) = True
@@ -256,12 +256,12 @@ Partial Public Class SELDATIXView
                             i = NumRan
                         End If
 
-                        ' Step per entry between anchors j and i. The divisor is i - j + 1, so
-                        ' with R 0 at j = 0 and R 100 at i = 4 the step is 20, and entries 1 to 3
-                        ' get 20, 40 and 60.
-                        ValPE = (CSng(Brochas(i).Color.R) - Brochas(j).Color.R) / (i - j + 1)
-                        ValPL = (CSng(Brochas(i).Color.G) - Brochas(j).Color.G) / (i - j + 1)
-                        ValPI = (CSng(Brochas(i).Color.B) - Brochas(j).Color.B) / (i - j + 1)
+                        ' Step per entry between anchors j and i. The divisor is i - j, so
+                        ' with R 0 at j = 0 and R 100 at i = 4 the step is 25, and entries 1 to 3
+                        ' get 25, 50 and 75.
+                        ValPE = (CSng(Brochas(i).Color.R) - Brochas(j).Color.R) / (i - j)
+                        ValPL = (CSng(Brochas(i).Color.G) - Brochas(j).Color.G) / (i - j)
+                        ValPI = (CSng(Brochas(i).Color.B) - Brochas(j).Color.B) / (i - j)
 
                         For J2 = j + 1 To i - 1
                             Brochas(J2).Color = Color.FromArgb(ValPE * (J2 - j) + Brochas(j).Color.R, ValPL * (J2 - j) + Brochas(j).Color.G, ValPI * (J2 - j) + Brochas(j).Color.B)
@@ -447,7 +447,9 @@ Partial Public Class SELDATIXView
             BorPal.Width = MaxAn
             ' The oversized bitmap leaves room for the caption. The box is resized to the drawn
             ' content at the end.
+            Dim ImgAnt As System.Drawing.Image = BorPal.Image
             BorPal.Image = New System.Drawing.Bitmap(BorPal.Width * 5, BorPal.Height * 2, PixelFormat.Format24bppRgb)
+            If Not IsNothing(ImgAnt) Then ImgAnt.Dispose()
 
             Dim Gra As Graphics
             Gra = Graphics.FromImage(BorPal.Image)
@@ -527,6 +529,7 @@ Partial Public Class SELDATIXView
             Gra.Dispose()
             BorPal.BringToFront()
             Penb.Dispose()
+            Brocb.Dispose()
         End Sub
 
 
@@ -536,6 +539,17 @@ Partial Public Class SELDATIXView
                 BorPal.Dispose()
             End If
 
+            If Not IsNothing(Brochas) Then
+                For I As Integer = 0 To Brochas.Length - 1
+                    If Not IsNothing(Brochas(I)) Then Brochas(I).Dispose()
+                Next I
+            End If
+            If Not IsNothing(Lapices) Then
+                For I As Integer = 0 To Lapices.Length - 1
+                    If Not IsNothing(Lapices(I)) Then Lapices(I).Dispose()
+                Next I
+            End If
+            If Not IsNothing(Fuen) Then Fuen.Dispose()
             Rango = Nothing
             Brochas = Nothing
             Lapices = Nothing
