@@ -150,6 +150,16 @@ Partial Public Class SELDATIXView
 
             FileGet(Archivo, Me.MaxVAL)
             FileGet(Archivo, Me.MinVAL)
+            If Not IsNothing(Me.Brochas) Then
+                For Each B As IDisposable In Me.Brochas
+                    If Not IsNothing(B) Then B.Dispose()
+                Next
+            End If
+            If Not IsNothing(Me.Lapices) Then
+                For Each L As IDisposable In Me.Lapices
+                    If Not IsNothing(L) Then L.Dispose()
+                Next
+            End If
             ' Without Preserve every load builds new brushes and pens, one per range, NumRan+1 in
             ' total.
             ReDim Me.Brochas(NumRan), Me.Lapices(NumRan)
@@ -645,10 +655,12 @@ Partial Public Class SELDATIXView
                 ElseIf My.Computer.FileSystem.FileExists(ArcFot) = False Then
                     Exit Property
                 ElseIf Me.TransFondo = 1 Then
+                    If Not IsNothing(Me.NewIma) Then Me.NewIma.Dispose() : Me.NewIma = Nothing
                     Me.NewIma = Bitmap.FromFile(ArcFot)
                 Else
                     Dim Alfa, Conta, Cota As Integer
                     Dim AZ As Bitmap = Bitmap.FromFile(ArcFot)
+                    If Not IsNothing(Me.NewIma) Then Me.NewIma.Dispose() : Me.NewIma = Nothing
                     Me.NewIma = New Bitmap(AZ.Width, AZ.Height)
                     ' Alpha scales with TransFondo; 0.5 gives 127.5, which rounds to 128 when
                     ' assigned to Integer.
