@@ -128,10 +128,9 @@ Partial Public Class SELDATIXView
             Me.CapCar = True
 
             ' The layer name is the file name without folder or extension, so "C:\maps\zonas.shp"
-            ' gives "zonas". A name with no dot gives Mid$ a length of -1, which raises an
-            ' exception.
+            ' gives "zonas". A name with no dot is kept whole.
             CapNam = Mid$(OrigenShape, InStrRev(OrigenShape, "\") + 1)
-            CapNam = Mid$(CapNam, 1, InStrRev(CapNam, ".") - 1)
+            If InStrRev(CapNam, ".") > 0 Then CapNam = Mid$(CapNam, 1, InStrRev(CapNam, ".") - 1)
 
             If Shape.Open(OrigenShape, Me) = True Then
                 Me.LimMinX = Shape.ShapeMIN.X
@@ -317,6 +316,8 @@ Partial Public Class SELDATIXView
 
             ReDim DESTINO(0 To CampsEXP.Length - 1)
 
+            Try
+
             For CFil = 0 To CampsEXP.Length - 1
                 NFiles = NomFile & "[" & CampsEXP(CFil) & "].grd"
                 DESTINO(CFil) = FreeFile()
@@ -441,6 +442,12 @@ Partial Public Class SELDATIXView
                 FilePut(DESTINO(CFil), LimMaxZ)
                 FileClose(DESTINO(CFil))
             Next
+            Catch
+                For CFil = 0 To DESTINO.Length - 1
+                    If DESTINO(CFil) > 0 Then FileClose(DESTINO(CFil))
+                Next
+                Throw
+            End Try
 
             Return True
         End Function
