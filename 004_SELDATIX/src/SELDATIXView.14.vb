@@ -37,13 +37,13 @@ Partial Public Class SELDATIXView
                 ' TermFun on every path.
                 PalCOL.GenEvento = False
                 PalESC.GenEvento = False
+                Dim VerREDIB As Boolean = ActivarREDIB
 
                 If IsNothing(SQLComan) Then GoTo TermFun
                 If NomTab = "" Then GoTo TermFun
 
                 CamCONF = True
                 EnviarMensaje(My.Resources.ContRes.ContSELDATIXTxt30)
-                Dim VerREDIB As Boolean = ActivarREDIB
                 ActivarREDIB = False
                 Dim J As Integer
 
