@@ -49,10 +49,11 @@ Partial Public Class SELDATIXView
                     Dim StrCol As String
                     FileGet(Archivo, Ancho)
                     StrCol = LeerSTR(Archivo)
-                    ' When a layer is assigned, the layer's pen is used and the width and color
-                    ' just read are dropped. Reading them is still needed so the file position
-                    ' stays in step with Save.
-                    If Not IsNothing(Cap) Then Lap = Cap.Lapiz Else Lap = New Pen(SELDATIXView.Str2Color(StrCol), Ancho)
+                    ' The own pen is rebuilt from the width and color just read, which also keeps
+                    ' the file position in step with Save.
+                    Lap = New Pen(SELDATIXView.Str2Color(StrCol), Ancho)
+                ElseIf Not IsNothing(Cap) Then
+                    Lap = Cap.Lapiz
                 End If
             End Sub
 
@@ -119,7 +120,7 @@ Partial Public Class SELDATIXView
                 Rect.Height = Temp2
                 If Rect.Width <= 0 Then Rect.Width = 1  ' Bug, cuando la capa está muy alejada
                 If Rect.Height <= 0 Then Rect.Height = 1 ' el Width y Height son negativos.
-                Dim BrocAux As Brush
+                Dim BrocAux As Brush = Broc
                 ' Broc is cast to SolidBrush here and below, so any other brush type throws.
                 Dim ColorRelleno As Boolean = CType(Broc, SolidBrush).Color.ToArgb <> Color.Transparent.ToArgb
                 Dim LapU As Boolean = Lap.Color.ToArgb <> Color.Transparent.ToArgb
@@ -415,12 +416,14 @@ Partial Public Class SELDATIXView
                 ' Lineas más grandes que el renglón (incluido el interlineado)
                 If Tamano.Height < AltDib Then
                     Do While Tamano.Height < AltDib
+                        FNueva.Dispose()
                         FNueva = New Drawing.Font(Fuen.Name, Tam, Fuen.Style)
                         Tamano = Graficos.MeasureString(Cadena, FNueva)
                         Tam += 1.0
                     Loop
                 Else
                     Do While Tamano.Height > AltDib And Tam >= 6
+                        FNueva.Dispose()
                         FNueva = New Drawing.Font(Fuen.Name, Tam, Fuen.Style)
                         Tamano = Graficos.MeasureString(Cadena, FNueva)
                         Tam -= 1.0
@@ -428,7 +431,7 @@ Partial Public Class SELDATIXView
                 End If
                 ' Anything that would need less than 6 points is skipped. The size is then capped
                 ' at Fuen.Size, so zooming in never draws the text larger than its own font.
-                If Tam < 6 Then Exit Sub
+                If Tam < 6 Then FNueva.Dispose() : Exit Sub
                 If Tam > Fuen.Size Then Tam = Fuen.Size
                 ' Max: no se asigna Fuen el ScaleFontWidth
                 LineaAcum = Cadena
@@ -443,6 +446,7 @@ Partial Public Class SELDATIXView
                 Ind += 1
                 ReDim Preserve Lineas(Ind)
                 Lineas(Ind) = LineaAcum
+                FNueva.Dispose()
                 FNueva = New Drawing.Font(Fuen.Name, Tam, Fuen.Style)
                 ' The whole string is measured, so every line advances by the height of the full
                 ' text.
@@ -465,7 +469,12 @@ Partial Public Class SELDATIXView
                             Else
                                 BrochaFuente = New SolidBrush(Lap.Color)
                             End If
-                            Graficos.DrawString(Lineas(Indice), FNueva, Broc, XPant, YPant)
+                            Dim Estado As Drawing.Drawing2D.GraphicsState = Graficos.Save()
+                            Graficos.TranslateTransform(XPant, YPant)
+                            Graficos.RotateTransform(-TAng)
+                            Graficos.DrawString(Lineas(Indice), FNueva, BrochaFuente, 0, 0)
+                            Graficos.Restore(Estado)
+                            If Not BrochaFuente Is Broc Then BrochaFuente.Dispose()
                         Else
                             Graficos.DrawString(Lineas(Indice), FNueva, Broc, XPant, YPant)
                         End If
@@ -478,8 +487,8 @@ Partial Public Class SELDATIXView
             End Sub
 
             Public Sub Dispose() ' Libera los recursos del GDI que esté ocupando 
-                Fuen.Dispose()
-                Broc.Dispose()
+                If Not Fuen Is System.Windows.Forms.Control.DefaultFont AndAlso (IsNothing(Cap) OrElse Not Fuen Is Cap.Fuente) Then Fuen.Dispose()
+                If IsNothing(Cap) OrElse Not Broc Is Cap.Brocha Then Broc.Dispose()
             End Sub
 
             Public ReadOnly Property Visible() As Boolean
@@ -529,7 +538,7 @@ Partial Public Class SELDATIXView
                 Dim Ancho As Single = Lap.Width
                 FilePut(Archivo, Compartida)
                 FilePut(Archivo, Ancho)
-                GuardaSTR(Archivo, StrBrocha)
+                GuardaSTR(Archivo, Lap.Color.ToString)
             End Sub
 
             ' Lee la Información del Texto desde el Archivo abierto pasado en Archivo
@@ -807,7 +816,7 @@ Partial Public Class SELDATIXView
                         Dim Puntos(ContPun) As PointF
                         Dim Ind, IndMax As Integer
                         ShapAso.PointsSHAPE(ID, XY, Partes)
-                        If Partes.Length > 1 Then IndMax = Partes(1) Else IndMax = Partes.Length - 1
+                        If Partes.Length > 1 Then IndMax = Partes(1) - 1 Else IndMax = ContPun
                         For Ind = 0 To IndMax
                             Puntos(Ind).X = XY(2 * Ind)
                             Puntos(Ind).Y = XY(2 * Ind + 1)
@@ -825,6 +834,9 @@ Partial Public Class SELDATIXView
                     If Puntos Is Nothing Then TotPunto = 0 Else TotPunto = Puntos.Length
                     ReDim Preserve Puntos(TotPunto)
                     Puntos(Puntos.Length - 1) = Punto
+                    If TotPunto = 0 Then
+                        LMinX = Punto.X : LMaxX = Punto.X : LMinY = Punto.Y : LMaxY = Punto.Y
+                    End If
                     If Punto.X < LMinX Then LMinX = Punto.X
                     If Punto.X > LMaxX Then LMaxX = Punto.X
                     If Punto.Y < LMinY Then LMinY = Punto.Y
