@@ -160,7 +160,7 @@ Partial Public Class SELDATIXView
             End Sub
 
             Public Function Redibujar() As Boolean
-                Dim Hoja As Bitmap, Lapiz1 As New Pen(Color.Black, 1), Graf As Graphics
+                Dim Hoja As Bitmap, Lapiz1 As Pen, Graf As Graphics, ImgPrevia As Image
                 Dim Intercepto As Single, Pendiente As Single, Divisiones() As Single, Actual As Single, Paso As Single
                 Dim Nota As String, Tamanito As SizeF
                 Dim D1, D2, Y, AltoPal As Single, Alturas() As Single
@@ -170,6 +170,7 @@ Partial Public Class SELDATIXView
                 If IsNothing(Cap) Then Return False
                 If MaxVAL = MinVAL Then Return False
                 BorPal.Parent = AreaPlano
+                Lapiz1 = New Pen(Color.Black, 1)
                 ' Linear map from value to symbol size. With values 0..100 and sizes 2..12,
                 ' Pendiente is 0.1 and Intercepto is 2, so 50 maps to 7. The MaxVAL = MinVAL check
                 ' above keeps this from dividing by zero.
@@ -273,7 +274,9 @@ NOTAS:
                 Y = BorPal.Height - (Tamanito.Height + 2)
                 Graf.DrawString(Desc, Fuen, Brushes.Black, D1, Y)
 FIN:
+                ImgPrevia = BorPal.Image
                 BorPal.Image = Hoja
+                If Not IsNothing(ImgPrevia) Then ImgPrevia.Dispose()
                 ' These checks keep the box on the map. Negative positions go to 0, and a box
                 ' starting past the right or bottom edge is pulled back so it fits with 4 px to
                 ' spare.
@@ -286,6 +289,7 @@ FIN:
                 Hoja = Nothing
                 Graf.Dispose()
                 Graf = Nothing
+                Lapiz1.Dispose()
                 Return True
             End Function
 
@@ -604,6 +608,7 @@ FIN:
 
             Public Sub Dispose()
                 Dim I As Integer
+                If IsNothing(ACirculos) Then Exit Sub
                 For I = 0 To UBound(ACirculos)
                     ACirculos(I).Dispose()
                 Next
