@@ -152,7 +152,7 @@ Partial Public Class SELDATIXView
                     End If
                 End Set
             End Property
-            Public Sub Remove(ByRef Value As Grilla)
+            Public Sub Remove(ByRef Value As PoliLinea)
 
                 Dim Ind As Integer = -1
 
@@ -424,7 +424,7 @@ Partial Public Class SELDATIXView
                     End If
                 End Set
             End Property
-            Public Sub Remove(ByRef Value As Grilla)
+            Public Sub Remove(ByRef Value As Texto)
 
                 Dim Ind As Integer = -1
 
