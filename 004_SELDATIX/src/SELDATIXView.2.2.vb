@@ -67,6 +67,10 @@ Partial Public Class SELDATIXView
                     Rango(NumR) = Rango(NumRan)
                     Brochas(NumR).Color = Brochas(NumRan).Color
                     Lapices(NumR).Brush = Brochas(NumRan)
+                    For I As Integer = NumR + 1 To NumRan
+                        If Not Brochas(I) Is Nothing Then Brochas(I).Dispose()
+                        If Not Lapices(I) Is Nothing Then Lapices(I).Dispose()
+                    Next
                     ReDim Preserve Rango(NumR)
                     ReDim Preserve Brochas(NumR)
                     ReDim Preserve Lapices(NumR)
