@@ -90,9 +90,9 @@ Partial Public Class SELDATIXView
                 ObjVis = Grd
             End If
 
-            ' If Open fails, the name, file path and palette link stay at their defaults, but
-            ' the grid still gets a handle below.
-            If ObjVis.Open(ArcASOC) Then
+            ' If no file object matches the extension or Open fails, the name, file path and
+            ' palette link stay at their defaults, but the grid still gets a handle below.
+            If ObjVis IsNot Nothing AndAlso ObjVis.Open(ArcASOC) Then
                 GriNam = NombreRAIZ(NombreFILE(ObjVis.Archivo))
                 GrillPal.Nombre = GriNam
 
