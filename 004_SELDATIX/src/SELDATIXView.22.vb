@@ -18,8 +18,9 @@ Partial Public Class SELDATIXView
 
             Dim htilo As System.Threading.Thread
             htilo = System.Threading.Thread.CurrentThread
-            ' The raised priority is put back to Normal at the Escape label.
+            ' The raised priority is put back to Normal in the Finally block.
             htilo.Priority = System.Threading.ThreadPriority.AboveNormal
+            Try
 
             Dim PasX, PasY, pot2 As Single
             ' Cell width is the span over NumDX cells, as Redibujar draws them. For example, IniX 0,
@@ -52,9 +53,9 @@ Partial Public Class SELDATIXView
                 If modManFiles.KeyStatus(Keys.Escape) Then GoTo Escape
                 PosPoliLin += 1
                 ' ReDim Preserve can only resize the last dimension, so the level index is kept as
-                ' the second dimension and grows by one per level. Each level can hold up to NumDX
-                ' * NumDY crossing points.
-                ReDim Preserve PuntosPoliLin(NumDX * NumDY, PosPoliLin)
+                ' the second dimension and grows by one per level. Each level can hold up to
+                ' (NumDX + 1) * (NumDY + 1) crossing points.
+                ReDim Preserve PuntosPoliLin((NumDX + 1) * (NumDY + 1), PosPoliLin)
                 ReDim Preserve NumPuntosX(PosPoliLin)
                 ' -1 means no points yet. NumPuntosX holds the index of the last stored point, not
                 ' a count.
@@ -259,6 +260,7 @@ Partial Public Class SELDATIXView
                     ' Results go into a separate array so every average is taken from unsmoothed
                     ' neighbours.
                     ReDim PuntosPoliLinoNew(PoliLinAct.TotalPuntos)
+                    p1 = (PoliLinAct(0).X - PoliLinAct(PoliLinAct.TotalPuntos).X) ^ 2 + (PoliLinAct(0).Y - PoliLinAct(PoliLinAct.TotalPuntos).Y) ^ 2
                     ' Moving average over 5% of the points on each side, with a minimum of 1. For
                     ' example, TotalPuntos = 60 gives a window of 3 each side, or 7 points.
                     ' Contador counts only the neighbours actually used, so the average stays
@@ -324,12 +326,14 @@ Escape:
             PuntoMasProximoX = Nothing
             PuntoMasProximoY = Nothing
             PuntosPoliLinoNew = Nothing
+            Finally
             CapIso.CalLimites()
             CapIso.Dibujar_ID = SiNO.No
             CapIso.Dibujar_TAG = SiNO.Si
             htilo.Priority = System.Threading.ThreadPriority.Normal
             htilo = Nothing
             ActivarREDIB = bActRedib
+            End Try
         End Sub
 
 #Region "Sets y Gets"
