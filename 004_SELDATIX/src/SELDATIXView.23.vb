@@ -32,7 +32,7 @@ Partial Public Class SELDATIXView
 
                 'Aqui hay Refinamiento
                 DatOrig = ObjVis.Matriz()
-                If DatOrig Is Nothing Then Exit Sub
+                If DatOrig Is Nothing Then HiloActual.Priority = ThreadPriority.Normal : Exit Sub
                 NumDX = ObjVis.ColsDat * NivRef
                 NumDY = ObjVis.FilsDat * NivRef
                 Datos = New Double(NumDX, NumDY) {}
