@@ -87,7 +87,7 @@ Partial Public Class SELDATIXView
             Dim RepRet As Rectangle
             Dim PasoP As Single
             Dim c, UltC As Byte
-            Dim cfin As Boolean  'Indica que ya se paso por algun campo
+            Dim cfin As Boolean = True  'Indica que ya se paso por algun campo
             Dim Rg() As Single
             Dim Inis(), Fins() As Single 'Coord inicio y fin para cada color
             Dim TIni As Single
@@ -145,7 +145,7 @@ Partial Public Class SELDATIXView
 
                 jj = 0
                 jjj = W
-                If PosX + jj < 0 Then jj = PosX
+                If PosX + jj < 0 Then jj = -PosX
                 If PosX + jjj > AreaPlano.Width Then jjj = AreaPlano.Width - PosX
 
                 'Para cada punto en x
@@ -246,6 +246,7 @@ SigCel:
 
             FileGrd = FreeFile()
             FileOpen(FileGrd, NomFile, OpenMode.Binary, OpenAccess.Write)
+            Try
 
             'Escribimos el encabezado 
             FilePut(FileGrd, "DSBB")
@@ -302,11 +303,13 @@ SigCel:
             FilePut(FileGrd, MinVal)
             FilePut(FileGrd, MaxVal)
 
-            FileClose(FileGrd)
+            Finally
+                FileClose(FileGrd)
 
-            ObjVis.Escenario = EscAct
-            ObjVis.Momento = MomAct
-            ObjVis.Intensidad = intAct
+                ObjVis.Escenario = EscAct
+                ObjVis.Momento = MomAct
+                ObjVis.Intensidad = intAct
+            End Try
             Return True
         End Function
         ''' <summary>
