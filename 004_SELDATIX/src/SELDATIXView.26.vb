@@ -84,6 +84,7 @@ Partial Public Class SELDATIXView
         End Sub
 
         Public Function Contains(ByVal Grid As Grilla) As Boolean
+            If AGrillas Is Nothing Then Return False
             For Each ObjGri As Grilla In AGrillas
                 ' Grids are matched by reference, not by value.
                 If ObjGri Is Grid Then
