@@ -58,7 +58,7 @@ Partial Public Class SELDATIXView
 				Ruta = DirBusqueda(i) & "\" & Ruta & "\" & NombreFILE(OrigenDatos)
 				If My.Computer.FileSystem.FileExists(Ruta) Then Return Ruta
 			Next i
-			If i > DirBusqueda.Length - 1 And BuscarFiles Then
+			If i > DirBusqueda.Length - 1 And BuscarFiles And Not My.Computer.FileSystem.FileExists(OrigenDatos) Then
 				i = MsgBox(FormatStr(My.Resources.ContRes.ContSELDATIXTxt8 & NomDirCorto(OrigenDatos, 40) & " " & My.Resources.ContRes.ContSELDATIXTxt9 & vbCrLf & My.Resources.ContRes.ContSELDATIXTxt10, 80), MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Information)
 				If i = MsgBoxResult.Yes Then
 					Dialogo = New OpenFileDialog
@@ -461,6 +461,7 @@ LOCALERROR:
 				Next j
 			Next i
 		End With
+		B.Dispose()
 		' Drawn after the objects so the marker stays on top. The snapshot below is taken after
 		' Update so that it includes the redraw.
 		DibPunCal()
