@@ -30,7 +30,7 @@ Partial Public Class SELDATIXView
         Dim TEXTOESC As String
         CancelRedraw = False
         ' While ActivarREDIB is False, as during an undo restore, every redraw request is ignored.
-        If Not ActivarREDIB Then Exit Sub
+        If Not ActivarREDIB Then Blanco.Dispose() : Negro.Dispose() : FEsc.Dispose() : Exit Sub
         VentVal = False
         ' A pending undo snapshot is stored before the view is cleared. The flag is then dropped
         ' so later redraws do not store it again.
@@ -77,20 +77,22 @@ Partial Public Class SELDATIXView
                     MedRegLin = 10 ^ ConPar * TexEscLL(ConSub)
                     MedRegLin = (MedRegLin * Escala)        'MedRegLin: Equivale al tamaño del intervalo mínimo en la regla
                     If MedRegLin < 60 Then
+                        Dim LapNeg As New Pen(Color.Black)
+                        Dim FTime As New Font("Arial", 7)
                         TamLet = Graficos.MeasureString("999", FEsc)
                         Graficos.FillRectangle(Blanco, CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 23) - 2), AreaPlano.ClientSize.Height - 28 - TamLet.Height, CSng(2 * MedRegLin + 22), 21 + TamLet.Height) 'Dibuja la zona de la escala
-                        Graficos.DrawRectangle(New Pen(Color.Black), CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 23) - 2), AreaPlano.ClientSize.Height - 28 - TamLet.Height, CSng(2 * MedRegLin + 22), 21 + TamLet.Height) 'Dibuja el borde de la escala
-                        Graficos.DrawString(My.Resources.ContRes.ContSELDATIXTxt15, (New Font("Arial", 7)), Negro, CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 23)), CInt(AreaPlano.ClientSize.Height - 26 + 7))
+                        Graficos.DrawRectangle(LapNeg, CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 23) - 2), AreaPlano.ClientSize.Height - 28 - TamLet.Height, CSng(2 * MedRegLin + 22), 21 + TamLet.Height) 'Dibuja el borde de la escala
+                        Graficos.DrawString(My.Resources.ContRes.ContSELDATIXTxt15, FTime, Negro, CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 23)), CInt(AreaPlano.ClientSize.Height - 26 + 7))
                         'Dibuja la letra "Time"
 
                         'Dibuja la recta acumulada
                         Graficos.FillRectangle(Negro, CInt(AreaPlano.ClientSize.Width - (MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(MedRegLin), 6) 'Barra superior
                         Graficos.FillRectangle(Blanco, CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(MedRegLin), 6) 'Barra superior
-                        Graficos.DrawLine(New Pen(Color.Black), CInt(AreaPlano.ClientSize.Width - (MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(AreaPlano.ClientSize.Width - (MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 28))
-                        Graficos.DrawLine(New Pen(Color.Black), CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 28))
-                        Graficos.DrawLine(New Pen(Color.Black), AreaPlano.ClientSize.Width - 20, CInt(AreaPlano.ClientSize.Height - 26), CType(AreaPlano.ClientSize.Width - 20, Integer), AreaPlano.ClientSize.Height - 28)
+                        Graficos.DrawLine(LapNeg, CInt(AreaPlano.ClientSize.Width - (MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(AreaPlano.ClientSize.Width - (MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 28))
+                        Graficos.DrawLine(LapNeg, CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 28))
+                        Graficos.DrawLine(LapNeg, AreaPlano.ClientSize.Width - 20, CInt(AreaPlano.ClientSize.Height - 26), CType(AreaPlano.ClientSize.Width - 20, Integer), AreaPlano.ClientSize.Height - 28)
                         'Dibuja el borde de la recta acumulada
-                        Graficos.DrawRectangle(New Pen(Color.Black), CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CSng(AreaPlano.ClientSize.Height - 26), CSng(2 * MedRegLin), 6.0F)
+                        Graficos.DrawRectangle(LapNeg, CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CSng(AreaPlano.ClientSize.Height - 26), CSng(2 * MedRegLin), 6.0F)
 
                         ' From here Escala no longer holds pixels per unit; it holds the map
                         ' length of one segment and is used only for the labels.
@@ -113,6 +115,8 @@ Partial Public Class SELDATIXView
                             TamLet = Graficos.MeasureString(TEXTOESC, FEsc)
                             Graficos.DrawString(TEXTOESC, FEsc, Negro, CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20) + i * MedRegLin) - TamLet.Width / 2, AreaPlano.ClientSize.Height - 28 - TamLet.Height)
                         Next
+                        LapNeg.Dispose()
+                        FTime.Dispose()
                         Exit For
                     End If
                 Next
@@ -152,6 +156,9 @@ Partial Public Class SELDATIXView
         AreaPlano.Enabled = True
         ThreDib.Priority = System.Threading.ThreadPriority.Normal
         ThreDib = Nothing
+        Blanco.Dispose()
+        Negro.Dispose()
+        FEsc.Dispose()
         RaiseEvent CambioVentana()
     End Sub
 #End Region
@@ -361,7 +368,9 @@ Partial Public Class SELDATIXView
 
         If GrafCon IsNot Nothing Then GrafCon.Dispose() ' released while its image is alive; Mono frees them in any order
         If CreGraCon Then
+            Dim FondoAnt As Image = Me.BackgroundImage
             Me.BackgroundImage = New Bitmap(Me.Width, Me.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+            If FondoAnt IsNot Nothing Then FondoAnt.Dispose()
             ImaRed = Me.BackgroundImage
             GrafCon = Graphics.FromImage(ImaRed)
             GrafCon.Clear(Me.BackColor)
