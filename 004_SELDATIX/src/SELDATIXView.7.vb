@@ -38,9 +38,8 @@ Partial Public Class SELDATIXView
         Dim t2 As Single = YBase
         If Y > 0 Then t2 = LastMousePosY
         Y = Math.Abs(Y)
-        ' A purely horizontal or vertical drag gives a zero-size box, so nothing is drawn until
-        ' both offsets are non-zero.
-        If X = 0 Or Y = 0 Then Exit Sub
+        ' Nothing is drawn while the mouse is still on the anchor.
+        If X = 0 And Y = 0 Then Exit Sub
         CajaRes = New Rectangle(CInt(t1), CInt(t2), X, Y)
 
         '###############  TEMA INVALIDATE  #############################
@@ -90,7 +89,9 @@ Partial Public Class SELDATIXView
 
 
         ' The label gets a background-coloured box so it stays readable over the map.
-        Graficos.FillRectangle(New SolidBrush(pbAreaGraf.BackColor), Tam)
+        Using Fondo As New SolidBrush(pbAreaGraf.BackColor)
+            Graficos.FillRectangle(Fondo, Tam)
+        End Using
         Graficos.DrawString(Mensaje, pbAreaGraf.Font, Brushes.Black, Tam.X, Tam.Y)
 
 
@@ -354,15 +355,15 @@ Partial Public Class SELDATIXView
                     D2.Height = D1.Height
                     D2.Width = D1.Width
                     Lienzo.DrawImage(Grillin.GrillPal.Imagen, D1, D2, GraphicsUnit.Pixel)
-                    Lienzo.DrawRectangle(New Pen(Color.Black), D1)
+                    Lienzo.DrawRectangle(Pens.Black, D1)
                 End If
 
 
                 For I As Integer = 0 To Capas.Count
                     If Capas(I).PalCOLOR.Visible Then
                         Dim D1, D2 As Rectangle
-                        D1.X = Capas(I).PalCOLOR.Left + pbAreaGraf.Left
-                        D1.Y = Capas(I).PalCOLOR.Top + pbAreaGraf.Top
+                        D1.X = Capas(I).PalCOLOR.Left
+                        D1.Y = Capas(I).PalCOLOR.Top
                         D1.Height = Capas(I).PalCOLOR.Height
                         D1.Width = Capas(I).PalCOLOR.Width
 
@@ -371,11 +372,14 @@ Partial Public Class SELDATIXView
                         D2.Height = D1.Height
                         D2.Width = D1.Width
                         Lienzo.DrawImage(Capas(I).PalCOLOR.Imagen, D1, D2, GraphicsUnit.Pixel)
-                        Lienzo.DrawRectangle(New Pen(Color.Black), D1)
+                        Lienzo.DrawRectangle(Pens.Black, D1)
                     End If
 
                 Next
             End If
+            Lienzo.Dispose()
+            ImaThu.Dispose()
+            Lapiz.Dispose()
             Return BaseMap
         End Get
         Set(ByVal Value As Image)
@@ -448,7 +452,7 @@ Partial Public Class SELDATIXView
                 D2.Height = D1.Height
                 D2.Width = D1.Width
                 Lienzo.DrawImage(Grillin.GrillPal.Imagen, D1, D2, GraphicsUnit.Pixel)
-                Lienzo.DrawRectangle(New Pen(Color.Black), D1)
+                Lienzo.DrawRectangle(Pens.Black, D1)
             End If
 
             For I = 0 To Capas.Count
@@ -463,7 +467,7 @@ Partial Public Class SELDATIXView
                     D2.Height = D1.Height
                     D2.Width = D1.Width
                     Lienzo.DrawImage(Capas(I).PalCOLOR.Imagen, D1, D2, GraphicsUnit.Pixel)
-                    Lienzo.DrawRectangle(New Pen(Color.Black), D1)
+                    Lienzo.DrawRectangle(Pens.Black, D1)
                 End If
 
                 If Capas(I).PalESCALA.Visible Then
@@ -477,7 +481,7 @@ Partial Public Class SELDATIXView
                     D2.Height = D1.Height
                     D2.Width = D1.Width
                     Lienzo.DrawImage(Capas(I).PalESCALA.Imagen, D1, D2, GraphicsUnit.Pixel)
-                    Lienzo.DrawRectangle(New Pen(Color.Black), D1)
+                    Lienzo.DrawRectangle(Pens.Black, D1)
                 End If
             Next
 
@@ -505,13 +509,13 @@ Partial Public Class SELDATIXView
                 D1.X = BaseMap.Width - D1.Width - pbAreaGraf.Left - 5
                 D1.Y = pbAreaGraf.Top + 5
                 Lienzo.DrawImage(VistaAerea.Imagen, D1)
-                Lienzo.DrawRectangle(New Pen(Color.Black), D1)
+                Lienzo.DrawRectangle(Pens.Black, D1)
             End If
 
             FonCr = New Font("Arial", 12, FontStyle.Bold)
             S = "CAPRA-GIS"
             TamS = Lienzo.MeasureString(S, FonCr)
-            Lienzo.DrawString(S, FonCr, New SolidBrush(Color.Silver), CSng(pbAreaGraf.Left), BaseMap.Height - TamS.Height)
+            Lienzo.DrawString(S, FonCr, Brushes.Silver, CSng(pbAreaGraf.Left), BaseMap.Height - TamS.Height)
 
             ' The calculation point is drawn last so no legend or overview covers it.
             If DibPunto Then
@@ -525,6 +529,9 @@ Partial Public Class SELDATIXView
 
             Lapiz.Dispose()
             Pincel.Dispose()
+            FonCr.Dispose()
+            Lienzo.Dispose()
+            ImaThu.Dispose()
             Return BaseMap
         End Get
     End Property
