@@ -126,10 +126,12 @@ Partial Public Class SELDATIXView
             ' This skips zero or negative sizes, such as when minimised, because a Bitmap cannot
             ' have a zero dimension. CrearVisAerea still runs.
             If AltGraf > 0 And AncGraf > 0 Then
+                Dim ImgAnt As Image = ControlGraf.Image
                 ControlGraf.Image = New Bitmap(AncGraf, AltGraf + 10, Imaging.PixelFormat.Format24bppRgb)
                 ' The previous Graphics is disposed before it is replaced, so only one is held for
                 ' the current image.
                 If Not IsNothing(GrafAereo) Then GrafAereo.Dispose()
+                If Not IsNothing(ImgAnt) Then ImgAnt.Dispose()
                 GrafAereo = Graphics.FromImage(ControlGraf.Image)
                 GrafAereo.Clear(ControlGraf.BackColor)
             End If
