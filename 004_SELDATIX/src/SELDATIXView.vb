@@ -64,10 +64,10 @@ Partial Public Class SELDATIXView
     Private Sub SELDATIXPlano_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         Dim dX As Single
-        dX = MousePosition.X - pbAreaGraf.Left
+        dX = pbAreaGraf.PointToClient(MousePosition).X
 
         Dim dY As Single
-        dY = MousePosition.Y - pbAreaGraf.Top
+        dY = pbAreaGraf.PointToClient(MousePosition).Y
 
         ' A point exactly on the right or bottom edge still counts as inside and keeps the
         ' tooltip.
