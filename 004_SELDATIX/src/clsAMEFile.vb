@@ -280,6 +280,7 @@ Public Class clsAMEFile
     End Sub
     Private Sub Leyendo()
         LecFin = False
+        LecOK = False
         Try
             ObjHaz = WELTEZO.HazardGrid.AMEFactory.getAME(NomFile)
             LecOK = CType(ObjHaz, WELTEZO.HazardGrid.IAMEParticular).OpenRead(NomFile)
