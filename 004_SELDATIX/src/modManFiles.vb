@@ -81,15 +81,17 @@ Module modManFiles
     Public Function FileDisponible(ByVal Nombre As String) As Boolean
         Dim NumFile As Integer
         Dim Er As Exception
+        Dim Existia As Boolean
         If Not NomFileValido(Nombre) Then
             FileDisponible = False
             Exit Function
         End If
         NumFile = FreeFile()    '' Numero de canal libre
         Try
-            FileOpen(NumFile, Nombre, OpenMode.Output)
+            Existia = My.Computer.FileSystem.FileExists(Nombre)
+            FileOpen(NumFile, Nombre, OpenMode.Append)
             FileClose(NumFile)
-            My.Computer.FileSystem.DeleteFile(Nombre)
+            If Not Existia Then My.Computer.FileSystem.DeleteFile(Nombre)
             FileDisponible = True
         Catch Er
             FileDisponible = False
@@ -109,6 +111,7 @@ Module modManFiles
         Dim Nombre As String
         Dim Att As FileInfo
         Dim Dir As String
+        Dim Carpeta As String
         ' A missing original returns "" and creates nothing.
         If Not My.Computer.FileSystem.FileExists(Original) Then
             NomSeguroDBF = ""
@@ -135,7 +138,12 @@ Module modManFiles
                     End If
                     ' The copy is named from the time of day to hundredths of a second. For
                     ' example 14:03:07.25 gives "14030725.dbf".
-                    Dir = Dir & "\" & Format(Now, "HHmmssff") & ".dbf"
+                    Carpeta = Dir
+                    Dir = Carpeta & "\" & Format(Now, "HHmmssff") & ".dbf"
+                    Do While My.Computer.FileSystem.FileExists(Dir)
+                        System.Threading.Thread.Sleep(10)
+                        Dir = Carpeta & "\" & Format(Now, "HHmmssff") & ".dbf"
+                    Loop
                     My.Computer.FileSystem.CopyFile(Original, Dir)
                     Att = My.Computer.FileSystem.GetFileInfo(Original)
                     I = UBound(LC, 2) + 1
@@ -352,7 +360,8 @@ Module modManFiles
             I = -1
             Do While P > 0 And P <= Len(Lista) And Len(Lista) > 1
                 Nv = Mid$(Lista, 1, P - 1)
-                If ContarApariciones(Nv, "-") = 0 Then
+                If Nv = "" Then
+                ElseIf ContarApariciones(Nv, "-") = 0 Then
                     I = I + 1
                     Indices(I) = Val(Nv)
                 Else
@@ -481,7 +490,7 @@ Module modManFiles
 
         ' Equal strings, or an empty Str1 or Str2, return False.
         For I = 1 To Len(Str1)
-            For J = 1 To Len(Str2)
+            For J = I To Math.Min(I, Len(Str2))
                 If Asc(Mid$(Str1, I, 1)) < Asc(Mid$(Str2, J, 1)) Then
                     OrdenAlf = False
                     Exit Function
@@ -618,7 +627,7 @@ Module modManFiles
         '     '__________________________
 
 
-        If DateAndTime.Timer - T > Tiempo Then
+        If DateAndTime.Timer - T > Tiempo OrElse DateAndTime.Timer < T Then
             ' The first call compares against 0, so it returns True as soon as the time of day
             ' exceeds Tiempo.
             T = CSng(DateAndTime.Timer)
@@ -684,7 +693,7 @@ Module modManFiles
         Loop While NUM >= Base
         If NUM > 9 Then
             DEC2BAS = Chr(NUM + 55) & DEC2BAS
-        Else
+        ElseIf NUM > 0 Then
             DEC2BAS = NUM & DEC2BAS
         End If
         ' The result is padded with zeros up to NumCAR but never truncated. For example 255 in
@@ -762,26 +771,29 @@ Module modManFiles
         ' VarInd must be passed in uppercase.
         Code = UCase("(" & Code & ")")
         'OJO CON LA VARIABLE 'E' COMO EXPONENCIAL O EULER
-        Code = BuscaReemplaza(Code, "PI()", Math.PI)
+        Code = BuscaReemplaza(Code, "PI()", Math.PI.ToString(System.Globalization.CultureInfo.InvariantCulture))
         ' Every "RND()" is replaced by the same single Rnd value, so all occurrences in one
         ' expression share one number.
-        Code = BuscaReemplaza(Code, "RND()", CStr(Rnd()))
+        Code = BuscaReemplaza(Code, "RND()", Rnd().ToString(System.Globalization.CultureInfo.InvariantCulture))
         ' Rewrites exponent notation into a power of ten before tokenizing. For example "2E3"
-        ' becomes "2*(10^(3))" and "1.5E-2" becomes "1.5*(10^(-2))". The loop repeats until no "E"
-        ' is left anywhere in the text.
-        Do While InStr(Code, "E") > 0
-            I = InStr(Code, "E")
+        ' becomes "2*(10^(3))" and "1.5E-2" becomes "1.5*(10^(-2))". Every "E" in the text is
+        ' visited, and only one between a number and its exponent digits is rewritten.
+        I = InStr(Code, "E")
+        Do While I > 0
             For J = I + 1 To Len(Code)
                 Caracter = Mid$(Code, J, 1)
                 Numero = Caracter = "+" And J = I + 1
                 Numero = Numero Or Caracter = "-" And J = I + 1
                 Numero = Numero Or (Asc(Caracter) >= Asc("0"c) And Asc(Caracter) <= Asc("9"c))
                 If Not Numero Then
-                    KK = CShort(Mid$(Code, I + 1, J - 1 - I))
-                    Code = BuscaReemplaza(Code, Mid$(Code, I, J - I), "*(10^(" & KK & "))")
+                    If I > 1 AndAlso Mid$(Code, I - 1, 1) Like "[0-9.]" AndAlso Mid$(Code, J - 1, 1) Like "[0-9]" Then
+                        KK = CShort(Mid$(Code, I + 1, J - 1 - I))
+                        Code = BuscaReemplaza(Code, Mid$(Code, I, J - I), "*(10^(" & KK & "))")
+                    End If
                     Exit For
                 End If
             Next J
+            I = InStr(I + 1, Code, "E")
         Loop
         ' Tokens are stored from Var(1). Var(0) is never written, so the unary checks that look at
         ' Var(POS - 1) see an empty slot there.
@@ -819,7 +831,7 @@ Module modManFiles
                         POS2 = POS2 + 1
                         LetraC = Mid$(Code, CInt(POS2), 1)
                     Loop
-                    Var(POS) = CStr(ValNum(Var(POS)))
+                    Var(POS) = CStr(Val(Var(POS)))
                     POS = POS + 1
                 Case "^", "*", "/", "(", ")" '. LetraC Like "[\^*/()]"
                     Var(POS) = LetraC
