@@ -475,6 +475,7 @@ Public Class PanelTasaVEI
                 ' FreeFile returns a file number not yet in use by FileOpen.
                 Dim numArchivo As Integer = FreeFile()
                 FileOpen(numArchivo, OpenFileDialog1.FileName, OpenMode.Input)
+                Try
                 Dim lineaLeida As String
                 DataGridViewTasaLava.Rows.Clear()
                 While Not EOF(numArchivo)
@@ -485,9 +486,11 @@ Public Class PanelTasaVEI
                     DataGridViewTasaLava.Rows.Add(values)
 
                 End While
+                Finally
                 ' FileClose with no arguments closes every file opened with FileOpen, not only
                 ' numArchivo.
                 FileClose()
+                End Try
 
                 actualizarGrafica(Evaluador.FLUJOS_LAVA)
                 ' The range table is emptied after drawing, since it did not produce the rates
@@ -533,6 +536,7 @@ Public Class PanelTasaVEI
 
                 Dim numArchivo As Integer = FreeFile()
                 FileOpen(numArchivo, OpenFileDialog1.FileName, OpenMode.Input)
+                Try
                 Dim lineaLeida As String
                 DataGridViewRangosLava.Rows.Clear()
                 While Not EOF(numArchivo)
@@ -541,7 +545,9 @@ Public Class PanelTasaVEI
                     DataGridViewRangosLava.Rows.Add(values)
 
                 End While
+                Finally
                 FileClose()
+                End Try
 
                 ' The range path overwrites the rate grid and Main's rates through
                 ' SetVEIRateFromRange.
@@ -677,6 +683,7 @@ Public Class PanelTasaVEI
 
                 Dim numArchivo As Integer = FreeFile()
                 FileOpen(numArchivo, OpenFileDialog1.FileName, OpenMode.Input)
+                Try
                 Dim lineaLeida As String
                 DataGridViewTasaPiro.Rows.Clear()
                 While Not EOF(numArchivo)
@@ -685,7 +692,9 @@ Public Class PanelTasaVEI
                     DataGridViewTasaPiro.Rows.Add(values)
 
                 End While
+                Finally
                 FileClose()
+                End Try
 
                 actualizarGrafica(Evaluador.FLUJOS_PIROCLASTICOS)
                 DataGridViewRangosPiro.Rows.Clear()
@@ -710,6 +719,7 @@ Public Class PanelTasaVEI
 
                 Dim numArchivo As Integer = FreeFile()
                 FileOpen(numArchivo, OpenFileDialog1.FileName, OpenMode.Input)
+                Try
                 Dim lineaLeida As String
                 DataGridViewTasaTefra.Rows.Clear()
                 While Not EOF(numArchivo)
@@ -718,7 +728,9 @@ Public Class PanelTasaVEI
                     DataGridViewTasaTefra.Rows.Add(values)
 
                 End While
+                Finally
                 FileClose()
+                End Try
 
                 actualizarGrafica(Evaluador.CAIDA_CENIZAS)
                 DataGridViewRangosTefra.Rows.Clear()
@@ -775,6 +787,7 @@ Public Class PanelTasaVEI
 
                 Dim numArchivo As Integer = FreeFile()
                 FileOpen(numArchivo, OpenFileDialog1.FileName, OpenMode.Input)
+                Try
                 Dim lineaLeida As String
                 DataGridViewRangosPiro.Rows.Clear()
                 While Not EOF(numArchivo)
@@ -783,7 +796,9 @@ Public Class PanelTasaVEI
                     DataGridViewRangosPiro.Rows.Add(values)
 
                 End While
+                Finally
                 FileClose()
+                End Try
 
                 actualizarGraficaRangos(Evaluador.FLUJOS_PIROCLASTICOS)
 
@@ -808,6 +823,7 @@ Public Class PanelTasaVEI
 
                 Dim numArchivo As Integer = FreeFile()
                 FileOpen(numArchivo, OpenFileDialog1.FileName, OpenMode.Input)
+                Try
                 Dim lineaLeida As String
                 DataGridViewRangosTefra.Rows.Clear()
                 While Not EOF(numArchivo)
@@ -816,7 +832,9 @@ Public Class PanelTasaVEI
                     DataGridViewRangosTefra.Rows.Add(values)
 
                 End While
+                Finally
                 FileClose()
+                End Try
 
                 actualizarGraficaRangos(Evaluador.CAIDA_CENIZAS)
 
