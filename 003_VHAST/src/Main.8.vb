@@ -87,11 +87,13 @@ Partial Public Class Main
         Dim FileLine As String
         filenum = FreeFile()
         FileOpen(filenum, archivo, OpenMode.Input)
-
+        Try
         FileLine = LineInput(filenum)
+        Finally
         ' Called with no file number, FileClose closes every file opened through FileOpen, not
         ' just filenum.
         FileClose()
+        End Try
 
         ' Only the first line decides the format. A line containing "[" goes to the text reader,
         ' and anything else is parsed as XML. An XML declaration or root tag has no "[", so XML
