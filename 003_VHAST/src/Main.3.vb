@@ -51,15 +51,19 @@ Partial Public Class Main
                     sfd.Filter = My.Resources.ProjectFileFilter & " (*.vpr)|*.vpr"
                     sfd.RestoreDirectory = True
 
-                    ' If the dialog is dismissed, no save happens and the status label is left
-                    ' unchanged.
+                    ' If the dialog is dismissed, no save happens and the form stays open.
                     If (sfd.ShowDialog() = Windows.Forms.DialogResult.OK) Then
                         GuardarProyecto(sfd.FileName, False)
                         ToolStripStatusLabel2.Text = My.Resources.StatusFileSave
+                    Else
+                        e.Cancel = True
+                        Exit Sub
                     End If
                 Catch ex As Exception
                     showError(ex)
                     ToolStripStatusLabel2.Text = My.Resources.StatusErrorSave
+                    e.Cancel = True
+                    Exit Sub
                 End Try
             Else
                 Try
@@ -68,6 +72,8 @@ Partial Public Class Main
                 Catch ex As Exception
                     showError(ex)
                     ToolStripStatusLabel2.Text = My.Resources.StatusErrorSave
+                    e.Cancel = True
+                    Exit Sub
                 End Try
             End If
         End If
