@@ -81,6 +81,15 @@ Public Class HazardJobsTests
         Dim maximos As List(Of PointType) = e.darSusceptibilidad().getMaximos()
         Assert.Equal({"1010,1010", "1020,1030", "1030,1010"}, maximos.Select(Function(p) p.x & "," & p.y).OrderBy(Function(s) s).ToArray())
         Assert.Equal(3, e.darSusceptibilidad().NumeroMaximos)
+        ' 0.1 m cells, whose summed steps pass the east and north edges: the last column and row are computed too.
+        e = New Evaluador
+        e.cargarTopografia(GrillaUtm(Function(x, y) 100, 1004), False)
+        IO.File.WriteAllLines(puntos, {"1", "1002,1002"})
+        e.crearSusceptibilidad(puntos, "3")
+        e.darSusceptibilidad().save_sgrid(puntos)
+        Dim grilla As New ModGRN(Enumeraciones.TipoVariable.Float)
+        grilla.ReadGRNFromFile(puntos)
+        Assert.True(grilla.GetZ(41, 41) > 0)
     End Sub
 
     <Fact>

@@ -133,6 +133,10 @@ Public Class SupportTests
         M.outAmeName(0) = P(Dir, "lava.ame")
         G(M, "ToolStripComboBoxAME").Items(0) = "Lava: lava.ame"
         A.True(M.ProjectHasData)
+        ' Choosing to save, then cancelling the save dialog, keeps the project.
+        Responder(DialogResult.Yes, DialogResult.Cancel)
+        Clic(M, "ToolStripButtonNew")
+        A.True(M.ProjectHasData)
         Responder(DialogResult.No)
         Clic(M, "NuevoProyectoToolStripMenuItem")
         A.False(M.ProjectHasData)
@@ -215,6 +219,12 @@ Public Class SupportTests
         A.Equal("-86.161", G(M, "panelUnicaVentosa.TextBoxVentX").Text)
         A.Equal("12", G(M, "panelCenizas.TextBoxHcTeprha").Text)
         A.True(G(M, "CaidaDeCenizasToolStripMenuItem").Checked)
+        ' Its metadata asks to save it first: Yes saves it as XML.
+        Dim x As String = P(Dir, "nuevo.vpr")
+        Responder(DialogResult.Yes, x)
+        M.Metadata.GetMetadata()
+        A.Equal(x, M.CurrentProject)
+        A.StartsWith("<", IO.File.ReadAllText(x))
     End Sub
 
     <Xunit.Fact>
