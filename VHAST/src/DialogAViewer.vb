@@ -165,7 +165,7 @@ Public Class DialogAViewer
 
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBoxPhi.SelectedIndexChanged
+    Private Sub ComboBoxPhi_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBoxPhi.SelectedIndexChanged
         phi = ComboBoxPhi.Text()
         LabelTamaño.Text = SetSizeString(phi)
         ActualizaGrafica()

@@ -107,7 +107,7 @@ Partial Public Class Main
         DrawAmeScenario(outAme.CurrentScenario, ToolStripComboBoxMom.Text)
     End Sub
 
-    Private Sub ToolStripButtonUpdate_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonUpdate.Click
+    Private Sub ToolStripButtonUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonUpdate.Click
         UpdateMap()
     End Sub
 
@@ -132,7 +132,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub ToolStripButtonMetadata_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonMetadata.Click
+    Private Sub ToolStripButtonMetadata_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonMetadata.Click
         outAme.DisplayMetadata(False)
     End Sub
 
@@ -186,7 +186,7 @@ Partial Public Class Main
         Ejecutar()
     End Sub
 
-    Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonMedirDist.Click
+    Private Sub ToolStripButtonMedirDist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonMedirDist.Click
         SELDATIXView1.Herramienta = SELDATIXView.Comandos.MedirDistancia
     End Sub
 

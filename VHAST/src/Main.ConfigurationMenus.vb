@@ -490,7 +490,7 @@ Partial Public Class Main
         ToolStripTextBoxProd.Text = CaidaDeCenizasToolStripMenuItem.Text
     End Sub
 
-    Private Sub ToolStripButtonEjecutar_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonEjecutar.Click
+    Private Sub ToolStripButtonEjecutar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonEjecutar.Click
         Ejecutar()
     End Sub
 
@@ -506,7 +506,7 @@ Partial Public Class Main
     ''' If the project has data, the user may save it first. If the user chooses to save and the
     ''' save dialog is cancelled or the save fails, the project is kept and NuevoProyecto is not run.
     ''' </summary>
-    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonNew.Click
+    Private Sub ToolStripButtonNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonNew.Click
         If ProjectHasData Then
             Dim x As DialogResult = MessageBox.Show(My.Resources.CloseWarning, "VHAST", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             If x = Windows.Forms.DialogResult.Yes Then
@@ -536,7 +536,7 @@ Partial Public Class Main
     ''' The offer to save works as for New. The current project is replaced only if a file is
     ''' chosen and AbrirProyecto is called.
     ''' </summary>
-    Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonOpen.Click
+    Private Sub ToolStripButtonOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonOpen.Click
         If ProjectHasData Then
             Dim x As DialogResult = MessageBox.Show(My.Resources.OpenWarning, "VHAST", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             If x = Windows.Forms.DialogResult.Yes Then
@@ -574,7 +574,7 @@ Partial Public Class Main
 
     End Sub
     
-    Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonSave.Click
+    Private Sub ToolStripButtonSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonSave.Click
         SaveProject()
     End Sub
 

@@ -251,7 +251,7 @@ Public Class PanelCenizas
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonConfigViento.Click
+    Private Sub ButtonConfigViento_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonConfigViento.Click
         Main.helpindex = 8
         VientoDialog.ShowDialog()
     End Sub

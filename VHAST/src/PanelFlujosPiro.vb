@@ -158,7 +158,7 @@ Public Class PanelFlujosPiro
         End If
     End Function
 
-    Private Sub ToolStripButtonIntensidad_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonIntensidad.Click
+    Private Sub ToolStripButtonIntensidad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonIntensidad.Click
         Dim openfile As New OpenFileDialog
         Try
             openfile.Filter = My.Resources.DATFileFilter & " (*.dat)|*.dat"

@@ -439,7 +439,7 @@ Public Class PanelVolcanes
         Clipboard.SetDataObject(PictureBoxFotos.Image)
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonActualizar.Click
+    Private Sub ButtonActualizar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonActualizar.Click
         'Guarda el proyecto actual
         Main.GuardarProyecto(Main.CurrentProject, True)
 

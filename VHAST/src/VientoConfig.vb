@@ -248,7 +248,7 @@ Public Class VientoConfig
         ActualizaGrafica()
     End Sub
 
-    Private Sub DataGridViewField_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewVel.CellValueChanged
+    Private Sub DataGridViewVel_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewVel.CellValueChanged
         'asigno el valor del cell al objeto en la grilla de variables
         If LoadingApplication Then Exit Sub
         Select Case e.ColumnIndex
@@ -350,7 +350,7 @@ Public Class VientoConfig
         ActualizaGrafica()
     End Sub
 
-    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonGuardar.Click
+    Private Sub ToolStripButtonGuardar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonGuardar.Click
         ' Edits are written into WindFields and Altura as they happen, so saving only closes the
         ' dialog.
         VientoDialog.Close()
