@@ -280,8 +280,8 @@ Public Class Susceptibility
             For y = CInt(limite.Ymin) To CInt(limite.Ymax - 1)
                 ' Neighbours are compared at full precision, so only equal values compare as
                 ' equal (flat). Normalized values are small, so rounding would make many tie.
-                s1 = CDbl(sgrid.GetZ(x, y))
-                sh = CDbl(sgrid.GetZ(x, y + 1))
+                s1 = sgrid.GetZ(x, y)
+                sh = sgrid.GetZ(x, y + 1)
 
                 '************************************************************ SUBIENDO ******************************************************
                 If s1 < sh Then
@@ -315,8 +315,8 @@ Public Class Susceptibility
 
         For x = CInt(limite.Xmin) To CInt(limite.Xmax)
             For y = CInt(limite.Ymax) To CInt(limite.Ymin + 1) Step -1
-                s1 = CDbl(sgrid.GetZ(x, y))
-                sh = CDbl(sgrid.GetZ(x, y - 1))
+                s1 = sgrid.GetZ(x, y)
+                sh = sgrid.GetZ(x, y - 1)
 
                 If s1 < sh Then
                     heightxd(CInt(x - limite.Xmin), CInt(y - limite.Ymin)) = -1
@@ -347,8 +347,8 @@ Public Class Susceptibility
 
         For y = CInt(limite.Ymin) To CInt(limite.Ymax)
             For x = CInt(limite.Xmin) To CInt(limite.Xmax - 1)
-                s1 = CDbl(sgrid.GetZ(x, y))
-                sh = CDbl(sgrid.GetZ(x + 1, y))
+                s1 = sgrid.GetZ(x, y)
+                sh = sgrid.GetZ(x + 1, y)
 
                 If s1 < sh Then
                     heighty(CInt(x - limite.Xmin), CInt(y - limite.Ymin)) = -1
@@ -380,8 +380,8 @@ Public Class Susceptibility
 
         For y = CInt(limite.Ymin) To CInt(limite.Ymax)
             For x = CInt(limite.Xmax) To CInt(limite.Xmin + 1) Step -1
-                s1 = CDbl(sgrid.GetZ(x, y))
-                sh = CDbl(sgrid.GetZ(x - 1, y))
+                s1 = sgrid.GetZ(x, y)
+                sh = sgrid.GetZ(x - 1, y)
 
                 If s1 < sh Then
                     heightyd(CInt(x - limite.Xmin), CInt(y - limite.Ymin)) = -1

@@ -386,7 +386,7 @@ Public Class VulnerabilidadCAPRA
         ' and Clear on either one leaves the other intact.
         For Each New_DE_OBJ In newVC.Elementos
             Dim New_DE As DictionaryEntry = New_DE_OBJ
-            Dim New_E As ElementoVul = CType(New_DE.Value, ElementoVul)
+            Dim New_E As ElementoVul = New_DE.Value
             Elementos.Add(New_DE.Key, New ElementoVul(New_E.FVFisica, New_E.FVHumana, New_E.TipoEstructural))
         Next
     End Sub
