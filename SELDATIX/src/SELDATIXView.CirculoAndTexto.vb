@@ -526,7 +526,6 @@ Partial Public Class SELDATIXView
                 FilePut(Archivo, Broc Is Cap.Brocha)
                 Dim Tipo As Type = Broc.GetType
                 GuardaSTR(Archivo, Tipo.ToString)
-                Dim StrBrocha As String
                 ' Only a SolidBrush writes its color. Other brush types write the type name alone,
                 ' and Open then reads nothing more for the brush.
                 Select Case Tipo.ToString
