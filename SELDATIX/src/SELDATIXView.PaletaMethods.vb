@@ -539,6 +539,15 @@ Partial Public Class SELDATIXView
                 BorPal.Dispose()
             End If
 
+            LiberarBrochasYLapices()
+            If Not IsNothing(Fuen) Then Fuen.Dispose()
+            Rango = Nothing
+            Brochas = Nothing
+            Lapices = Nothing
+        End Sub
+
+        ''' <summary>Disposes the brush and the pen of every range.</summary>
+        Private Sub LiberarBrochasYLapices()
             If Not IsNothing(Brochas) Then
                 For I As Integer = 0 To Brochas.Length - 1
                     If Not IsNothing(Brochas(I)) Then Brochas(I).Dispose()
@@ -549,10 +558,6 @@ Partial Public Class SELDATIXView
                     If Not IsNothing(Lapices(I)) Then Lapices(I).Dispose()
                 Next I
             End If
-            If Not IsNothing(Fuen) Then Fuen.Dispose()
-            Rango = Nothing
-            Brochas = Nothing
-            Lapices = Nothing
         End Sub
 
         ''' <summary>

@@ -150,16 +150,7 @@ Partial Public Class SELDATIXView
 
             FileGet(Archivo, Me.MaxVAL)
             FileGet(Archivo, Me.MinVAL)
-            If Not IsNothing(Me.Brochas) Then
-                For Each B As IDisposable In Me.Brochas
-                    If Not IsNothing(B) Then B.Dispose()
-                Next
-            End If
-            If Not IsNothing(Me.Lapices) Then
-                For Each L As IDisposable In Me.Lapices
-                    If Not IsNothing(L) Then L.Dispose()
-                Next
-            End If
+            Me.LiberarBrochasYLapices()
             ' Without Preserve every load builds new brushes and pens, one per range, NumRan+1 in
             ' total.
             ReDim Me.Brochas(NumRan), Me.Lapices(NumRan)
