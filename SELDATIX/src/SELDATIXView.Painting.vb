@@ -77,22 +77,21 @@ Partial Public Class SELDATIXView
                     MedRegLin = 10 ^ ConPar * TexEscLL(ConSub)
                     MedRegLin = (MedRegLin * Escala)        'MedRegLin: Equivale al tamaño del intervalo mínimo en la regla
                     If MedRegLin < 60 Then
-                        Dim LapNeg As New Pen(Color.Black)
                         Dim FTime As New Font("Arial", 7)
                         TamLet = Graficos.MeasureString("999", FEsc)
                         Graficos.FillRectangle(Blanco, CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 23) - 2), AreaPlano.ClientSize.Height - 28 - TamLet.Height, CSng(2 * MedRegLin + 22), 21 + TamLet.Height) 'Dibuja la zona de la escala
-                        Graficos.DrawRectangle(LapNeg, CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 23) - 2), AreaPlano.ClientSize.Height - 28 - TamLet.Height, CSng(2 * MedRegLin + 22), 21 + TamLet.Height) 'Dibuja el borde de la escala
+                        Graficos.DrawRectangle(Pens.Black, CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 23) - 2), AreaPlano.ClientSize.Height - 28 - TamLet.Height, CSng(2 * MedRegLin + 22), 21 + TamLet.Height) 'Dibuja el borde de la escala
                         Graficos.DrawString(My.Resources.ContRes.ContSELDATIXTxt15, FTime, Negro, CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 23)), CInt(AreaPlano.ClientSize.Height - 26 + 7))
                         'Dibuja la letra "Time"
 
                         'Dibuja la recta acumulada
                         Graficos.FillRectangle(Negro, CInt(AreaPlano.ClientSize.Width - (MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(MedRegLin), 6) 'Barra superior
                         Graficos.FillRectangle(Blanco, CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(MedRegLin), 6) 'Barra superior
-                        Graficos.DrawLine(LapNeg, CInt(AreaPlano.ClientSize.Width - (MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(AreaPlano.ClientSize.Width - (MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 28))
-                        Graficos.DrawLine(LapNeg, CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 28))
-                        Graficos.DrawLine(LapNeg, AreaPlano.ClientSize.Width - 20, CInt(AreaPlano.ClientSize.Height - 26), CType(AreaPlano.ClientSize.Width - 20, Integer), AreaPlano.ClientSize.Height - 28)
+                        Graficos.DrawLine(Pens.Black, CInt(AreaPlano.ClientSize.Width - (MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(AreaPlano.ClientSize.Width - (MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 28))
+                        Graficos.DrawLine(Pens.Black, CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 26), CInt(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CInt(AreaPlano.ClientSize.Height - 28))
+                        Graficos.DrawLine(Pens.Black, AreaPlano.ClientSize.Width - 20, CInt(AreaPlano.ClientSize.Height - 26), CType(AreaPlano.ClientSize.Width - 20, Integer), AreaPlano.ClientSize.Height - 28)
                         'Dibuja el borde de la recta acumulada
-                        Graficos.DrawRectangle(LapNeg, CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CSng(AreaPlano.ClientSize.Height - 26), CSng(2 * MedRegLin), 6.0F)
+                        Graficos.DrawRectangle(Pens.Black, CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20)), CSng(AreaPlano.ClientSize.Height - 26), CSng(2 * MedRegLin), 6.0F)
 
                         ' From here Escala no longer holds pixels per unit; it holds the map
                         ' length of one segment and is used only for the labels.
@@ -115,7 +114,6 @@ Partial Public Class SELDATIXView
                             TamLet = Graficos.MeasureString(TEXTOESC, FEsc)
                             Graficos.DrawString(TEXTOESC, FEsc, Negro, CSng(AreaPlano.ClientSize.Width - (2 * MedRegLin + 20) + i * MedRegLin) - TamLet.Width / 2, AreaPlano.ClientSize.Height - 28 - TamLet.Height)
                         Next
-                        LapNeg.Dispose()
                         FTime.Dispose()
                         Exit For
                     End If
