@@ -486,19 +486,16 @@ Module modManFiles
     '____________________________________________________________
     Public Function OrdenAlf(ByVal Str1 As String, ByVal Str2 As String) As Boolean
         Dim I As Integer
-        Dim J As Integer
 
         ' Equal strings, or an empty Str1 or Str2, return False.
-        For I = 1 To Len(Str1)
-            For J = I To Math.Min(I, Len(Str2))
-                If Asc(Mid$(Str1, I, 1)) < Asc(Mid$(Str2, J, 1)) Then
-                    OrdenAlf = False
-                    Exit Function
-                ElseIf Asc(Mid$(Str1, I, 1)) > Asc(Mid$(Str2, J, 1)) Then
-                    OrdenAlf = True
-                    Exit Function
-                End If
-            Next J
+        For I = 1 To Math.Min(Len(Str1), Len(Str2))
+            If Asc(Mid$(Str1, I, 1)) < Asc(Mid$(Str2, I, 1)) Then
+                OrdenAlf = False
+                Exit Function
+            ElseIf Asc(Mid$(Str1, I, 1)) > Asc(Mid$(Str2, I, 1)) Then
+                OrdenAlf = True
+                Exit Function
+            End If
         Next I
     End Function
     '____________________________________________________________
