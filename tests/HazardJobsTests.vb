@@ -81,6 +81,9 @@ Public Class HazardJobsTests
         Dim maximos As List(Of PointType) = e.darSusceptibilidad().getMaximos()
         Assert.Equal({"1010,1010", "1020,1030", "1030,1010"}, maximos.Select(Function(p) p.x & "," & p.y).OrderBy(Function(s) s).ToArray())
         Assert.Equal(3, e.darSusceptibilidad().NumeroMaximos)
+        ' A second search lists its own peaks, as many as it counts.
+        e.buscarMaximos()
+        Assert.Equal(e.darSusceptibilidad().NumeroMaximos, e.darSusceptibilidad().getMaximos().Count)
         ' 0.1 m cells, whose summed steps pass the east and north edges: the last column and row are computed too.
         e = New Evaluador
         e.cargarTopografia(GrillaUtm(Function(x, y) 100, 1004), False)
@@ -118,6 +121,13 @@ Public Class HazardJobsTests
         Dim tasa = Function(n As String) CType(GetType(Evaluador).GetField(n, Ni).GetValue(Principal.weltezo), ZedGraph.PointPairList)
         Assert.Equal(0.183, tasa("veiPDC")(0).Y, 6)
         Assert.Null(tasa("veiLava"))
+        ' Three ranges give three rates: 10, 2 and 1 events in a 100-year window.
+        rangos.Rows.Clear()
+        For Each fila As String() In {({"1", "10"}), ({"2", "50"}), ({"3", "100"})}
+            rangos.Rows.Add(fila)
+        Next
+        CType(Miembro(panel, "ToolStripTextBoxVentanaPiro"), ToolStripTextBox).Text = "100"
+        Assert.Equal({0.13, 0.03, 0.01}, tasas.Rows.Cast(Of DataGridViewRow)().Select(Function(r) Math.Round(CDbl(r.Cells(1).Value), 6)).ToArray())
     End Sub
 
     <Fact>

@@ -180,6 +180,25 @@ Public Class SeldatixTests
         Assert.Empty(Seleccion(8, 3))
         Assert.Empty(Seleccion(4, 2))
         Assert.Equal({1}, Seleccion(4.5, 0.5, 7, 3.5))
+        ' A layer that is not selectable gives nothing to a box either.
+        c.Seleccionable = SELDATIXView.SiNO.No
+        Assert.Empty(Seleccion(4.5, 0.5, 7, 3.5))
+    End Sub
+
+    <Fact>
+    Public Sub PointShapefileWithoutIndexPlacesEveryPoint()
+        ' 1100 points at (i / 10, i / 10) and no .shx, which leaves room for 1001 figures at first.
+        Dim f As String = Path.Combine(Dir, "p.shp")
+        Using w As New BinaryWriter(File.Create(f))
+            BE(w, 9994) : For i = 1 To 5 : BE(w, 0) : Next : BE(w, 50 + 14 * 1100) : w.Write(1000) : w.Write(1)
+            For Each d As Double In {0, 0, 109.9, 109.9, 0, 0, 0, 0} : w.Write(d) : Next
+            For i As Integer = 0 To 1099
+                BE(w, i + 1) : BE(w, 10) : w.Write(1) : w.Write(i / 10) : w.Write(i / 10)
+            Next
+        End Using
+        Dim c As New SELDATIXView.Capa(f)
+        Assert.Equal(1099, c.CapCirculos.Count)
+        Assert.Equal(105.0, (c.CapCirculos(1050).MinX + c.CapCirculos(1050).MaxX) / 2, 3)
     End Sub
 
     <Fact>

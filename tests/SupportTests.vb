@@ -644,6 +644,14 @@ Public Class SupportTests
         A.Equal(Texto("ProcessCancelledByUser"), estado.Text)
         A.False(abierta())
         A.Equal(FormWindowState.Normal, M.WindowState)
+        ' A chosen name that cannot be written (too long for a file name) is reported, and neither registered nor opened.
+        Dim largo As String = P(Dir, New String("a"c, 300) & ".ame")
+        Responder(largo)
+        Clic(M, "CalcularAmenazaToolStripMenuItem")
+        A.Equal(Texto("AMESaveError"), estado.Text)
+        A.NotEqual(largo, M.outAmeName(0))
+        A.False(abierta())
+        Forma("ReporteError").Hide()
         ' An empty flow thickness ends the run in an error message; the window then closes without asking to cancel.
         G(M, "panelFlujosLava.TextBoxhc").Text = ""
         Responder(P(Dir, "error.ame"), DialogResult.OK, DialogResult.No)
@@ -721,6 +729,7 @@ Public Class SupportTests
         M.setProbabilista()
         Clic(M, "CaidaDeCenizasToolStripMenuItem")
         Dim viento As VHAST.VientoConfig = M.panelCenizas.VientoProb
+        Dim alturaMostrada As String = Nothing
         Responder(New Action(Of Form)(Sub(d)
                 G(viento, "NumericUpDownDir").Value = 2
                 G(viento, "DataGridViewDir").Item(1, 1).Value = 90
@@ -729,9 +738,13 @@ Public Class SupportTests
                 G(viento, "TreeViewAltura").SelectedNode = G(viento, "TreeViewAltura").Nodes(2)
                 G(viento, "TextBoxAltura").Text = "3000"
                 G(viento, "DataGridViewVel").Item(1, 1).Value = 12
+                ' A height picked in the chart's list is the one that the height box shows and edits.
+                G(viento, "ToolStripComboBoxAlt").SelectedIndex = 4
+                alturaMostrada = G(viento, "TextBoxAltura").Text
                 Clic(viento, "ToolStripButtonGuardar")
             End Sub))
         Clic(M.panelCenizas, "ButtonConfigViento")
+        A.Equal(viento.Altura(4).ToString, alturaMostrada)
         A.Equal(Math.PI / 2, viento.WindFields(1).Direction, 6)
         A.Equal(12, viento.WindFields(1)(2))
         A.Equal(3000, viento.Altura(2))
@@ -755,6 +768,16 @@ Public Class SupportTests
         A.EndsWith(" 2", r.ScenarioName(4))
         A.Equal({0.02, 0.06, 0.005, 0.015}, Enumerable.Range(1, 4).Select(Function(i) Math.Round(r.Frequency(i), 10)))
         r.Close()
+        ' With the shown direction removed, the height profile draws nothing, and fails nothing.
+        Responder(New Action(Of Form)(Sub(d)
+                G(viento, "ToolStripComboBoxDir").SelectedIndex = 1
+                G(viento, "NumericUpDownDir").Value = 1
+                Clic(viento, "PerfilcorteEnAlturaToolStripMenuItem")
+                Clic(viento, "ToolStripButtonGuardar")
+            End Sub))
+        Clic(M.panelCenizas, "ButtonConfigViento")
+        A.Equal(1, viento.WindFields.Count)
+        A.Equal(1, G(viento, "DataGridViewVel").Rows.Count)
     End Sub
 
     <Xunit.Fact>

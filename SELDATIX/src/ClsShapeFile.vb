@@ -521,6 +521,9 @@ PasarDeFrente:
             BaseCon.Open()
 
             SQLComan.Connection = BaseCon
+            ' The old adapter and DataSet were disposed above; the new table gets its own, as in Open.
+            AdaDATOS = New OleDb.OleDbDataAdapter("SELECT * FROM [" & NomDBF & "]", BaseCon)
+            SetDATOS = New DataSet
             AplicarFILTRO("")
         Catch
             Dim DBF As String = Mid(NomArc, 1, Len(NomArc) - 3) & "dbf"
@@ -593,11 +596,10 @@ NoIngresar:     Columna2 = Nothing
                 UnElem.BeginEdit()
                 For Cont1 = IndIni To SetDATOS.Tables(0).Columns.Count - 1
                     ' Rows are joined by position, not by key. Row n of the joined table fills row
-                    ' n of the current one, and extra rows on either side are left alone. For
-                    ' example, with 5 current columns, ColIni 1 and joined columns A, B, C with
-                    ' Sufijo "_2", B_2 and C_2 are added at positions 5 and 6 and take values from
-                    ' joined columns 1 and 2.
-                    UnElem(Cont1) = DataSet2.Tables(0).Rows(Cont2)(Cont1 - IndIni + ColIni)
+                    ' n of the current one, and extra rows on either side are left alone. Each added
+                    ' column takes the joined column whose name it carries before Sufijo, so a
+                    ' column skipped above shifts none of the others. For example, B_2 takes B.
+                    UnElem(Cont1) = DataSet2.Tables(0).Rows(Cont2)(Mid(SetDATOS.Tables(0).Columns(Cont1).ColumnName, 1, Len(SetDATOS.Tables(0).Columns(Cont1).ColumnName) - Len(Sufijo)))
                 Next
                 UnElem.EndEdit()
                 Cont2 += 1
@@ -709,6 +711,11 @@ DejarActivo:
                 ' 1000 and NumShape 1001, TotReso becomes 2201.
                 TotReso = CType(TotReso + 1.2 * NumShape, Int32)
                 ReDim Preserve PosShape(1, TotReso)
+                ' The bounds map grows with them, its new figures marked as not cached (-1).
+                ReDim Preserve IndMaxMinShape(TotReso)
+                For Cont2 As Integer = NumShape To TotReso
+                    IndMaxMinShape(Cont2) = -1
+                Next
             End If
 
             byte4 = Lector.ReadBytes(4)
@@ -875,6 +882,11 @@ DejarActivo:
             If NumShape > TotReso Then
                 TotReso = CType(TotReso + 1.2 * NumShape, Int64)
                 ReDim Preserve PosShape(1, TotReso)
+                ' The bounds map grows with them, its new figures marked as not cached (-1).
+                ReDim Preserve IndMaxMinShape(TotReso)
+                For Cont2 As Integer = NumShape To TotReso
+                    IndMaxMinShape(Cont2) = -1
+                Next
 
                 '----------------------------------------------
                 If Tipo_GLOBAL = TipoShape.Point Or Tipo_GLOBAL = TipoShape.PointM _

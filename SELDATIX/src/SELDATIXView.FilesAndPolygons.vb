@@ -597,8 +597,8 @@ Partial Public Class SELDATIXView
             ' distance from Origen.
             Ang = CalAngulo(Origen, Puntos(I)) + Angulo
             Dis = ((Puntos(I).X - Origen.X) ^ 2 + (Puntos(I).Y - Origen.Y) ^ 2) ^ 0.5
-            Puntos(I).X = Dis * Cos(Ang)
-            Puntos(I).Y = Dis * Sin(Ang)
+            Puntos(I).X = Origen.X + Dis * Cos(Ang)
+            Puntos(I).Y = Origen.Y + Dis * Sin(Ang)
         Next I
 
     End Sub

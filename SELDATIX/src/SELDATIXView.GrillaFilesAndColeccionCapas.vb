@@ -288,6 +288,8 @@ Partial Public Class SELDATIXView
         Public Function Contains(ByVal Cap As Capa) As Boolean
             Dim CapEnum As IEnumerator
 
+            ' After Clear, Dispose or the last Remove there is no array, as in the grids' Contains.
+            If ACapas Is Nothing Then Return False
             CapEnum = ACapas.GetEnumerator()
 
             While CapEnum.MoveNext()

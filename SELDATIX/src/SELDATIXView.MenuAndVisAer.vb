@@ -120,8 +120,8 @@ Partial Public Class SELDATIXView
         End Sub
         Public Sub New(ByVal VistaAerea As PictureBox, ByVal Fuente As Font)
             ControlGraf = VistaAerea
-            ControlGraf.Font = Fuente
             If IsNothing(ControlGraf) Then Exit Sub
+            ControlGraf.Font = Fuente
             AltGraf = ControlGraf.ClientSize.Height - 10
             AncGraf = ControlGraf.ClientSize.Width
             If AltGraf > 0 And AncGraf > 0 Then

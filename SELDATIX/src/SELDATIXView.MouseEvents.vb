@@ -435,8 +435,9 @@ Partial Public Class SELDATIXView
     Private Sub tmEvenInfo_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim Salir As Boolean = ComAct <> Comandos.Seleccion Or LastMousePosX < 0 Or LastMousePosY < 0
         Salir = Salir Or LastMousePosX > pbAreaGraf.Width Or LastMousePosY > pbAreaGraf.Height
-        Salir = Salir Or Control.MousePosition.X < Me.Left Or Control.MousePosition.X > (Me.Width + Me.Left)
-        Salir = Salir Or Control.MousePosition.Y < Me.Top Or Control.MousePosition.Y > (Me.Height + Me.Top)
+        Dim Puntero As Point = PointToClient(Control.MousePosition)
+        Salir = Salir Or Puntero.X < 0 Or Puntero.X > Me.Width
+        Salir = Salir Or Puntero.Y < 0 Or Puntero.Y > Me.Height
         If Salir Then
             ApagarMensaje()
         Else

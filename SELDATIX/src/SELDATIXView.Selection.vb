@@ -101,7 +101,7 @@ Partial Public Class SELDATIXView
             'Buscar objetos en la zona de selección
             For CapaSel = 0 To Capas.Count
                 Capa = Capas(CapaSel)
-                If Capa.Visible Then
+                If Capa.Visible And Capa.Seleccionable Then
                     For Dib1 = 0 To Capa.CapPoliLineas.Count
                         Pol = Capa.CapPoliLineas(Dib1)
                         Seleccionado = ObjetoVisibleArea(Pol.MinX, Pol.MinY, Pol.MaxX, Pol.MaxY, X1, Y1, X2, Y2)

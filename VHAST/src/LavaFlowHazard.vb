@@ -150,6 +150,8 @@ Public Class LavaFlowHazard
 
         maxlength = newmaxlength
         hc = newhc
+        Niter = CInt(newniter)
+        N = CInt(newN)
 
     End Sub
 

@@ -593,7 +593,12 @@ Partial Public Class Main
                 Catch ex As Exception
                     showError(ex)
                     ToolStripStatusLabel2.Text = My.Resources.AMESaveError
-
+                    ' Nothing stands under the chosen name, so it is neither registered nor opened.
+                    Done = True
+                    RunDetails.Close()
+                    Me.WindowState = FormWindowState.Normal
+                    EnableEnvironment(True)
+                    Exit Sub
                 End Try
             End If
 

@@ -365,9 +365,8 @@ Public Class PanelTasaVEI
         ' The bars are built from these arrays, not from s. So the chart keeps showing the ranges
         ' after SetVEIRateFromRange rewrites s.
         Dim VEIx(), VEIy() As Double
-        ' Reads exactly rows 0 to 7. A table with fewer than eight rows throws here, and rows
-        ' after the eighth are ignored.
-        For i As Integer = 0 To 7
+        ' Reads every loaded row.
+        For i As Integer = 0 To rangos.Rows.Count - 1
 
 
             s.Add(New PointPair(rangos.Rows.Item(i).Cells(0).Value, rangos.Rows.Item(i).Cells(1).Value))
@@ -597,8 +596,8 @@ Public Class PanelTasaVEI
         Else
             ToolStripButtonRangosLava.Enabled = True
             If Me.DataGridViewRangosLava.Rows.Count > 0 Then
-                ' This call is outside any Try, so an error from a short or non-numeric range
-                ' table is not caught here.
+                ' This call is outside any Try, so an error from a non-numeric range table is
+                ' not caught here.
                 actualizarGraficaRangos(Evaluador.FLUJOS_LAVA)
             End If
 

@@ -79,9 +79,9 @@ Public Class PyroFlowHazard
     End Property
 
     ''' <summary>
-    ''' Ángulo de fricción [rad]
+    ''' Ángulo de fricción [°]
     ''' </summary>
-    ''' <remarks>[rad]</remarks>
+    ''' <remarks>[°]</remarks>
     Public Property AnguloCaracteristico As Double
         Get
             Return ac
@@ -130,8 +130,8 @@ Public Class PyroFlowHazard
     Public Sub New()
         ' Preasignando valores para la intensidad y el angulo caracteristico
         Hc = 1000
-        ' Angles are kept in radians; 60 degrees gives about 1.047.
-        ac = 60 * Math.PI / 180
+        ' Angles are kept in degrees, as setModelo reads them; the run converts them to radians.
+        ac = 60
         pyroflowgrid = New WELTEZO.FileTypes.ModGRN(Enumeraciones.TipoVariable.Homogeneo)
         hflowgrid = New WELTEZO.FileTypes.ModGRN(Enumeraciones.TipoVariable.Homogeneo)
         acumulado = False
@@ -139,7 +139,7 @@ Public Class PyroFlowHazard
     Public Sub New(ByVal newHc As Double, ByVal newac As Double, ByVal newAccess As Boolean)
         ' Preasignando valores para la intensidad y el angulo caracteristico
         Hc = newHc
-        ac = newac * Math.PI / 180
+        ac = newac
         pyroflowgrid = New WELTEZO.FileTypes.ModGRN(Enumeraciones.TipoVariable.Homogeneo)
         hflowgrid = New WELTEZO.FileTypes.ModGRN(Enumeraciones.TipoVariable.Homogeneo)
         acumulado = False

@@ -446,6 +446,7 @@ Public Class Susceptibility
     ''' </summary>
     Public Sub buscarMaximos()
         Dim ContarMaximos As Integer = 0
+        maximos = New List(Of PointType)
 
         'Encontrando Maximos Locales
         For i As Integer = 0 To puntosX - 1
@@ -453,8 +454,7 @@ Public Class Susceptibility
                 If (matrizPuntosX(i, j) = 2 Or matrizPuntosY(i, j) = 2) Then
                     If sgrid.GetZ(CInt(i + limite.Xmin), CInt(j + limite.Ymin)) > Maximo - delta Then
                         ContarMaximos = ContarMaximos + 1
-                        ' Appends to the existing list without clearing it. NumeroMaximos counts
-                        ' only this call's additions, not the list length.
+                        ' Each search starts a new list, so NumeroMaximos is its length.
                         maximos.Add(sgrid.GetCoordinates(CInt(i + limite.Xmin), CInt(j + limite.Ymin)))
                     End If
                 End If

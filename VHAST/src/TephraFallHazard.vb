@@ -337,8 +337,9 @@ Public Class TephraFallHazard
         For XOne As Integer = 1 To pretephragrid.Nx
             For YOne As Integer = 1 To pretephragrid.Ny
                 If acumulativo = True Then
-                    ' Accumulative runs add the grid value left by the previous run.
-                    pretephragrid.SetZValue(XOne, YOne, tephragrid.GetZ(XOne, YOne) + Vol(XOne, YOne))
+                    ' Accumulative runs add the value that the previous run left at this node's
+                    ' full-resolution place, taken back out of metres.
+                    pretephragrid.SetZValue(XOne, YOne, tephragrid.GetZ(XOne * stepX, YOne * stepY) / UnitsConversion + Vol(XOne, YOne))
                 Else
                     pretephragrid.SetZValue(XOne, YOne, Vol(XOne, YOne))
                 End If
@@ -526,12 +527,13 @@ Public Class TephraFallHazard
 
         Dim ra As Double, ta As Double
         If alt < zT Then
-            ' Below zT, temperature drops 6.5 K per km. Above it, temperature is held at 223 K.
+            ' Below zT, temperature drops 6.5 K per km. Above it, temperature is held at 223 K
+            ' and density falls by a factor e every 29.27 * 223 m (R / g times the temperature).
             ta = Ta0 - 0.0065 * alt
             ra = ra0 * (1 - 0.0000226 * alt) ^ 4.255
         Else
             ta = 223
-            ra = ra0 * Math.Exp((alt - zT) / (29.27 * ta * zT)) * 0.33619619022433905
+            ra = ra0 * Math.Exp(-(alt - zT) / (29.27 * ta)) * 0.33619619022433905
         End If
 
         ' Air viscosity scaled from its 288 K value with temperature.

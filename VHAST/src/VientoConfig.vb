@@ -143,8 +143,13 @@ Public Class VientoConfig
 
         Else
 
-            ' NH + 1 points, one per height level. CurrentDirectionIndex must be a valid index
-            ' into WindFields, so at least one direction has to exist.
+            ' NH + 1 points, one per height level. With no direction selected (none yet, or the
+            ' selected one removed) the profile is left empty.
+            If Me.CurrentDirectionIndex < 0 Or Me.CurrentDirectionIndex >= Me.WindFields.Count Then
+                Me.ZedGraphControlRosa.GraphPane.CurveList.Clear()
+                Me.ZedGraphControlRosa.Refresh()
+                Exit Sub
+            End If
             Dim xval(Me.NH) As Double
             Dim yval(Me.NH) As Double
 
@@ -297,6 +302,8 @@ Public Class VientoConfig
                 Me.WindFields.RemoveAt(Me.DataGridViewDir.Rows.Count - 1)
                 Me.ToolStripComboBoxDir.Items.RemoveAt(Me.DataGridViewDir.Rows.Count - 1)
                 Me.DataGridViewDir.Rows.RemoveAt(Me.DataGridViewDir.Rows.Count - 1)
+                ' The speed grid's row of the removed direction goes too, so no edit reaches it.
+                If Me.DataGridViewVel.Rows.Count > Me.WindFields.Count Then Me.DataGridViewVel.Rows.RemoveAt(Me.WindFields.Count)
             Next
         End If
     End Sub
@@ -344,9 +351,10 @@ Public Class VientoConfig
     End Sub
 
     Private Sub ToolStripComboBoxAlt_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBoxAlt.SelectedIndexChanged
-        ' This shares CurrentHeightIndex with the tree, so picking a height here also changes
-        ' which height the speed grid edits.
+        ' This shares CurrentHeightIndex with the tree, so the tree selects the same height and
+        ' the speed grid and height box show the height that they edit.
         Me.CurrentHeightIndex = Me.ToolStripComboBoxAlt.SelectedIndex
+        Me.TreeViewAltura.SelectedNode = Me.TreeViewAltura.Nodes(Me.CurrentHeightIndex)
         ActualizaGrafica()
     End Sub
 
